@@ -1,0 +1,34 @@
+Option Strict On
+Option Explicit On
+
+
+Partial Public Class DateTimeType
+    Inherits System.Windows.Controls.UserControl
+
+    '''<summary>
+    '''DescriptionTextBox name field.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Friend WithEvents DescriptionTextBox As Global.Telerik.Windows.Controls.RadWatermarkTextBox
+
+    '''<summary>
+    '''DateTimePicker name field.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Friend WithEvents DateTimePicker As Global.Telerik.Windows.Controls.RadDateTimePicker
+
+    '''<summary>
+    '''RemoveMeButton name field.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Friend WithEvents RemoveMeButton As Global.System.Windows.Controls.Border
+End Class

@@ -1,0 +1,72 @@
+Imports System.Collections.ObjectModel
+Imports System.ComponentModel
+Imports System.Windows
+Imports System.Windows.Controls
+Imports System.Windows.Input
+Imports System.Windows.Media
+Imports FormsManagerServiceConnector.FormsManagerSvc
+Imports Telerik.Windows.Controls
+
+Public Class DateType
+    Implements INotifyPropertyChanged
+    Private _myItem As MDItem
+    Public Property MyItem As MDItem
+        Get
+            Return _myItem
+        End Get
+        Set(ByVal value As MDItem)
+            _myItem = value
+            ' Assigning an entry marks it active, and a Nothing entry throws here.
+            _myItem.Active = True
+            Try
+                ' There is no empty check here, so an empty, Nothing or unparsable value throws
+                ' inside Date.Parse and the Catch leaves the picker's date unchanged.
+                DatePicker.SelectedDate = Date.Parse(_myItem.Value)
+            Catch ex As Exception
+
+            End Try
+            RaisePropertyChanged("MyItem")
+        End Set
+    End Property
+
+    Public Sub New(ByVal stackPanel As StackPanel, ByVal items As ObservableCollection(Of MDItem))
+
+        ' This call is required by the designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+        _stackpanel = stackPanel
+        _items = items
+    End Sub
+
+    Private Sub Delete_MouseEnter(ByVal sender As Object, ByVal e As MouseEventArgs) Handles RemoveMeButton.MouseEnter
+        Dim senderBorder As Border = CType(sender, Border)
+        senderBorder.Background = New SolidColorBrush(System.Windows.Media.Color.FromRgb(184, 83, 83))
+    End Sub
+
+    Private Sub Delete_MouseLeave(ByVal sender As Object, ByVal e As MouseEventArgs) Handles RemoveMeButton.MouseLeave
+        Dim senderBorder As Border = CType(sender, Border)
+        senderBorder.Background = New SolidColorBrush(System.Windows.Media.Color.FromRgb(128, 0, 0))
+    End Sub
+
+    Private _stackpanel As StackPanel
+    Private _items As ObservableCollection(Of MDItem)
+
+    Private Sub RemoveMeButton_MouseLeftButtonUp(ByVal sender As Object, ByVal e As MouseButtonEventArgs) Handles RemoveMeButton.MouseLeftButtonUp
+        ' Both removals are needed: one takes the editor off screen, the other drops its entry
+        ' from the list.
+        _stackpanel.Children.Remove(Me)
+        _items.Remove(MyItem)
+    End Sub
+
+    Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
+
+    Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+        RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
+    End Sub
+
+    Private Sub DateTimePicker_LostFocus(sender As Object, e As RoutedEventArgs) Handles DatePicker.LostFocus
+        ' The picker's text is written back only when it loses focus.
+        MyItem.Value = DatePicker.DateTimeText
+    End Sub
+End Class

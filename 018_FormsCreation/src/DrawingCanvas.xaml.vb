@@ -1,0 +1,6 @@
+''' <summary>
+''' No code-behind; the InkCanvas in the markup handles drawing.
+''' </summary>
+Public Class DrawingCanvas
+
+End Class

@@ -1,0 +1,46 @@
+Imports System.Windows.Ink
+Imports System.Windows.Media.Animation
+Imports Telerik.Windows.Controls
+Imports Telerik.Windows.Controls.RichTextBoxUI
+Imports System.Windows
+Imports System.Windows.Controls
+Imports System.Windows.Input
+Imports System.Windows.Media.Imaging
+Imports FormsCreator.MainWindow
+
+''' <summary>
+''' List entry for a database item, tied to the data table whose ID is passed in.
+''' </summary>
+Public Class DatabaseItem
+    Public Property ElementId As Integer
+    Private _sp As RadListBox
+    Public Property ForLanguages As Boolean
+    Public Property MyProperties As New DatabaseProperties
+
+    Public Sub New(sp As RadListBox, datatableID As Integer)
+
+        InitializeComponent()
+        _sp = sp
+        MyProperties.MyTypeImage.Source = New BitmapImage(New Uri(System.Windows.Forms.Application.StartupPath + "\Images\Creator\Advanced\Database.png"))
+        MyProperties.TypeTextBlock.Text = "Database Item"
+        ' The properties panel works against this table.
+        MyProperties.currentDataTableID = datatableID
+        IconImage.Source = New BitmapImage(New Uri(System.Windows.Forms.Application.StartupPath + "\Images\Creator\Advanced\Database.png"))
+    End Sub
+    Private Sub removeLabel_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles RemoveMe.MouseLeftButtonUp
+        ' The list holds the parent container; the properties panel is only hidden, not removed.
+        _sp.Items.Remove(DirectCast(Parent, Object))
+        MyProperties.Visibility = Windows.Visibility.Hidden
+    End Sub
+    Private Sub SubFormControl_MouseEnter(sender As Object, e As Input.MouseEventArgs) Handles Me.MouseEnter
+        ' In language mode items cannot be deleted, so the X stays hidden.
+        If ForLanguages = False Then
+            RemoveMe.Visibility = Windows.Visibility.Visible
+        End If
+    End Sub
+
+    Private Sub SubFormControl_MouseLeave(sender As Object, e As Input.MouseEventArgs) Handles Me.MouseLeave
+        RemoveMe.Visibility = Visibility.Hidden
+    End Sub
+
+End Class

@@ -1,0 +1,12 @@
+Imports System.ComponentModel
+
+Partial Public Class MainWindow
+    Inherits System.Windows.Controls.UserControl
+    Implements INotifyPropertyChanged
+
+#Region "UI"
+
+#End Region
+
+
+End Class

@@ -1,0 +1,52 @@
+Imports System.Windows
+Imports System.Windows.Controls
+Imports Telerik.Windows.Controls
+Imports System.Windows.Media.Imaging
+Imports System.Windows.Input
+
+''' <summary>
+''' Interaction logic for TextAreaControl.xaml
+''' </summary>
+Partial Public Class TextAreaControl
+    Inherits UserControl
+
+    Public Property ElementId As Integer
+
+    Private _sp As RadListBox
+    Public Property MyProperties As SimpleLargeDefault
+    Public Property ForLanguages As Boolean
+
+    Public Sub New(sp As RadListBox)
+        MyProperties = New SimpleLargeDefault()
+        InitializeComponent()
+
+        _sp = sp
+
+        MyProperties.MyTypeImage.Source = New BitmapImage(New Uri(System.Windows.Forms.Application.StartupPath & "\Images\Creator\Basic\Memo.png"))
+
+        MyProperties.TypeTextBlock.Text = "Memo"
+        MyProperties.AcceptRow.Height = New GridLength(0)
+        MyProperties.DefaultBrowser.Visibility = Windows.Visibility.Collapsed
+        MyProperties.EditTextButton.Visibility = Windows.Visibility.Collapsed
+
+        MyProperties.IncludeIfNotVisible.IsChecked = True
+
+        IconImage.Source = New BitmapImage(New Uri(System.Windows.Forms.Application.StartupPath & "\Images\Creator\Basic\Memo.png"))
+    End Sub
+
+    Private Sub removeLabel_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles RemoveMe.MouseLeftButtonUp
+        _sp.Items.Remove(Me.Parent)
+        MyProperties.Visibility = Windows.Visibility.Collapsed
+    End Sub
+
+    Private Sub SubFormControl_MouseEnter(sender As Object, e As MouseEventArgs) Handles Me.MouseEnter
+        If ForLanguages = False Then
+            RemoveMe.Visibility = Windows.Visibility.Visible
+        End If
+
+    End Sub
+
+    Private Sub SubFormControl_MouseLeave(sender As Object, e As MouseEventArgs) Handles Me.MouseLeave
+        RemoveMe.Visibility = Windows.Visibility.Collapsed
+    End Sub
+End Class
