@@ -4,9 +4,9 @@ Imports System.Windows.Controls
 Imports System.Windows.Input
 Imports System.Windows.Media
 Imports System.Windows.Media.Imaging
-Imports CompanyManagement.CompanyManagementServiceConnector
-Imports CompanyManagement.Themes
-Imports CompanyManagement.UserManagementServiceConnector
+Imports CompanyManagementServiceConnector
+Imports Themes
+Imports UserManagementServiceConnector
 
 Partial Public Class MyOwnCompany
     Implements INotifyPropertyChanged

@@ -119,22 +119,22 @@ Partial Public Class ImportDatasetData
             If Me.cboIndexColumn.SelectedIndex > 0 Then
                 ' Renaming keeps the chosen column's existing values as the row ID; with combo
                 ' index 3 the table's column 2 is renamed.
-                currentDatasetData.Columns(Me.cboIndexColumn.SelectedIndex - 1).ColumnName = "Ralviza_Row_ID"
+                currentDatasetData.Columns(Me.cboIndexColumn.SelectedIndex - 1).ColumnName = "Stro_Row_ID"
             Else
                 ' With "None", a new column is filled below with 1, 2, 3… in row order.
-                currentDatasetData.Columns.Add("Ralviza_Row_ID", GetType(Double))
+                currentDatasetData.Columns.Add("Stro_Row_ID", GetType(Double))
             End If
 
-            currentDatasetData.Columns.Add("Ralviza_UpdatedDate", GetType(DateTime))
-            currentDatasetData.Columns.Add("Ralviza_RowDeleted", GetType(Boolean))
+            currentDatasetData.Columns.Add("Stro_UpdatedDate", GetType(DateTime))
+            currentDatasetData.Columns.Add("Stro_RowDeleted", GetType(Boolean))
             Dim rowID As Integer = 1
 
             For Each row As DataRow In currentDatasetData.Rows
-                row("Ralviza_RowDeleted") = 0
-                row("Ralviza_UpdatedDate") = Now
+                row("Stro_RowDeleted") = 0
+                row("Stro_UpdatedDate") = Now
 
                 If Me.cboIndexColumn.SelectedIndex = 0 Then
-                    row("Ralviza_Row_ID") = rowID
+                    row("Stro_Row_ID") = rowID
                     rowID += 1
                 End If
             Next

@@ -108,7 +108,7 @@ Public Class MethodFTP
             Select Case _ftpDetails.Protocol
                 Case FTPClass.ProtocolTypes.FTP
                     ftp.EncryptionMode = FtpEncryptionMode.None
-                Case FTPClass.ProtocolTypes.FTPES
+                Case FTPClass.ProtocolTypes.FTPS
                     ftp.EncryptionMode = FtpEncryptionMode.Explicit
             End Select
 

@@ -10,7 +10,7 @@ Public Class ThemeManagerServiceInstance
     ''' missing key leaves this Nothing, and GetNewInstance then throws NullReferenceException at
     ''' ToLower.
     ''' </summary>
-    Private Shared endpointURL As String = Configuration.ConfigurationManager.AppSettings("ThemeManagerService_URL")
+    Private Shared endpointURL As String = System.Configuration.ConfigurationManager.AppSettings("ThemeManagerService_URL")
 
     ''' <summary>
     ''' Each call builds a new binding and client, which the caller owns and must Close or Abort.

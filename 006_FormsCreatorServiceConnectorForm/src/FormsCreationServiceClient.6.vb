@@ -12,7 +12,7 @@ Partial Public Class FormsCreationServiceClient
     ''' ListOnlineFormsCompleted event. Pass a distinct userState to tell concurrent calls
     ''' apart.
     ''' </summary>
-    Public Sub ListOnlineFormsAsync(ByVal FormsClass As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass, ByVal userState As Object)
+    Public Overloads Sub ListOnlineFormsAsync(ByVal FormsClass As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass, ByVal userState As Object)
         If (Me.onBeginListOnlineFormsDelegate Is Nothing) Then
             Me.onBeginListOnlineFormsDelegate = AddressOf Me.OnBeginListOnlineForms
         End If

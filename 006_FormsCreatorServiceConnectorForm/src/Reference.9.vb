@@ -24,7 +24,7 @@ Partial Public Class FormsCreationServiceClient
         End If
     End Sub
     
-    Public Sub DisplayFlatTableFormsAsync(ByVal FormsClass As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass) Implements FormsCreatorServiceConnector.FormsCreatorSvc.IFormsCreationService.DisplayFlatTableFormsAsync
+    Public Sub DisplayFlatTableFormsAsync(ByVal FormsClass As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass)
         ' Sends Nothing as userState. The outcome arrives only through
         ' DisplayFlatTableFormsCompleted, since this method returns nothing.
         Me.DisplayFlatTableFormsAsync(FormsClass, Nothing)
@@ -97,7 +97,7 @@ Partial Public Class FormsCreationServiceClient
         End If
     End Sub
     
-    Public Sub ListDraftFormsByCompanyIDAsync(ByVal FormsClass As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass) Implements FormsCreatorServiceConnector.FormsCreatorSvc.IFormsCreationService.ListDraftFormsByCompanyIDAsync
+    Public Sub ListDraftFormsByCompanyIDAsync(ByVal FormsClass As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass)
         ' Sends Nothing as userState. The result still arrives through
         ' ListDraftFormsByCompanyIDCompleted, but calls started this way cannot be told apart
         ' in the handler.
@@ -163,7 +163,7 @@ Partial Public Class FormsCreationServiceClient
         End If
     End Sub
     
-    Public Sub ListGroupsAndAssignedFormsWithEmailTemplatesAsync(ByVal FormsClass As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass) Implements FormsCreatorServiceConnector.FormsCreatorSvc.IFormsCreationService.ListGroupsAndAssignedFormsWithEmailTemplatesAsync
+    Public Sub ListGroupsAndAssignedFormsWithEmailTemplatesAsync(ByVal FormsClass As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass)
         Me.ListGroupsAndAssignedFormsWithEmailTemplatesAsync(FormsClass, Nothing)
     End Sub
     
@@ -222,7 +222,7 @@ Partial Public Class FormsCreationServiceClient
         End If
     End Sub
     
-    Public Sub EmailTemplateStatusAsync(ByVal statusFormTemplate As FormsCreatorServiceConnector.FormsCreatorSvc.StatusFormEmails) Implements FormsCreatorServiceConnector.FormsCreatorSvc.IFormsCreationService.EmailTemplateStatusAsync
+    Public Sub EmailTemplateStatusAsync(ByVal statusFormTemplate As FormsCreatorServiceConnector.FormsCreatorSvc.StatusFormEmails)
         Me.EmailTemplateStatusAsync(statusFormTemplate, Nothing)
     End Sub
     
@@ -277,7 +277,7 @@ Partial Public Class FormsCreationServiceClient
         End If
     End Sub
     
-    Public Sub ViewEmailTemplatesAndStatusAssociationAsync(ByVal sfe As FormsCreatorServiceConnector.FormsCreatorSvc.StatusFormEmails) Implements FormsCreatorServiceConnector.FormsCreatorSvc.IFormsCreationService.ViewEmailTemplatesAndStatusAssociationAsync
+    Public Sub ViewEmailTemplatesAndStatusAssociationAsync(ByVal sfe As FormsCreatorServiceConnector.FormsCreatorSvc.StatusFormEmails)
         Me.ViewEmailTemplatesAndStatusAssociationAsync(sfe, Nothing)
     End Sub
     
@@ -334,7 +334,7 @@ Partial Public Class FormsCreationServiceClient
         End If
     End Sub
     
-    Public Sub FormTemplateStatusSaveAsync(ByVal formTemplateStatus As FormsCreatorServiceConnector.FormsCreatorSvc.FormTemplateStatusSaving) Implements FormsCreatorServiceConnector.FormsCreatorSvc.IFormsCreationService.FormTemplateStatusSaveAsync
+    Public Sub FormTemplateStatusSaveAsync(ByVal formTemplateStatus As FormsCreatorServiceConnector.FormsCreatorSvc.FormTemplateStatusSaving)
         Me.FormTemplateStatusSaveAsync(formTemplateStatus, Nothing)
     End Sub
     
@@ -392,7 +392,7 @@ Partial Public Class FormsCreationServiceClient
         End If
     End Sub
     
-    Public Sub FormTemplateStatusRetrieveAsync(ByVal formTemplateStatus As FormsCreatorServiceConnector.FormsCreatorSvc.FormTemplateStatusSaving) Implements FormsCreatorServiceConnector.FormsCreatorSvc.IFormsCreationService.FormTemplateStatusRetrieveAsync
+    Public Sub FormTemplateStatusRetrieveAsync(ByVal formTemplateStatus As FormsCreatorServiceConnector.FormsCreatorSvc.FormTemplateStatusSaving)
         Me.FormTemplateStatusRetrieveAsync(formTemplateStatus, Nothing)
     End Sub
     
@@ -456,7 +456,7 @@ Partial Public Class FormsCreationServiceClient
         End If
     End Sub
     
-    Public Sub ServiceActivationAsync() Implements FormsCreatorServiceConnector.FormsCreatorSvc.IFormsCreationService.ServiceActivationAsync
+    Public Sub ServiceActivationAsync()
         Me.ServiceActivationAsync(Nothing)
     End Sub
     
@@ -578,4 +578,115 @@ Public Enum FormMethodForm As Integer
     
     <System.Runtime.Serialization.EnumMemberAttribute()>  _
     ViewAllEmailTemplateData = 26
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    Add_new_form_from_template = 27
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    AssignFormsByNonScreen = 28
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    AssignFormsByScreen = 29
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    CreateSubGroup = 30
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    DeleteDraft = 31
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    DeleteFormGroup = 32
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    FormDesignList_Specific = 33
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    FormOutput = 34
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    FormStructure = 35
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    GetData = 36
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    GetDraft = 37
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    GetEmailDesign = 38
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    GetForm = 39
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    GetFormDocumentList = 40
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    GetRegistrationTemplate = 41
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    GetSubform = 42
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    ListDraftFormsbyCompanyID = 43
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    LoadContactDetails = 44
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    LoadForm = 45
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    LoadFormData = 46
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    LoadTemplatesForForm = 47
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    RESTORE = 48
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    SaveDraft = 49
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    UpdateFormGroupParent = 50
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    UploadFormOutput = 51
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    UploadRegistrationTemplate = 52
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    OutputDesign = 53
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    DeleteFormDesign = 54
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    DeleteFormDraftDesign = 55
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    FetchForm = 56
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    FetchOutputDesigns = 57
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    FillItemsByFormId_LatestForm = 58
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    InsertForm = 59
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    ReadFormDesign = 60
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    ReadFormDraftDesign = 61
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    ReadFormStatus = 62
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    UploadedOutput = 63
 End Enum

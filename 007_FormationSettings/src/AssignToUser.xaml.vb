@@ -157,7 +157,7 @@ Public Class AssignToUser
     ''' <summary>
     ''' FindTreeItem function
     ''' </summary>
-    Private Function FindTreeItem(parentId As Integer, treeItem) As RadTreeViewItem
+    Private Function FindTreeItem(parentId As Integer, treeItem As Object) As RadTreeViewItem
         ' Depth-first search that only goes down through department items and returns the first
         ' match.
         For Each item As RadTreeViewItem In treeItem.Items
@@ -185,7 +185,7 @@ Public Class AssignToUser
     ''' unchecked together. updatingTree is set just before each IsChecked change so the Checked and
     ''' Unchecked handlers ignore changes made here.
     ''' </summary>
-    Private Function ToggleUserInTree(userid As Integer, treeItem, toSelect As Boolean) As RadTreeViewItem
+    Private Function ToggleUserInTree(userid As Integer, treeItem As Object, toSelect As Boolean) As RadTreeViewItem
         For Each item As RadTreeViewItem In treeItem.Items
             If TypeOf item.Tag Is UserResult Then
                 If CType(item.Tag, UserResult).UserID = userid Then

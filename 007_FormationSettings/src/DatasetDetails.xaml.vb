@@ -84,7 +84,7 @@ Public Class DatasetDetails
 
     Sub GetDatasets()
         treeDataSets.Items.Clear()
-        Dim tempdataSetList As DataSetListResults = FormsManagerService.GetDataSetList(True, Globals.SecurityData)
+        Dim tempdataSetList As DataSetListResults = FormsManagerService.GetDataSetList(True, FormsManagerServiceConnector.Globals.SecurityData)
         If tempdataSetList.Success Then
             For Each oneDataSet In tempdataSetList.DataSetList
                 dataSetList.Add(oneDataSet)
@@ -119,7 +119,7 @@ Public Class DatasetDetails
         Dim myNewDataSet As New DataSetDetailsClass
         myNewDataSet.DataSetName = datasetName
 
-        Dim returnVal As BaseResults = FormsManagerService.UpdateDataSet(myNewDataSet, Globals.SecurityData)
+        Dim returnVal As BaseResults = FormsManagerService.UpdateDataSet(myNewDataSet, FormsManagerServiceConnector.Globals.SecurityData)
         If returnVal.Success Then
             GetDatasets()
             FindDataSet_ByName(datasetName)
@@ -172,7 +172,7 @@ Public Class DatasetDetails
                 Dim myDataset As DataSetDetailsClass = (From myList As DataSetDetailsClass In dataSetList Where myList.DataSetID = dataSetItem.itemID).FirstOrDefault
                 ' Delete toggles the flag, so "deleting" an already deleted set restores it.
                 myDataset.IsDeleted = Not myDataset.IsDeleted
-                Dim returnVal As BaseResults = FormsManagerService.UpdateDataSet(myDataset, Globals.SecurityData)
+                Dim returnVal As BaseResults = FormsManagerService.UpdateDataSet(myDataset, FormsManagerServiceConnector.Globals.SecurityData)
                 If returnVal.Success Then
                     GetDatasets()
                 Else
@@ -195,7 +195,7 @@ Public Class DatasetDetails
                 ' This local shadows the currentDatasetID property and leaves it unchanged.
                 Dim currentDatasetID As Integer = myItem.itemID
 
-                Dim myDataTableDetails As DataTableResults = FormsManagerService.GetDataTableData(dataTableItem.itemID, Nothing, True, Globals.SecurityData)
+                Dim myDataTableDetails As DataTableResults = FormsManagerService.GetDataTableData(dataTableItem.itemID, Nothing, True, FormsManagerServiceConnector.Globals.SecurityData)
                 If myDataTableDetails.Errors.Count > 0 Then
                     For Each errorItem In myDataTableDetails.Errors
                         Themes.ToastMessage.ShowErrorToast("Error Getting Data - " & errorItem.section, errorItem.errorText)
@@ -209,7 +209,7 @@ Public Class DatasetDetails
                         ' table details.
                         .IsDeleted = Not .IsDeleted
                     End With
-                    Dim returnVal As BaseResults = FormsManagerService.UpdateDataTableData(currentDatasetID, myDataTableDetails.DataTableDetails, Globals.SecurityData)
+                    Dim returnVal As BaseResults = FormsManagerService.UpdateDataTableData(currentDatasetID, myDataTableDetails.DataTableDetails, FormsManagerServiceConnector.Globals.SecurityData)
                     If returnVal.Success Then
                         GetDatasets()
                     Else
@@ -237,13 +237,13 @@ Public Class DatasetDetails
 
         With currentDataTable
             .DataTableName = tableName
-            .CreatedBy = Globals.SecurityData.UserName
+            .CreatedBy = FormsManagerServiceConnector.Globals.SecurityData.UserName
             .CreatedDate = GetDate()
             .DataTableHeaders = New ObservableCollection(Of ColumnHeaderClass)
             ' The three system columns are added in this order, putting Stro_Row_ID first.
-            Dim UpdatedDate As New ColumnHeaderClass With {.ColumnHeader = "Stro_Row_ID", .ColumnType = ColumnTypes.Number}
+            Dim UpdatedDate As New ColumnHeaderClass With {.ColumnHeader = "Stro_Row_ID", .ColumnType = ColumnTypes.numeric}
             Dim AddedDate As New ColumnHeaderClass With {.ColumnHeader = "Stro_UpdatedDate", .ColumnType = ColumnTypes.DateTime}
-            Dim RowDeleted As New ColumnHeaderClass With {.ColumnHeader = "Stro_RowDeleted", .ColumnType = ColumnTypes.Yes_No}
+            Dim RowDeleted As New ColumnHeaderClass With {.ColumnHeader = "Stro_RowDeleted", .ColumnType = ColumnTypes.bit}
             .DataTableHeaders.Add(UpdatedDate)
             .DataTableHeaders.Add(AddedDate)
             .DataTableHeaders.Add(RowDeleted)
@@ -279,7 +279,7 @@ Public Class DatasetDetails
                     myBusyIndicator.IsBusy = True
                     ' This call is asynchronous, and GetDataTableDataCompleted shows the table.
                     ' Unsaved tables (ID 0) have nothing to fetch.
-                    FormsManagerService.GetDataTableDataAsync(myTagItem.itemID, Nothing, True, Globals.SecurityData)
+                    FormsManagerService.GetDataTableDataAsync(myTagItem.itemID, Nothing, True, FormsManagerServiceConnector.Globals.SecurityData)
                 End If
             End If
 
@@ -611,7 +611,7 @@ Public Class DatasetDetails
         myBusyIndicator.IsBusy = True
         ' This call is asynchronous; UpdateDataTableDataCompleted clears the busy indicator. The
         ' data set ID was fixed when the table was loaded or created.
-        FormsManagerService.UpdateDataTableDataAsync(currentDatasetID, currentDataTable, Globals.SecurityData)
+        FormsManagerService.UpdateDataTableDataAsync(currentDatasetID, currentDataTable, FormsManagerServiceConnector.Globals.SecurityData)
     End Sub
 
     Private Sub btnCancel_MouseUp(sender As Object, e As Input.MouseButtonEventArgs) Handles btnCancel.MouseUp, btnCancel.MouseDown
@@ -619,7 +619,7 @@ Public Class DatasetDetails
         ' A saved table is reloaded from the service. An unsaved one is rebuilt empty by
         ' NewDatatable, which also adds a tree node under the current set.
         If currentDataTable.DataTableID <> 0 Then
-            Dim returnTable As DataTableResults = FormsManagerService.GetDataTableData(currentDataTable.DataTableID, Nothing, True, Globals.SecurityData)
+            Dim returnTable As DataTableResults = FormsManagerService.GetDataTableData(currentDataTable.DataTableID, Nothing, True, FormsManagerServiceConnector.Globals.SecurityData)
             If returnTable.Success Then
                 SetCurrentDataSetID()
                 currentDataTable = returnTable.DataTableDetails
@@ -780,7 +780,7 @@ Public Class DatasetDetails
             treeDataSets.SelectedItem = tableTreeItem
             Dim treeViewItem As TagItem = tableTreeItem.Tag
             currentDataTableID = treeViewItem.itemID
-            myDataTableResults = FormsManagerService.GetDataTableData(currentDataTableID, Nothing, True, Globals.SecurityData)
+            myDataTableResults = FormsManagerService.GetDataTableData(currentDataTableID, Nothing, True, FormsManagerServiceConnector.Globals.SecurityData)
         End If
 
         If myDataTableResults.Success Then
@@ -791,7 +791,7 @@ Public Class DatasetDetails
             With currentDataTable
                 .DataTableName = tableName
                 .DataTableID = currentDataTableID
-                .CreatedBy = Globals.SecurityData.UserName
+                .CreatedBy = FormsManagerServiceConnector.Globals.SecurityData.UserName
                 .CreatedDate = GetDate()
                 .DataTableHeaders = New ObservableCollection(Of ColumnHeaderClass)
                 .DataTableData = New ObservableCollection(Of RowClass)
@@ -870,13 +870,13 @@ Public Class DatasetDetails
     ''' </summary>
     Private Function convertFromDBType(ByVal column As DataColumn) As ColumnTypes
         'Returns the internal number for this column type
-        Dim returnType = ColumnTypes.Text
+        Dim returnType = ColumnTypes.varChar
         If column.DataType.Equals(GetType(Boolean)) Then
-            returnType = ColumnTypes.Yes_No
+            returnType = ColumnTypes.bit
         ElseIf column.DataType.Equals(GetType(DateTime)) Then
             returnType = ColumnTypes.DateTime
         ElseIf column.DataType.Equals(GetType([Decimal])) Or column.DataType.Equals(GetType([Double])) Or column.DataType.ToString().Contains("Int") Then
-            returnType = ColumnTypes.Number
+            returnType = ColumnTypes.numeric
         End If
         Return returnType
     End Function

@@ -100,7 +100,7 @@ Public Class EmailSubmissions
 
     Private Sub Refresh()
         MyBusyIndicator.IsBusy = True
-        _formsManagerService.GetSentEmailsAsync(Globals.SecurityData)
+        _formsManagerService.GetSentEmailsAsync(FormsManagerServiceConnector.Globals.SecurityData)
     End Sub
 
     Private Sub _formsManagerService_GetEmailDetailsCompleted(sender As Object, e As GetEmailDetailsCompletedEventArgs) Handles _formsManagerService.GetEmailDetailsCompleted
@@ -155,7 +155,7 @@ Public Class EmailSubmissions
         If grdSubmissionList.SelectedItem IsNot Nothing Then
             Dim detail As MyEmailDetails = grdSubmissionList.SelectedItem
             ' A resend is keyed by the submission's form IDs, not by EmailID.
-            _formsManagerService.ReSendEmailAsync(detail.Email.FilledFormID, detail.Email.FormInstanceID, Globals.SecurityData)
+            _formsManagerService.ReSendEmailAsync(detail.Email.FilledFormID, detail.Email.FormInstanceID, FormsManagerServiceConnector.Globals.SecurityData)
             MyBusyIndicator.IsBusy = True
         End If
     End Sub
@@ -164,7 +164,7 @@ Public Class EmailSubmissions
         If grdSubmissionList.SelectedItem IsNot Nothing Then
             Dim detail As MyEmailDetails = grdSubmissionList.SelectedItem
             ' Each new selection requests that e-mail's details and attachments.
-            _formsManagerService.GetEmailDetailsAsync(detail.Email.EmailID, Globals.SecurityData)
+            _formsManagerService.GetEmailDetailsAsync(detail.Email.EmailID, FormsManagerServiceConnector.Globals.SecurityData)
             MyBusyIndicator.IsBusy = True
         End If
     End Sub

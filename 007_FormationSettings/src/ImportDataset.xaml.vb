@@ -76,7 +76,7 @@ Public Class ImportDataset
                     currentRow = MyReader.ReadFields()
                     Dim i As Integer
                     If (isFirstRow) Then
-                        'Add an extra column name to the ralviza_row_id and cycle through the columns in the row and create a column header
+                        'Add an extra column name to the Stro_Row_ID and cycle through the columns in the row and create a column header
                         fileData.Columns.Add(New DataColumn("Auto Generate", GetType(String)))
                         columnNameList.Add("Auto Generate")
 
@@ -130,7 +130,7 @@ Public Class ImportDataset
         For Each col As ColumnHeaderClass In currentDataTableDetails.DataTableHeaders
 
             'Ignore Updated Date and Deleted columns
-            If col.ColumnHeader = "Ralviza_UpdatedDate" Or col.ColumnHeader = "Ralviza_RowDeleted" Then
+            If col.ColumnHeader = "Stro_UpdatedDate" Or col.ColumnHeader = "Stro_RowDeleted" Then
                 Continue For
             End If
 
@@ -172,7 +172,7 @@ Public Class ImportDataset
         End If
 
         'Run thru rows in Filedata, create new row in dataset datatable and fill in 
-        'Generate ralviza_row_id if that option is selected. If not, match column to source
+        'Generate Stro_Row_ID if that option is selected. If not, match column to source
         For Each rowData As DataRow In fileData.Rows
             Dim newRow As DataRow = myDatatable.NewRow
 
@@ -180,8 +180,8 @@ Public Class ImportDataset
                 ' Columns left unassigned stay DBNull.
                 If c.cboSelectedColumn.SelectedIndex > -1 Then
                     If c.cboSelectedColumn.SelectedIndex = 0 Then
-                        'If the index of the column is 0 (Should be the "Auto Generate" column used to populate the ralviza_row_id
-                        'Generate a new ralviza_row_id and add it to the dataset
+                        'If the index of the column is 0 (Should be the "Auto Generate" column used to populate the Stro_Row_ID
+                        'Generate a new Stro_Row_ID and add it to the dataset
                         rowID = rowID + 1
                         newRow(c.columnName) = rowID
                     Else
@@ -200,13 +200,13 @@ Public Class ImportDataset
     End Sub
 
     Private Sub Save() Handles SaveButton.MouseLeftButtonUp
-        'On save check to make sure that the ralviza_row_id has been populated, else throw error and cease saving
+        'On save check to make sure that the Stro_Row_ID has been populated, else throw error and cease saving
         For Each c As ColumnAssign In ColumnStack.Children
-            If c.columnName = "Ralviza_Row_ID" Then
+            If c.columnName = "Stro_Row_ID" Then
 
                 ' Only the row ID must be assigned; other columns may stay empty.
                 If c.cboSelectedColumn.SelectedIndex = -1 Then
-                    System.Windows.Forms.MessageBox.Show("No Assigned Ralviza_Row_ID")
+                    System.Windows.Forms.MessageBox.Show("No Assigned Stro_Row_ID")
                     Exit Sub
                 End If
             End If

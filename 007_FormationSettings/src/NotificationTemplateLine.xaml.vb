@@ -122,7 +122,7 @@ Public Class NotificationTemplateLine
         Dim newform As New FormsCreatorSvc.FormStructureClass
         newform.Method = FormsCreatorSvc.FormMethodForm.FormDesignList_Specific
         newform.ParentFormID = 0
-        newform.Security = Globals.SecurityData
+        newform.Security = FormsCreatorServiceConnector.Globals.SecurityData
         newform.FormID = item.FormId
 
         BusyIndicator.IsBusy = True

@@ -30,7 +30,7 @@ Public Class Logon
         UserCredentials.AccessDetails.UserName = UserNameTextBox.Text
         UserCredentials.AccessDetails.Password = PasswordGeneration.Encrypt.Encryption(PasswordBox.Password)
 
-        UserCredentials.Method = UserManagementServiceConnector.UserManagementSvc.MethodTypeProcedure.LogOn
+        UserCredentials.Method = UserManagementServiceConnector.UserManagementSvc.MethodTypeProcedure.Login
         UserCredentials.UserSecurity = New UserManagementServiceConnector.UserManagementSvc.SecurityClass
         UserCredentials.UserSecurity.Encryption = ""
         UserCredentials.UserSecurity.Transaction = ""

@@ -29,11 +29,12 @@ Class MainWindow
         VersionBlock.Text = My.Settings.Version & " " & My.Settings.Revision
         Dim logonWindow As New Logon
         ' The window is built before sign-in. It is configured only if the logon dialog returns
-        ' True; otherwise it is closed.
+        ' True; otherwise it is closed and the program ends.
         If logonWindow.ShowDialog Then
             Me.Logon()
         Else
             Me.Close()
+            Application.Current.Shutdown()
         End If
     End Sub
 

@@ -7,7 +7,7 @@ Partial Public Class FormsManagerServiceClient
     Inherits System.ServiceModel.ClientBase(Of FormsManagerServiceConnector.FormsManagerSvc.IFormsManagerService)
     Implements FormsManagerServiceConnector.FormsManagerSvc.IFormsManagerService
     
-    Public Sub GetCompanyIntegrationSubmissionsAsync(ByVal securityData As FormsManagerServiceConnector.FormsManagerSvc.SecurityClass, ByVal userState As Object)
+    Public Overloads Sub GetCompanyIntegrationSubmissionsAsync(ByVal securityData As FormsManagerServiceConnector.FormsManagerSvc.SecurityClass, ByVal userState As Object)
         ' Each delegate is built on first use and cached in a field, so later calls on this
         ' client reuse one instance. If two first calls race, each assigns an equivalent
         ' delegate, and whichever is kept behaves the same.

@@ -364,4 +364,22 @@ Public Enum FormMethodForm
     
     <System.Runtime.Serialization.EnumMemberAttribute()>  _
     ViewData = 5
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    Add = 6
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    Form = 7
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    ChangeInstance = 8
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    DELETEINSTANCE = 9
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    SAVEINSTANCE = 10
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    Save = 11
 End Enum

@@ -37,6 +37,18 @@ Public Enum MediaTypeMedia As Integer
     
     <System.Runtime.Serialization.EnumMemberAttribute()>  _
     SQLite = 6
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    CompanyLogo = 7
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    File = 8
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    PreloadImage = 9
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    Unknown = 10
 End Enum
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
@@ -70,6 +82,45 @@ Public Enum MetaDataDataType As Integer
     
     <System.Runtime.Serialization.EnumMemberAttribute()>  _
     DataTableReference = 7
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    Datetime = 8
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    DropDown = 9
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    LISTBOX = 10
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    MetaDataDataset = 11
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    Textbox = 12
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    date_only = 13
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    date_time = 14
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    gps = 15
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    lookup = 16
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    numeric = 17
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    reference = 18
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    sublevel = 19
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    text = 20
 End Enum
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
@@ -87,6 +138,27 @@ Public Enum MetaDataTypes As Integer
     
     <System.Runtime.Serialization.EnumMemberAttribute()>  _
     Item = 3
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    BuildingMetaData = 4
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    CompanyMetaData = 5
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    Contact = 6
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    Form = 7
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    FormMetaData = 8
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    PersonMetaData = 9
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    [Property] = 10
 End Enum
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
@@ -108,4 +180,10 @@ Public Enum SubmissionStatus As Integer
     ''' </summary>
     <System.Runtime.Serialization.EnumMemberAttribute()>  _
     Failed = 99
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    InProgress = 3
+    
+    <System.Runtime.Serialization.EnumMemberAttribute()>  _
+    [Error] = 4
 End Enum

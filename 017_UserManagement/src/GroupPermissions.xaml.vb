@@ -179,7 +179,7 @@ Public Class GroupPermissions
         If DepartmenTreeView.SelectedItem Is Nothing Then
             MessageBox.Show("Please Select a Group", "Group Permissions", MessageBoxButton.OK, MessageBoxImage.Error)
         Else
-            ThisUser.Method = MethodTypeProcedure.SetGroupPermissions
+            ThisUser.Method = MethodTypeProcedure.GroupPermissions
             Dim cDepartment As UserManagementSvc.CompanyDepartmentResult = DepartmenTreeView.SelectedItem.Tag
             BusyIndicator.IsBusy = True
             ' The request carries only the selected department, and its permissions are whatever

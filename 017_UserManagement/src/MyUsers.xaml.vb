@@ -270,10 +270,10 @@ Public Class MyUsers
                 .CompanyID = _userCredentials.CompanyID
             }
             user.UserID = CType(UserListView.SelectedItem, UserResult).UserID
-            user.Method = UserManagementSvc.MethodTypeProcedure.UnlockUser
+            user.Method = UserManagementSvc.MethodTypeProcedure.Unlock
             ' This is set before the call so the shared completion handler routes to
             ' UnlockUserComplete.
-            currentAction = UserManagementSvc.MethodTypeProcedure.UnlockUser
+            currentAction = UserManagementSvc.MethodTypeProcedure.Unlock
             newUserService.UserFunctionsAsync(user)
         Else
             MessageBox.Show("Please select a user first", "Edit User", MessageBoxButton.OK, MessageBoxImage.Information)
@@ -477,7 +477,7 @@ Public Class MyUsers
 
     Private Sub newUserService_UserFunctionsCompleted(ByVal sender As Object, ByVal e As UserManagementSvc.UserFunctionsCompletedEventArgs) Handles newUserService.UserFunctionsCompleted
         Select Case currentAction
-            Case UserManagementSvc.MethodTypeProcedure.UnlockUser
+            Case UserManagementSvc.MethodTypeProcedure.Unlock
                 UnlockUserComplete(sender, e)
             Case UserManagementSvc.MethodTypeProcedure.Delete
                 DeleteUserComplete(sender, e)

@@ -112,7 +112,7 @@ Partial Public Class User
             GetForms()
 
             ' Defaults for a new account: every listed permission is on except creating SQL
-            ' tables. CanSkipLoadMetaData is not set here, so it keeps its type default.
+            ' tables. CanSkipMetaData is not set here, so it keeps its type default.
             ThisUser.Permissions = New PermissionsClass With {.CanViewCalendar = True, .CanViewCompany = True, .CanViewFilledForms = True, .CanViewForms = True, .CanViewJobs = True, .CanViewSystem = True, .CanViewTheme = True, .CanViewuser = True, .CanViewStatus = True, .CanDesignStatus = True, .CanViewDataset = True, .CanViewlanguage = True, .CanAddFilledForms = True, .CanCopyInstance = True, .CanCreateFormset = True, .CanCreateSQLtable = False, .CanDeleteInstance = True, .CanRestoreHistory = True, .CanSaveMetadata = True, .CanSetExchangeRates = True}
         End If
 
@@ -678,7 +678,7 @@ Partial Public Class User
                     ' A generated password, encrypted before sending, is set only for new
                     ' accounts.
                     ThisUser.AccessDetails.Password = Encrypt.Encryption(RandomPassword.Generate(8, 10))
-                    ThisUser.Method = MethodTypeProcedure.AddNew
+                    ThisUser.Method = MethodTypeProcedure.Create
                 Else
                     ThisUser.Method = MethodTypeProcedure.AddOrUpdate
                 End If
@@ -744,7 +744,7 @@ Partial Public Class User
             ThisUser.AccessDetails.UserName = Globals.CompanyPrefix & "-" & currentLine.Username
             ThisUser.AccessDetails.Password = Encrypt.Encryption(RandomPassword.Generate(8, 10))
 
-            ThisUser.Method = MethodTypeProcedure.AddNew
+            ThisUser.Method = MethodTypeProcedure.Create
             _newUserService.UserFunctionsAsync(ThisUser)
 
             ' The count goes up after the request is sent, so _userCount is the index of the next

@@ -83,7 +83,7 @@ Class AssignInstanceToUser
             ' Keeps the instance's current status; only the assigned user changes.
             Dim assigneAssignTaskInstance As New FormsManagerSvc.FormManagerClass With {
                    .ACTIVE = True,
-                   .Method = FormMethodForm.ChangeInstance,
+                   .Method = FormsManagerSvc.FormMethodForm.ChangeInstance,
                    .CompanyId = Globals.CompanyId,
                    .UserID = assignedUser.UserID,
                    .InstanceDetails = New FormsManagerSvc.Instance With {

@@ -26,7 +26,6 @@ Partial Public Class ConfigurableGrid
     Private _daysinMonth As Double = 30.4368
     Private _daysinYear As Double = 365.25
     Private _isReadOnly As Boolean = False
-    Private newFormsManagementService = FormsManagerServiceConnector.FormsManagerServiceInstance.GetNewInstance()
 
     Public Sub New(ByVal label As String, ByVal formId As Integer, ByVal itemJson As String, ByVal formTreeView As List(Of FormClass), ByVal position As Integer?, ByVal main As Main, ByVal formsReturn As FormsManagerServiceConnector.FormsManagerSvc.FormsReturn)
         InitializeComponent()

@@ -156,7 +156,7 @@ Partial Public Class ConfigurableGrid
             End If
         Next i
     End Sub
-    Private Sub DoCalculation(sender As Object, e As RadRoutedEventArgs)
+    Private Sub DoCalculation(sender As Object, e As Telerik.Windows.RadRoutedEventArgs)
         ' The sender must be a direct child of GrdContent so its row can be read.
         Dim row As Integer = Grid.GetRow(sender)
         For Each calcCol In _calculationColumns

@@ -11,7 +11,6 @@ Partial Public Class ConfigurableGrid : Inherits UserControl
     ''' SetSummaryItems always passes Nothing as formTag.
     ''' </summary>
     Public Delegate Sub SetSummaryEventHandler(ByVal id As Integer, ByVal value As String, ByVal formTag As String, ByVal subId As String, ByVal RowNum As String)
-    Public Property Lang As LanguageClass.LangSetting
     ''' <summary>
     ''' Row 0 and column 0 hold labels, so Lang.Rows(i) goes to row i + 1 and Lang.Columns(x)
     ''' goes to column x + 1.

@@ -73,7 +73,7 @@ Partial Public Class ConfigurableGrid
     ''' instance to the new one, and setting it to Nothing stops its events from reaching this
     ''' control.
     ''' </summary>
-    Private WithEvents newFormsManagementService As FormsManagerServiceClient
+    Private WithEvents newFormsManagementService As FormsManagerServiceClient = FormsManagerServiceConnector.FormsManagerServiceInstance.GetNewInstance()
 
 
     Public Property Lang As LanguageClass.LangSetting

@@ -183,14 +183,14 @@ Public Class CopyInstance
         If (result = MessageBoxResult.Yes) Then
             _newInstance.InstanceDetails.Name = InstanceNameTextBox.Text
             _newInstance.Method = FormMethodForm.Add
-            _newInstance.FormDetails = New ObjectModel.ObservableCollection(Of FormClass)
+            _newInstance.FormDetails = New ObjectModel.ObservableCollection(Of FormsManagerServiceConnector.FormsManagerSvc.FormClass)
             _newInstance.Status = Globals.DefaultInstanceStatusID
             ' Only CopyFormLine controls are ever added to this panel, which is what this cast
             ' depends on.
             For Each line As CopyFormLine In FormsStackPanel.Children
                 ' IsChecked is nullable. Comparing with True treats an unset box as unchecked.
                 If line.CopyCheckBox.IsChecked = True Then
-                    Dim formD As New FormClass With {
+                    Dim formD As New FormsManagerServiceConnector.FormsManagerSvc.FormClass With {
                         .ACTIVE = True,
                         .FormID = line.FormData.FormStrucId,
                         .FilledFormName = line.DescriptionTextBox.Text,
@@ -203,8 +203,8 @@ Public Class CopyInstance
                             .CreatedOn = Now,
                             .CompanyId = Globals.CompanyId,
                             .UserID = Globals.UserId,
-                            .FormDetails = New ObjectModel.ObservableCollection(Of FormClass) From {
-                                New FormClass With {
+                            .FormDetails = New ObjectModel.ObservableCollection(Of FormsManagerServiceConnector.FormsManagerSvc.FormClass) From {
+                                New FormsManagerServiceConnector.FormsManagerSvc.FormClass With {
                                     .ACTIVE = True,
                                     .FilledFormID = line.FormData.FilledFormID,
                                     .FormID = line.FormData.FormStrucId

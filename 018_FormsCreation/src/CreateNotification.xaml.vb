@@ -55,7 +55,7 @@ Public Class CreateNotification
 
     Private Sub GetTemplates()
         newNotificationService.NotificationTemplatesMethodsAsync(New NotificationService.NotificationTemplateRequest() With {
-                      .ActionType = NotificationService.TemplateTypeMethod.List, .CompanyID = _companyId,
+                      .ActionType = NotificationService.TemplateTypeMethod.ListNotificationTemplates, .CompanyID = _companyId,
                       .Details = New ObjectModel.ObservableCollection(Of NotificationService.ListNotificationTemplateRequest)}, NotificationsServiceConnector.Globals.SecurityData)
     End Sub
 

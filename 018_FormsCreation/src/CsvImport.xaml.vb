@@ -456,7 +456,7 @@ Public Class CsvImport
                 ' The work reference number becomes the instance name.
                 Dim objFilledForm As FormManagerClass = New FormManagerClass With {.Building = New MDProperty, .person = New MDPerson, .Company = New MDCompany, .Item = New ObservableCollection(Of MDItem), .CompanyId = Globals.CompanyId, .UserID = fh.UserId, .ACTIVE = True, .MetaDataType = FormsManagerServiceConnector.FormsManagerSvc.MetaDataTypes.Form, .InstanceDetails = New Instance With {.Active = True, .Name = fh.work_reference_number, .Status = Globals.DefaultInstanceStatusID}}
                 objFilledForm.Method = FormsManagerServiceConnector.FormsManagerSvc.FormMethodForm.Form
-                objFilledForm.FormDetails = New ObservableCollection(Of FormClass)
+                objFilledForm.FormDetails = New ObservableCollection(Of FormsManagerServiceConnector.FormsManagerSvc.FormClass)
                 objFilledForm.InstanceDetails.Notes = ""
 
                 objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType.DropDown, "Zone/Team", fh.promoter_organisation))
@@ -493,7 +493,7 @@ Public Class CsvImport
                 objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType.Textbox, "Works_Description", wrkdesc))
                 objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType.Textbox, "Works_Ref", fh.work_reference_number))
 
-                objFilledForm.FormDetails.Add(New FormClass With {
+                objFilledForm.FormDetails.Add(New FormsManagerServiceConnector.FormsManagerSvc.FormClass With {
                    .ACTIVE = True,
                    .FormID = 42,
                    .FilledFormData = GetJson(fh),

@@ -75,7 +75,7 @@ Public Class MetaDataTable
         End If
 
         ' If the service returns Nothing, the combos stay empty and the stored value is not read.
-        Dim result As FormsManagerSvc.DataSetListResults = formsManagerClient.GetAssignedDataSets(Globals.SecurityData)
+        Dim result As FormsManagerSvc.DataSetListResults = formsManagerClient.GetAssignedDataSets(FormsManagerServiceConnector.Globals.SecurityData)
         If result IsNot Nothing Then
             dataSetList = result.DataSetList
             cboDataset.ItemsSource = dataSetList

@@ -200,11 +200,11 @@ Public Class DatabaseSearch
 
         Dim tempType As Type = GetType(String)
         Select Case currType
-            Case ColumnTypes.Yes_No
+            Case ColumnTypes.bit
                 tempType = GetType(Boolean)
-            Case ColumnTypes.TimeDate
+            Case ColumnTypes.datetime
                 tempType = GetType(Date)
-            Case ColumnTypes.DoubleColumn
+            Case ColumnTypes.numeric
                 tempType = GetType(Double)
             Case Else
                 tempType = GetType(String)

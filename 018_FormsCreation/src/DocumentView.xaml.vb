@@ -62,8 +62,8 @@ Public Class DocumentView
                         .LocationID = id 'Get specific document to download
                     }
 
-        mymediadetails.MediaType = MediaTypeMedia.Doc
-        Dim mySecDet As SecurityDetails
+        mymediadetails.MediaType = MediaTypeMedia.Document
+        Dim mySecDet As SecurityClass
         mySecDet = SecurityData
         mymediadetails.SecurityDetails = mySecDet
         'end of security code------------------------------------------------

@@ -6,8 +6,8 @@ Imports System.Windows.Documents
 Imports CompanyManagementServiceConnector.CompanyManagementSvc
 Imports FormsCreatorServiceConnector.FormsCreatorSvc
 Imports FormsManagerServiceConnector.FormsManagerSvc
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.DocumentObjectModel.Tables
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.DocumentObjectModel.Tables
 Imports Newtonsoft.Json
 Imports NCalc
 Imports Telerik.Windows.Controls

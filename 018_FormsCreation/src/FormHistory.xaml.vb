@@ -13,7 +13,7 @@ Imports Telerik.Windows.Controls
 Imports UserManagementServiceConnector.UserManagementSvc
 
 Public Class FormHistory
-    Private _instance As FormsManagerClass
+    Private _instance As FormManagerClass
     Private _filledForm As FilledFormData
     Private _main As Main
     Private _myInstances As MyInstances
@@ -51,10 +51,10 @@ Public Class FormHistory
 
         ' The manager's FormDetails is replaced so the history request carries only this one
         ' filled form.
-        _instance.FormDetails = New ObservableCollection(Of FormClass)
+        _instance.FormDetails = New ObservableCollection(Of FormsManagerServiceConnector.FormsManagerSvc.FormClass)
         _instance.CompanyId = Globals.CompanyId
 
-        Dim thisForm As New FormClass With {
+        Dim thisForm As New FormsManagerServiceConnector.FormsManagerSvc.FormClass With {
             .ACTIVE = True,
             .FilledFormID = _filledForm.FilledFormID,
             .FormID = _filledForm.FormStrucId}
@@ -97,10 +97,10 @@ Public Class FormHistory
                                                           .CreatedOn = Now,
                                                           .CompanyId = CompanyId,
                                                           .UserID = UserId,
-                                                          .FormDetails = New ObservableCollection(Of FormClass),
+                                                          .FormDetails = New ObservableCollection(Of FormsManagerServiceConnector.FormsManagerSvc.FormClass),
                                                           .InstanceDetails = New Instance}
 
-            Dim thisForm As New FormClass With {
+            Dim thisForm As New FormsManagerServiceConnector.FormsManagerSvc.FormClass With {
                 .ACTIVE = True,
                 .FilledFormID = _filledForm.FilledFormID,
                 .FormID = _filledForm.FormStrucId}
@@ -526,7 +526,7 @@ Public Class FormHistory
                                                          .FormDetails = New ObservableCollection(Of FormsManagerServiceConnector.FormsManagerSvc.FormClass),
                                                          .UserID = UserId}
 
-            Dim serverChosenForm As New FormClass With {.ACTIVE = True,
+            Dim serverChosenForm As New FormsManagerServiceConnector.FormsManagerSvc.FormClass With {.ACTIVE = True,
                                                         .FilledFormName = history.FilledFormData.FilledFormName,
                                                         .FilledFormID = history.FilledFormData.FilledFormID,
                                                         .FilledFormData = history.FilledFormData.FormFilledData,

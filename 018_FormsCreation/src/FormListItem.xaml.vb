@@ -91,7 +91,7 @@ Public Class FormListItem
 
         ' If the list is empty, the integration popup stays collapsed.
         If integrationList.Count > 0 Then
-            For Each ff As FormClass In _instance.FormDetails
+            For Each ff As FormsManagerServiceConnector.FormsManagerSvc.FormClass In _instance.FormDetails
                 ' Newest first, since the highest IntegrationID is taken as latest. The header is
                 ' built from that first entry.
                 Dim test = integrationList.Where(Function(b) b.FilledFormID.Equals(ff.FilledFormID)).OrderByDescending(Function(b) b.IntegrationID)
@@ -164,10 +164,10 @@ Public Class FormListItem
             .CreatedOn = Now,
             .CompanyId = CompanyId,
             .UserID = UserId,
-            .FormDetails = New ObservableCollection(Of FormClass)
+            .FormDetails = New ObservableCollection(Of FormsManagerServiceConnector.FormsManagerSvc.FormClass)
         }
 
-        formData.FormDetails.Add(New FormClass() With {
+        formData.FormDetails.Add(New FormsManagerServiceConnector.FormsManagerSvc.FormClass() With {
                                     .ACTIVE = True,
                                     .FilledFormID = FilledFormData.FilledFormID,
                                     .FormID = FilledFormData.FormStrucId
@@ -238,8 +238,8 @@ Public Class FormListItem
         ' The Tag holds the status id. _status keeps the new value even if the service update
         ' fails.
         _status = item.Tag
-        Dim forms As New ObservableCollection(Of FormClass)
-        Dim form As New FormClass With {.FilledFormID = FilledFormData.FilledFormID}
+        Dim forms As New ObservableCollection(Of FormsManagerServiceConnector.FormsManagerSvc.FormClass)
+        Dim form As New FormsManagerServiceConnector.FormsManagerSvc.FormClass With {.FilledFormID = FilledFormData.FilledFormID}
         forms.Add(form)
         ' Only the FilledFormID and the new status are sent for this form.
         Dim form_instance As New FormManagerClass With {.Security = FormsManagerServiceConnector.Globals.SecurityData, .CompanyId = CompanyId, .FormDetails = forms, .Status = _status}
@@ -283,10 +283,10 @@ Public Class FormListItem
                         .UserID = UserId,
                         .UserName = FormsManagerServiceConnector.Globals.SecurityData.UserName,
                         .Password = FormsManagerServiceConnector.Globals.SecurityData.Password,
-                        .FormDetails = New ObservableCollection(Of FormClass)
+                        .FormDetails = New ObservableCollection(Of FormsManagerServiceConnector.FormsManagerSvc.FormClass)
             }
 
-            formData.FormDetails.Add(New FormClass() With {
+            formData.FormDetails.Add(New FormsManagerServiceConnector.FormsManagerSvc.FormClass() With {
                                     .ACTIVE = False,
                                     .FilledFormID = FilledFormData.FilledFormID,
                                     .FormID = FilledFormData.FormStrucId

@@ -106,7 +106,7 @@ Public Class InstanceLine
         NewInstance.Method = FormMethodForm.ADD
         ' This resets FormDetails to empty. The form methods must run after this call, or the
         ' forms they added are lost.
-        NewInstance.FormDetails = New ObservableCollection(Of FormClass)
+        NewInstance.FormDetails = New ObservableCollection(Of FormsManagerServiceConnector.FormsManagerSvc.FormClass)
         NewInstance.Status = Globals.DefaultInstanceStatusID
     End Sub
 
@@ -114,7 +114,7 @@ Public Class InstanceLine
     Public Sub ProcessFormList()
         ' This copies form headers only and no filled data. MyForms must be set first.
         For Each FormItem In MyForms
-            Dim newFormClass As FormClass = New FormClass With {
+            Dim newFormClass As FormsManagerServiceConnector.FormsManagerSvc.FormClass = New FormsManagerServiceConnector.FormsManagerSvc.FormClass With {
                     .ACTIVE = True,
                     .FormID = FormItem.FormStrucId,
                     .FilledFormName = FormItem.FilledFormName,
@@ -126,7 +126,7 @@ Public Class InstanceLine
 
     Public Sub ProcessFormListWithData(formData As FormsReturn, filledFormData As FilledFormData, allData As Boolean)
 
-        Dim newFormClass As FormClass = New FormClass With {
+        Dim newFormClass As FormsManagerServiceConnector.FormsManagerSvc.FormClass = New FormsManagerServiceConnector.FormsManagerSvc.FormClass With {
                     .ACTIVE = True,
                     .FormID = filledFormData.FormStrucId,
                     .FilledFormName = filledFormData.FilledFormName,

@@ -1202,7 +1202,7 @@ Public Class MainView
 
         _main.BusyIndicator.IsBusy = True
 
-        Dim outputStruct As New FormStructureClass With {.Method = FormMethodForm.OutputDesign, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .FormID = _formId, .Active = True, .CompanyID = CompanyId}
+        Dim outputStruct As New FormStructureClass With {.Method = FormsCreatorSvc.FormMethodForm.OutputDesign, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .FormID = _formId, .Active = True, .CompanyID = CompanyId}
         newFormsService.FormsFunctionsAsync(outputStruct)
 
     End Sub

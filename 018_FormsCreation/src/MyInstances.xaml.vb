@@ -670,7 +670,7 @@ Public Class MyInstances
             Dim messageResult As MessageBoxResult = MessageBox.Show("Are you sure that you want to delete the selected instance?", "Delete Instance", MessageBoxButton.YesNo, MessageBoxImage.Exclamation)
             If messageResult = MessageBoxResult.Yes Then
                 _main.BusyIndicator.IsBusy = True
-                CurrentInstance.Method = FormMethodForm.DELETEINSTANCE
+                CurrentInstance.Method = FormsManagerSvc.FormMethodForm.DELETEINSTANCE
                 CurrentInstance.Security = FormsManagerServiceConnector.Globals.SecurityData
                 Dim instance As InstanceDetails = InstanceGridViews.SelectedItem
                 ' User is only set once GetUsers or GotSearchResults has matched the row's UserID,
@@ -710,7 +710,7 @@ Public Class MyInstances
     ''' </summary>
     Public Sub SaveInstanceDetails()
         _main.BusyIndicator.IsBusy = True
-        CurrentInstance.Method = FormMethodForm.SAVEINSTANCE
+        CurrentInstance.Method = FormsManagerSvc.FormMethodForm.SAVEINSTANCE
         CurrentInstance.Security = FormsManagerServiceConnector.Globals.SecurityData
         Dim instance As InstanceDetails = InstanceGridViews.SelectedItem
         CurrentInstance.UserID = instance.User.UserID
@@ -786,7 +786,7 @@ Public Class MyInstances
                 CurrentInstance.CompanyId = CompanyId
                 Dim instance As InstanceDetails = InstanceGridViews.SelectedItem
                 CurrentInstance.UserID = instance.User.UserID
-                CurrentInstance.Method = FormMethodForm.SAVEINSTANCE
+                CurrentInstance.Method = FormsManagerSvc.FormMethodForm.SAVEINSTANCE
                 CurrentInstance.ACTIVE = True
                 formsManagerService.SaveAsync(CurrentInstance)
 

@@ -266,7 +266,7 @@ Public Class NewImageControl : Implements INotifyPropertyChanged
 
                 Dim vMD As New MediaDetails
                 vMD.LocationID = vImage.OnlineId
-                vMD.MediaType = MediaTypeMedia.Image
+                vMD.MediaType = MediaTypeMedia.Photo
                 vMD.SecurityDetails = FormsManagerServiceConnector.Globals.SecurityData
                 vMD.UserID = Globals.UserId
                 vMD.CompanyID = Globals.CompanyId

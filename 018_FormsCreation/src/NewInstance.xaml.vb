@@ -267,8 +267,8 @@ Public Class NewInstance
 
     Private Sub SaveUerButton_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles SaveUerButton.MouseLeftButtonUp
         _newInstance.InstanceDetails.Name = InstanceNameTextBox.Text
-        _newInstance.Method = FormMethodForm.Save
-        _newInstance.FormDetails = New ObjectModel.ObservableCollection(Of FormClass)
+        _newInstance.Method = FormsManagerSvc.FormMethodForm.Save
+        _newInstance.FormDetails = New ObjectModel.ObservableCollection(Of FormsManagerServiceConnector.FormsManagerSvc.FormClass)
         ' Both lists are rebuilt on every save, so pressing Save again after cancelling the dialog
         ' does not duplicate entries.
         SelectedForms.Clear()
@@ -293,7 +293,7 @@ Public Class NewInstance
         For Each singleFormDetails In SelectedForms
             ' FormID is the ID of the chosen form. The name is whatever the naming dialog left in
             ' SelectedForms.
-            _newInstance.FormDetails.Add(New FormClass With {.ACTIVE = True, .FormID = singleFormDetails.FilledFormId, .FilledFormName = singleFormDetails.FormName, .Status = singleFormDetails.FormStatus})
+            _newInstance.FormDetails.Add(New FormsManagerServiceConnector.FormsManagerSvc.FormClass With {.ACTIVE = True, .FormID = singleFormDetails.FilledFormId, .FilledFormName = singleFormDetails.FormName, .Status = singleFormDetails.FormStatus})
         Next
 
         ' The security details and credentials are read at save time, so the current connector

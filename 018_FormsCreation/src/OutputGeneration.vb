@@ -802,7 +802,7 @@ Public Class OutputGeneration
 	''' Fits the source inside the target size without stretching and centres it. The uncovered area
 	''' stays transparent because the new 32bpp ARGB bitmap starts blank.
 	''' </summary>
-	Public Shared Function ResizeImage(bmSource As Drawing.Bitmap, TargetWidth As Integer, TargetHeight As Integer) As Drawing.Bitmap
+	Public Shared Function ResizeImage(bmSource As System.Drawing.Bitmap, TargetWidth As Integer, TargetHeight As Integer) As System.Drawing.Bitmap
 
 		Dim bmDest As Drawing.Bitmap = New Drawing.Bitmap(TargetWidth, TargetHeight, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
 

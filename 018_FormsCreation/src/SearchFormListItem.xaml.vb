@@ -45,11 +45,11 @@ Public Class SearchFormListItem
 
         newFormManager.UserID = Globals.UserId
 
-        newFormManager.FormDetails = New ObservableCollection(Of FormClass)
+        newFormManager.FormDetails = New ObservableCollection(Of FormsManagerServiceConnector.FormsManagerSvc.FormClass)
 
         ' This single entry, pairing the filled form id with its structure id, identifies which
         ' form to load.
-        newFormManager.FormDetails.Add(New FormClass() With {
+        newFormManager.FormDetails.Add(New FormsManagerServiceConnector.FormsManagerSvc.FormClass() With {
                                    .ACTIVE = True,
                                    .FilledFormID = FilledFormId,
                                     .FormID = FormStrucId

@@ -1498,7 +1498,7 @@ Public Class VerticalGrid
         Dim details As FormsManagerSvc.MediaDetails = New FormsManagerSvc.MediaDetails
         Dim myGridImage As GridImage = CType(_currImage.Tag, GridImage)
         details.LocationID = myGridImage.MyImage.OnlineId
-        details.MediaType = FormsManagerSvc.MediaTypeMedia.Image
+        details.MediaType = FormsManagerSvc.MediaTypeMedia.Photo
         details.SecurityDetails = FormsManagerServiceConnector.Globals.SecurityData
         details.UserID = UserId
         details.CompanyID = CompanyId

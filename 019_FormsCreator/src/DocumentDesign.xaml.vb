@@ -349,7 +349,7 @@ Public Class DocumentDesign
                     ' Requests the latest version of the subform, with the containing form's
                     ' form_id as parent.
                     Dim str As FormStructureClass = New FormStructureClass With {
-                        .Method = FormMethodForm.FillItemsByFormId_LatestForm,
+                        .Method = FormsCreatorServiceConnector.FormsCreatorSvc.FormMethodForm.FillItemsByFormId_LatestForm,
                         .ParentFormID = formid,
                         .Security = FormsCreatorServiceConnector.Globals.SecurityData,
                         .FormID = newID,

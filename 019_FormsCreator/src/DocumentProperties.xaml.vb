@@ -85,7 +85,7 @@ Public Class DocumentProperties
                     .FileExtension = split.Last,
                     .UserID = Globals.UserId,
                     .LocationID = DocumentId,
-                    .MediaType = MediaTypeMedia.Documents,
+                    .MediaType = MediaTypeMedia.Document,
                     .SecurityDetails = FormsManagerServiceConnector.Globals.SecurityData}
 
                 BusyIndicator.IsBusy = True

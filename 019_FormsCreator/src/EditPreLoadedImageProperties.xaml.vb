@@ -115,7 +115,7 @@ Public Class EditPreLoadedImageProperties
                 .FileExtension = "png",
                 .UserID = Globals.UserId,
                 .LocationID = MyImageId,
-                .MediaType = MediaTypeMedia.ImageMedia,
+                .MediaType = MediaTypeMedia.Photo,
                 .FrmStrucID = _FormId,
                 .SecurityDetails = FormsManagerServiceConnector.Globals.SecurityData
                                     }
@@ -158,7 +158,7 @@ Public Class EditPreLoadedImageProperties
     Private Sub BtnDownload_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles BtnDownload.MouseLeftButtonUp
         Dim MyNewsocialMediaDetail = New MediaDetails() With {
             .LocationID = MyImageId,
-            .MediaType = MediaTypeMedia.ImageMedia,
+            .MediaType = MediaTypeMedia.Photo,
             .SecurityDetails = FormsManagerServiceConnector.Globals.SecurityData,
             .UserID = Globals.UserId,
             .CompanyID = Globals.CompanyId

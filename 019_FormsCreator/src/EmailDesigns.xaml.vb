@@ -29,7 +29,7 @@ Public Class EmailDesigns
     ''' FormsFunctions has one completion event for all methods, so this records which request is
     ''' pending. It must be set before each FormsFunctionsAsync call.
     ''' </summary>
-    Private ServiceAction As FormMethodForm
+    Private ServiceAction As FormsCreatorServiceConnector.FormsCreatorSvc.FormMethodForm
     Sub New(mainfId As Integer, parentControl As AllForms, mainContentControl As ContentControl, breadCrumbStackPanel As StackPanel, busy As RadBusyIndicator)
         InitializeComponent()
         _busy = busy
@@ -39,18 +39,18 @@ Public Class EmailDesigns
         _busy.IsBusy = True
         _mainContentControl = mainContentControl
         _breadCrumbStackPanel = breadCrumbStackPanel
-        ServiceAction = FormMethodForm.FetchForm
-        Dim newForm As New FormStructureClass With {.Method = FormMethodForm.FetchForm, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .FormID = _mainfId, .Active = True, .CompanyID = Globals.CompanyId}
+        ServiceAction = FormsCreatorServiceConnector.FormsCreatorSvc.FormMethodForm.FetchForm
+        Dim newForm As New FormStructureClass With {.Method = FormsCreatorServiceConnector.FormsCreatorSvc.FormMethodForm.FetchForm, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .FormID = _mainfId, .Active = True, .CompanyID = Globals.CompanyId}
         _newFormsService.FormsFunctionsAsync(newForm)
     End Sub
     Private Sub GotFormFunctionsComplete(sender As Object, e As FormsFunctionsCompletedEventArgs) Handles _newFormsService.FormsFunctionsCompleted
         ' Dispatches on the last request sent, not on anything in the reply.
         Select Case ServiceAction
-            Case FormMethodForm.FetchForm
+            Case FormsCreatorServiceConnector.FormsCreatorSvc.FormMethodForm.FetchForm
                 GotFormStructure(e)
-            Case FormMethodForm.FetchOutputDesigns
+            Case FormsCreatorServiceConnector.FormsCreatorSvc.FormMethodForm.FetchOutputDesigns
                 GotFormOutputDesign(e)
-            Case FormMethodForm.UploadedOutput
+            Case FormsCreatorServiceConnector.FormsCreatorSvc.FormMethodForm.UploadedOutput
                 UploadedOutputComplete(e)
         End Select
     End Sub
@@ -59,7 +59,7 @@ Public Class EmailDesigns
     ''' </summary>
     Private Sub GatherTemplateSavingInfo()
         Dim emailSaving As New FormTemplateStatusSaving With {.CompanyId = Globals.CompanyId, .FormId = _mainfId, .UserId = Globals.UserId, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .TemplateStatusSaves = New ObservableCollection(Of FormTemplateStatusSaving.TemplateStatusSave)}
-        Dim newForm As New FormStructureClass With {.Method = FormMethodForm.FetchOutputDesigns, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .FormID = _mainfId, .Active = True, .CompanyID = Globals.CompanyId}
+        Dim newForm As New FormStructureClass With {.Method = FormsCreatorServiceConnector.FormsCreatorSvc.FormMethodForm.FetchOutputDesigns, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .FormID = _mainfId, .Active = True, .CompanyID = Globals.CompanyId}
         Dim counter As Integer = 0
         ' Synchronous call that waits for the service to reply before the loop runs.
         Dim formOutputs = _newFormsService.FormsFunctions(newForm)
@@ -86,15 +86,15 @@ Public Class EmailDesigns
     Private Sub GotFormStructure(e As FormsFunctionsCompletedEventArgs)
         If e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Success Then
             _formStructure = e.Result.Forms.FormData
-            ServiceAction = FormMethodForm.FetchOutputDesigns
-            Dim newForm As New FormStructureClass With {.Method = FormMethodForm.FetchOutputDesigns, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .FormID = _mainfId, .Active = True, .CompanyID = Globals.CompanyId}
+            ServiceAction = FormsCreatorServiceConnector.FormsCreatorSvc.FormMethodForm.FetchOutputDesigns
+            Dim newForm As New FormStructureClass With {.Method = FormsCreatorServiceConnector.FormsCreatorSvc.FormMethodForm.FetchOutputDesigns, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .FormID = _mainfId, .Active = True, .CompanyID = Globals.CompanyId}
             _newFormsService.FormsFunctionsAsync(newForm)
         Else
             _busy.IsBusy = False
             ' A reply with Success false carries its own error list. A call error or empty reply
             ' means the service was not reached.
             If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
-                Dim errorList As ObservableCollection(Of Errors) = e.Result.Errors
+                Dim errorList As ObservableCollection(Of FormsCreatorServiceConnector.FormsCreatorSvc.Errors) = e.Result.Errors
                 ' Joins the error texts, each ending in a line break. Errors "A" and "B" give
                 ' "A\r\nB\r\n"; an empty list gives "".
                 Dim errorsString As String = errorList.Aggregate("", Function(current, term) current & term.ErrorText & vbCrLf)
@@ -124,7 +124,7 @@ Public Class EmailDesigns
         Else
             _busy.IsBusy = False
             If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
-                Dim errorList As ObservableCollection(Of Errors) = e.Result.Errors
+                Dim errorList As ObservableCollection(Of FormsCreatorServiceConnector.FormsCreatorSvc.Errors) = e.Result.Errors
                 Dim errorsString As String = errorList.Aggregate("", Function(current, term) current & term.ErrorText & vbCrLf)
                 MessageBox.Show("There was a problem retrieving the form details" & vbCrLf & errorsString, "Form Creator", MessageBoxButton.OK)
             Else
@@ -248,9 +248,9 @@ Public Class EmailDesigns
                     Exit Sub
                 End If
             Next
-            ServiceAction = FormMethodForm.UploadedOutput
+            ServiceAction = FormsCreatorServiceConnector.FormsCreatorSvc.FormMethodForm.UploadedOutput
             ' Sends deleted designs too, with Active = False.
-            Dim newForm As New FormStructureClass With {.Method = FormMethodForm.UploadedOutput, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .FormID = _mainfId, .Active = True, .CompanyID = Globals.CompanyId, .Documents = _documentDesigns, .OutputDocuments = _outputDocuments}
+            Dim newForm As New FormStructureClass With {.Method = FormsCreatorServiceConnector.FormsCreatorSvc.FormMethodForm.UploadedOutput, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .FormID = _mainfId, .Active = True, .CompanyID = Globals.CompanyId, .Documents = _documentDesigns, .OutputDocuments = _outputDocuments}
             _newFormsService.FormsFunctionsAsync(newForm)
         Else
             _mainContentControl.Content = _parentControl
@@ -266,7 +266,7 @@ Public Class EmailDesigns
         Else
             _busy.IsBusy = False
             If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
-                Dim errorList As ObservableCollection(Of Errors) = e.Result.Errors
+                Dim errorList As ObservableCollection(Of FormsCreatorServiceConnector.FormsCreatorSvc.Errors) = e.Result.Errors
                 Dim errorsString As String = errorList.Aggregate("", Function(current, term) current & term.ErrorText & vbCrLf)
                 MessageBox.Show("There was a problem saving the form email design" & vbCrLf & errorsString, "Form Creator", MessageBoxButton.OK)
             Else

@@ -1537,7 +1537,7 @@ Public Class FormsControls
                         For Each myItem As FormsManagerSvc.ColumnHeaderClass In CType(myControl.content, DatabaseItem).MyProperties.currentDataTable.DataTableHeaders
                             ' Number columns are always offered. Other column types are offered
                             ' only when the summary is not numeric.
-                            If myItem.ColumnType = FormsManagerSvc.ColumnTypes.Number Then
+                            If myItem.ColumnType = FormsManagerSvc.ColumnTypes.numeric Then
                                 'It's a numeric column
                                 .MySummaryItems.Add(New SummaryItem With {.Label = myItem.ColumnHeader, .DbColumnID = myItem.ColumnID, .Index = CType(myControl.content, DatabaseItem).ElementId - 1, .MyType = SummaryItem.Type.DatabaseItem})
                             Else
@@ -1695,7 +1695,7 @@ Public Class FormsControls
             Else
                 If TypeOf myControl.Content Is DatabaseItem Then   'If its a Database Item.  Database Items can't be summarised
                     hasDatabaseItem = True
-                    Dim databaseitemsummmary As New Simple.DataItemSummary With {
+                    Dim databaseitemsummmary As New SummaryProperties.DataItemSummary With {
                         .ID = CType(myControl.content, DatabaseItem).ElementId - 1,
                         .Label = CType(myControl.content, DatabaseItem).MyProperties.MyLabel
                     }
@@ -1703,7 +1703,7 @@ Public Class FormsControls
                         ' Number columns are always listed. Other columns are listed only when the
                         ' Simple field is not numeric.
                         For Each myItem As FormsManagerSvc.ColumnHeaderClass In CType(myControl.content, DatabaseItem).MyProperties.currentDataTable.DataTableHeaders
-                            If myItem.ColumnType = FormsManagerSvc.ColumnTypes.Number Then
+                            If myItem.ColumnType = FormsManagerSvc.ColumnTypes.numeric Then
                                 'It's a numeric column
                                 .MySummaryItems.Add(New SummaryItem With {.Label = myItem.ColumnHeader, .DbColumnID = myItem.ColumnID, .Index = CType(myControl.content, DatabaseItem).ElementId - 1, .MyType = SummaryItem.Type.DatabaseItem})
                             Else

@@ -1151,14 +1151,14 @@ Public Class Languages
                         ElseIf TypeVar = "date" Then
                             ' The calculation item's Index is read before the column is added, so
                             ' it equals the position the column is about to take.
-                            Dim newCalculator As New CalculationItem With {.Index = .ColumnsStackPanel.Children.Count, .IsDate = True, .IsDateTimeCalc = True}
+                            Dim newCalculator As New CalculationItem With {.Index = CType(prop, ConfigurableGridProperties).ColumnsStackPanel.Children.Count, .IsDate = True, .IsDateTimeCalc = True}
                             .CalculationItems.Add(newCalculator)
                             Dim item As New ConfigGridSimple(.ColumnsStackPanel, ConfigGridSimple.MyType.Datey, Nothing, Nothing, iD, 0)
                             item.ColumnNameTextBox.Text = nameVar
                             item.SetAsdefault()
                             .ColumnsStackPanel.Children.Add(item)
                         ElseIf TypeVar = "time" Then
-                            Dim newCalculator As New CalculationItem With {.Index = .ColumnsStackPanel.Children.Count, .IsDateTimeCalc = True}
+                            Dim newCalculator As New CalculationItem With {.Index = CType(prop, ConfigurableGridProperties).ColumnsStackPanel.Children.Count, .IsDateTimeCalc = True}
                             .CalculationItems.Add(newCalculator)
                             Dim item As New ConfigGridSimple(.ColumnsStackPanel, ConfigGridSimple.MyType.Timey, Nothing, Nothing, iD, 0)
                             item.ColumnNameTextBox.Text = nameVar
@@ -1175,7 +1175,7 @@ Public Class Languages
                             item.SetAsdefault()
                             .ColumnsStackPanel.Children.Add(item)
                         ElseIf TypeVar = "numeric" Then
-                            Dim newCalculator As New CalculationItem With {.Index = .ColumnsStackPanel.Children.Count}
+                            Dim newCalculator As New CalculationItem With {.Index = CType(prop, ConfigurableGridProperties).ColumnsStackPanel.Children.Count}
                             .CalculationItems.Add(newCalculator)
                             ' Numeric, date-time calc and currency columns are handed the grid
                             ' panel and their own calculation item. The other column types get
@@ -1211,7 +1211,7 @@ Public Class Languages
                             .ColumnsStackPanel.Children.Add(item)
                         ElseIf TypeVar = "datetimecalc" Then
                             Dim CalculationType As JProperty
-                            Dim newCalculator As New CalculationItem With {.Index = .ColumnsStackPanel.Children.Count}
+                            Dim newCalculator As New CalculationItem With {.Index = CType(prop, ConfigurableGridProperties).ColumnsStackPanel.Children.Count}
                             .CalculationItems.Add(newCalculator)
                             Dim item As New ConfigGridSimple(.ColumnsStackPanel, ConfigGridSimple.MyType.DateTimeCalc, CType(prop, ConfigurableGridProperties), .CalculationItems.Last, iD, 0)
                             item.ColumnNameTextBox.Text = nameVar
@@ -1282,7 +1282,7 @@ Public Class Languages
                                 If Not readData Is Nothing Then
 
 
-                                    Dim newCalculator As New CalculationItem With {.Index = .ColumnsStackPanel.Children.Count}
+                                    Dim newCalculator As New CalculationItem With {.Index = CType(prop, ConfigurableGridProperties).ColumnsStackPanel.Children.Count}
                                     .CalculationItems.Add(newCalculator)
                                     Dim item As New ConfigGridSimple(.ColumnsStackPanel, ConfigGridSimple.MyType.Currency, CType(prop, ConfigurableGridProperties), .CalculationItems.Last, iD, 0)
                                     item.ColumnNameTextBox.Text = nameVar

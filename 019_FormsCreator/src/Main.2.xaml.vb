@@ -31,7 +31,7 @@ Partial Public Class Main
     ''' second request starts before the first reply arrives, the first reply is routed by the
     ''' second request's value.
     ''' </summary>
-    Private serviceAction As FormMethodForm
+    Private serviceAction As FormsCreatorSvc.FormMethodForm
 
     ''' <summary>
     ''' Setting MyName raises PropertyChanged so bound text updates.
@@ -85,13 +85,13 @@ Partial Public Class Main
     ''' </summary>
     Private Sub GotFormFunctionsComplete(ByVal sender As Object, ByVal e As FormsFunctionsCompletedEventArgs) Handles newFormsService.FormsFunctionsCompleted
         Select Case serviceAction
-            Case FormMethodForm.ReadFormDesign, FormMethodForm.ReadFormDraftDesign
+            Case FormsCreatorSvc.FormMethodForm.ReadFormDesign, FormsCreatorSvc.FormMethodForm.ReadFormDraftDesign
                 GotFormStructure(sender, e)
-            Case FormMethodForm.InsertForm
+            Case FormsCreatorSvc.FormMethodForm.InsertForm
                 UpdatedForm(sender, e)
-            Case FormMethodForm.ReadFormStatus
+            Case FormsCreatorSvc.FormMethodForm.ReadFormStatus
                 GetStructureForStatus(sender, e)
-            Case FormMethodForm.DeleteFormDesign, FormMethodForm.DeleteFormDraftDesign
+            Case FormsCreatorSvc.FormMethodForm.DeleteFormDesign, FormsCreatorSvc.FormMethodForm.DeleteFormDraftDesign
                 FormStructureDeleted(sender, e)
         End Select
     End Sub
@@ -160,10 +160,10 @@ Partial Public Class Main
                         Dim formToOpen As FormsCreatorSvc.FormStructureClass = CType(formsList.MainTreeView.SelectedItem.Tag, FormsCreatorSvc.FormStructureClass)
                         Dim result = MessageBox.Show("Are you sure you want to delete draft for form " & formToOpen.FormName & "?", "Delete Draft", MessageBoxButton.YesNo, MessageBoxImage.Question)
                         If result = MessageBoxResult.Yes Then
-                            serviceAction = FormMethodForm.DeleteFormDraftDesign
+                            serviceAction = FormsCreatorSvc.FormMethodForm.DeleteFormDraftDesign
                             ' Deletion sends only the ID, company and security data. Active is
                             ' False for both draft and form deletes.
-                            Dim formStructure As New FormsCreatorSvc.FormStructureClass With {.Method = FormMethodForm.DeleteFormDraftDesign, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .FormID = formToOpen.FormID, .Active = False, .CompanyID = Globals.CompanyId}
+                            Dim formStructure As New FormsCreatorSvc.FormStructureClass With {.Method = FormsCreatorSvc.FormMethodForm.DeleteFormDraftDesign, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .FormID = formToOpen.FormID, .Active = False, .CompanyID = Globals.CompanyId}
                             newFormsService.FormsFunctionsAsync(formStructure)
                             BusyIndicator.IsBusy = True
                         End If
@@ -187,10 +187,10 @@ Partial Public Class Main
                         Dim formToOpen As FormsCreatorSvc.FormStructureClass = CType(formsList.MainTreeView.SelectedItem.Tag, FormsCreatorSvc.FormStructureClass)
                         Dim result = MessageBox.Show("Are you sure you want to delete " & formToOpen.FormName & "?", "Delete Form", MessageBoxButton.YesNo, MessageBoxImage.Question)
                         If result = MessageBoxResult.Yes Then
-                            serviceAction = FormMethodForm.DeleteFormDesign
+                            serviceAction = FormsCreatorSvc.FormMethodForm.DeleteFormDesign
                             ' The delete is confirmed by name first. The tree is reloaded in
                             ' FormStructureDeleted once the service reports success.
-                            Dim formStructure As New FormsCreatorSvc.FormStructureClass With {.Method = FormMethodForm.DeleteFormDesign, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .FormID = formToOpen.FormID, .Active = False, .CompanyID = Globals.CompanyId}
+                            Dim formStructure As New FormsCreatorSvc.FormStructureClass With {.Method = FormsCreatorSvc.FormMethodForm.DeleteFormDesign, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .FormID = formToOpen.FormID, .Active = False, .CompanyID = Globals.CompanyId}
                             newFormsService.FormsFunctionsAsync(formStructure)
                             BusyIndicator.IsBusy = True
                         End If
@@ -286,11 +286,11 @@ Partial Public Class Main
                         ' Draft mode reads the draft design. Otherwise the live design is read,
                         ' with the matching serviceAction so the reply reaches GotFormStructure.
                         If Globals.ShowingDrafts = True Then
-                            serviceAction = FormMethodForm.ReadFormDraftDesign
-                            formStructure.Method = FormMethodForm.ReadFormDraftDesign
+                            serviceAction = FormsCreatorSvc.FormMethodForm.ReadFormDraftDesign
+                            formStructure.Method = FormsCreatorSvc.FormMethodForm.ReadFormDraftDesign
                         Else
-                            serviceAction = FormMethodForm.ReadFormDesign
-                            formStructure.Method = FormMethodForm.ReadFormDesign
+                            serviceAction = FormsCreatorSvc.FormMethodForm.ReadFormDesign
+                            formStructure.Method = FormsCreatorSvc.FormMethodForm.ReadFormDesign
                         End If
                         formStructure.ParentFormID = 0
                         formStructure.Security = FormsCreatorServiceConnector.Globals.SecurityData
@@ -587,10 +587,10 @@ Partial Public Class Main
             ' ShowDialog returns a nullable Boolean. Cancel or closing the dialog gives False or
             ' Nothing, both of which skip the insert.
             If addName.ShowDialog Then
-                serviceAction = FormMethodForm.InsertForm
+                serviceAction = FormsCreatorSvc.FormMethodForm.InsertForm
                 ' An insert sends FormID 0 and empty FormData. The reply opens the new form in
                 ' UpdatedForm.
-                Dim formStructure As New FormStructureClass With {.Groups = New FormGroups, .FormID = 0, .FormName = addName.TextFormName.Text, .FormData = "", .Method = FormMethodForm.InsertForm, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .CreatedBy = Globals.UserId, .CreatedOn = Now, .Active = True, .Template = False, .CompanyID = Globals.CompanyId}
+                Dim formStructure As New FormStructureClass With {.Groups = New FormGroups, .FormID = 0, .FormName = addName.TextFormName.Text, .FormData = "", .Method = FormsCreatorSvc.FormMethodForm.InsertForm, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .CreatedBy = Globals.UserId, .CreatedOn = Now, .Active = True, .Template = False, .CompanyID = Globals.CompanyId}
                 newFormsService.FormsFunctionsAsync(formStructure)
                 BusyIndicator.IsBusy = True
             End If
@@ -609,10 +609,10 @@ Partial Public Class Main
         If doNext Then
             Dim addName As New AddTemplateName
             If addName.ShowDialog Then
-                serviceAction = FormMethodForm.InsertForm
+                serviceAction = FormsCreatorSvc.FormMethodForm.InsertForm
                 ' The only difference from NewForm is Template = True and the name taken from
                 ' AddTemplateName.
-                Dim formStructure As New FormStructureClass With {.Groups = New FormGroups, .FormID = 0, .FormName = addName.TextTemplateName.Text, .FormData = "", .Method = FormMethodForm.InsertForm, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .CreatedBy = Globals.UserId, .CreatedOn = Now, .Active = True, .Template = True, .CompanyID = Globals.CompanyId}
+                Dim formStructure As New FormStructureClass With {.Groups = New FormGroups, .FormID = 0, .FormName = addName.TextTemplateName.Text, .FormData = "", .Method = FormsCreatorSvc.FormMethodForm.InsertForm, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .CreatedBy = Globals.UserId, .CreatedOn = Now, .Active = True, .Template = True, .CompanyID = Globals.CompanyId}
                 newFormsService.FormsFunctionsAsync(formStructure)
                 BusyIndicator.IsBusy = True
             End If
@@ -713,13 +713,13 @@ Partial Public Class Main
             If formsList IsNot Nothing Then
                 If formsList.MainTreeView.SelectedItem IsNot Nothing AndAlso TypeOf formsList.MainTreeView.SelectedItem.tag Is FormStructureClass Then
                     Dim formToOpen As FormStructureClass = CType(formsList.MainTreeView.SelectedItem.tag, FormStructureClass)
-                    serviceAction = FormMethodForm.ReadFormStatus
+                    serviceAction = FormsCreatorSvc.FormMethodForm.ReadFormStatus
                     Dim formStructure As New FormsCreatorSvc.FormStructureClass
                     ' The service is asked for a plain ReadFormDesign. The ReadFormStatus value
                     ' stored in serviceAction above only steers the reply to GetStructureForStatus
                     ' instead of GotFormStructure. Changing this Method to ReadFormStatus would
                     ' change what the service is asked to do.
-                    formStructure.Method = FormMethodForm.ReadFormDesign
+                    formStructure.Method = FormsCreatorSvc.FormMethodForm.ReadFormDesign
                     formStructure.ParentFormID = 0
                     formStructure.Security = FormsCreatorServiceConnector.Globals.SecurityData
                     formStructure.FormID = formToOpen.FormID

@@ -67,7 +67,7 @@ Partial Public Class MainWindow
 
             Dim currID As Double = 0
 
-            Dim currConditionalLogic As ConfigurableGridConditionalLogic = Nothing
+            Dim currConditionalLogic As ConditionalLogic = Nothing
 
             Dim currLabel = ""
             currID = stackChildren.ID
@@ -242,9 +242,6 @@ Partial Public Class MainWindow
     End Sub
 #End Region
 #Region "Group conditions"
-    Private Property _conditionCount As Integer
-    Private Property _myConditionGroups As List(Of ConditionGroup)
-    Private Property _languageJson As JObject
 
     ''' <summary>
     ''' Walks the group's children: single conditions, comparisons and nested groups, recursing into

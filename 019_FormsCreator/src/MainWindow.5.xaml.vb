@@ -20,6 +20,13 @@ Partial Public Class MainWindow
 
     Public Sub New(ByVal mainfname As String, ByVal mainfId As Integer, ByVal parentfId As Integer, ByVal MainParentID As Integer, ByVal parentControl As Object, ByVal contentControl As ContentControl, ByVal breadCrumbStackPanel As StackPanel, ByVal subFormControl As SubFormControl, ByVal defaultStatus As Integer, ByVal languages As Newtonsoft.Json.Linq.JObject, Optional ByVal getSubForms As Boolean = False, Optional ByVal SQLStatusID As Integer = 0, Optional ByVal tag As String = Nothing, Optional ByVal IsSqlForm As Boolean = False, Optional ByVal metaDataLink As Integer = 0, Optional dispatch As Boolean = False)
         InitializeComponent()
+        newFormsCreatorService = FormsCreatorServiceConnector.FormsCreatorServiceInstance.GetNewInstance()
+        formsManagerService = FormsManagerServiceConnector.FormsManagerServiceInstance.GetNewInstance()
+        AddHandler newFormsCreatorService.FormsFunctionsCompleted, AddressOf GetFormFunctionsComplete
+        AddHandler formsManagerService.LinkDataTableToFormStructureCompleted, AddressOf formsManagerService_LinkDataTableToFormStructureCompleted
+        _formObj = New FormsControls()
+        _readJSON = New FormDesignReadJSON()
+        FormProperties = New FormProperties()
         ' Any exception in this block is swallowed and the rest of the block is skipped.
         ' SetImageSources comes last so that a failure there cannot leave the fields above unset.
         ' The statements after the block always run.
@@ -310,7 +317,7 @@ Partial Public Class MainWindow
         ' each request overwrites just before sending. A second request started before the first
         ' completes makes the first reply go through the second's branch.
         Select Case serviceAction
-            Case FormsCreatorSvc.FormMethodForm.GetForm, FormsCreatorSvc.FormMethodForm.GetDraft
+            Case FormsCreatorSvc.FormMethodForm.GetForm, FormsCreatorSvc.FormMethodForm.GetDraft, FormsCreatorSvc.FormMethodForm.Add_new_form_from_template
                 GotFormStructure(sender, e)
             Case FormsCreatorSvc.FormMethodForm.DeleteDraft
                 DraftFormStructureDeleted(sender, e)

@@ -12,12 +12,7 @@ Partial Public Class MainWindow
     Inherits UserControl
     Implements INotifyPropertyChanged
 
-    Public Property BreadCrumbStackPanel As StackPanel
-    Private Property _languageJson As JObject
-    Public Property _tag As String
     Public Property FormProperties As FormProperties
-    Private Property newFormsCreatorService As FormsCreationServiceClient
-    Public Property ContentControl As ContentControl
 
     ''' <summary>
     ''' Maps a list position to an ISO 4217 code, e.g. 2 gives "EUR" and 31 gives "KRW". Any other

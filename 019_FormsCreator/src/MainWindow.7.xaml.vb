@@ -225,10 +225,10 @@ Partial Public Class MainWindow
                     Else
                         obj.Visibility = Visibility.Collapsed
                     End If
-                ElseIf TypeOf obj.Content Is DocumentUpload.DocumentUpload Then
-                    ' The type shares its name with its namespace, which is imported above, so it
-                    ' is written fully qualified here.
-                    If DirectCast(obj.Content, DocumentUpload.DocumentUpload).MyProperties.MyLabel.ToLower.Contains(TxtFiler.Text.ToLower) Then
+                ElseIf TypeOf obj.Content Is DocumentUpload Then
+                    ' The type shares its name with the DocumentUpload namespace imported above;
+                    ' inside FormsCreator the bare name is this form's own tile.
+                    If DirectCast(obj.Content, DocumentUpload).MyProperties.MyLabel.ToLower.Contains(TxtFiler.Text.ToLower) Then
                         obj.Visibility = Visibility.Visible
                     Else
                         obj.Visibility = Visibility.Collapsed

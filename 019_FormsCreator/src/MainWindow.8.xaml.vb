@@ -4,12 +4,6 @@ Partial Public Class MainWindow
     Inherits System.Windows.Controls.UserControl
 
     ''' <summary>
-    ''' Set once the XAML content has been loaded for this instance.
-    ''' </summary>
-    Private _contentLoaded As Boolean
-    Friend WithEvents BtnPreviewLorvora As System.Windows.Controls.Border
-
-    ''' <summary>
     ''' Result of building one conditional rule: Label holds its readable text, Json its serialized
     ''' form, and Success whether either can be used.
     ''' </summary>

@@ -20,7 +20,6 @@ Imports Newtonsoft.Json
 
 #End Region
 
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class MainWindow
     Inherits UserControl
     Implements INotifyPropertyChanged
@@ -95,7 +94,6 @@ Partial Public Class MainWindow
     ''' Auto-implemented properties never raise PropertyChanged, so a binding on any property in
     ''' this region reads it once and does not see later assignments.
     ''' </summary>
-    Public Property _formProperties As FormProperties
     Public Property SavingDraft As Boolean
 
     ''' <summary>
@@ -143,71 +141,6 @@ Partial Public Class MainWindow
 #End Region
 
 
-#Region "Controls"
-
-    ''' <summary>
-    ''' Friend WithEvents lets Handles clauses in other parts of this partial class follow whatever
-    ''' element the field currently holds, including after it is replaced.
-    ''' </summary>
-    Friend WithEvents Row1 As RowDefinition
-    Friend WithEvents Row2 As RowDefinition
-    Friend WithEvents Row3 As RowDefinition
-    Friend WithEvents ThirdColumn As ColumnDefinition
-    Friend WithEvents TextGroupName As TextBlock
-    Friend WithEvents TextFormName As TextBox
-    Friend WithEvents BtnEditProperties As Border
-    Friend WithEvents BtnEditLanguages As Border
-    Friend WithEvents BtnAddNewField As Border
-    Friend WithEvents ControlsCombo As ComboBox
-    Friend WithEvents PropertyControl As RadTransitionControl
-    Friend WithEvents TxtFiler As TextBox
-    Friend WithEvents ControlStackPanel As RadListBox
-    Friend WithEvents InsertComboBox As ComboBox
-    Friend WithEvents BtnCopyItem As RadButton
-
-
-#End Region
-
-    Friend WithEvents StcControls As StackPanel
-    Friend WithEvents CmdCurrency As Button
-    Friend WithEvents ImgCurrency As Image
-    Friend WithEvents CmdDisplayText As Button
-    Friend WithEvents ImgDisplayText As Image
-    Friend WithEvents CmdLabel As Button
-    Friend WithEvents ImgLabel As Image
-    Friend WithEvents CmdNumber As Button
-    Friend WithEvents ImgNumeric As Image
-    Friend WithEvents CmdTextInput As Button
-    Friend WithEvents ImgTextInput As Image
-    Friend WithEvents CmdMemo As Button
-    Friend WithEvents ImgMemo As Image
-    Friend WithEvents CmdSubform As Button
-    Friend WithEvents ImgSubform As Image
-    Friend WithEvents CmdSubmit As Button
-    Friend WithEvents ImgSubmit As Image
-    Friend WithEvents CmdCalculator As Button
-    Friend WithEvents ImgCalculator As Image
-    Friend WithEvents CmdConfigurable As Button
-    Friend WithEvents ImgConfigurable As Image
-    Friend WithEvents CmdLookup As Button
-    Friend WithEvents ImgLookup As Image
-    Friend WithEvents CmdPassword As Button
-    Friend WithEvents ImgPassword As Image
-    Friend WithEvents CmdDatabase As Button
-    Friend WithEvents ImgDatabase As Image
-    Friend WithEvents CmdAddress As Button
-    Friend WithEvents ImgAddress As Image
-    Friend WithEvents CmdDate As Button
-    Friend WithEvents ImgDate As Image
-    Friend WithEvents CmdDateTime As Button
-    Friend WithEvents ImgDateTime As Image
-    Friend WithEvents CmdClock As Button
-    Friend WithEvents ImgClock As Image
-    Friend WithEvents CmdCheck As Button
-    Friend WithEvents ImgCheck As Image
-    Friend WithEvents CmdRadio As Button
-    Friend WithEvents ImgRadio As Image
-    Friend WithEvents CmdSelection As Button
 
 
 End Class

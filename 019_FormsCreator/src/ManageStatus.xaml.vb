@@ -688,14 +688,14 @@ Partial Public Class ManageStatus
         If SelectedStatusConditions.UserAssignId > 0 Then
             ' This relies on _users loaded by GetUsers. An ID of 0 or less means no user is
             ' assigned.
-            Dim value = Aggregate b In _users Where b.UserID.Equals(SelectedStatusConditions.UserAssignId) Into FirstOrDefault(b)
+            Dim value = Aggregate b In _users Where b.UserID.Equals(SelectedStatusConditions.UserAssignId) Into FirstOrDefault()
             CboAssignConditionMet.SelectedItem = value
         Else
             CboAssignConditionMet.SelectedItem = Nothing
         End If
 
         If SelectedStatusConditions.UserAssignIdElse > 0 Then
-            Dim value = Aggregate b In _users Where b.UserID.Equals(SelectedStatusConditions.UserAssignIdElse) Into FirstOrDefault(b)
+            Dim value = Aggregate b In _users Where b.UserID.Equals(SelectedStatusConditions.UserAssignIdElse) Into FirstOrDefault()
             CboAssignConditionNotMet.SelectedItem = value
         Else
             CboAssignConditionNotMet.SelectedItem = Nothing

@@ -128,10 +128,10 @@ Public Class SingleSelectionItem
         End Try
     End Sub
 
-    Public Shared Function ResizeImage(inputImage As Drawing.Image) As Drawing.Image
+    Public Shared Function ResizeImage(inputImage As System.Drawing.Image) As System.Drawing.Image
         Dim value As Integer = 64
         ' The width is always 64 and the height keeps the aspect ratio, so 640x480 gives 64x48.
-        Return New Drawing.Bitmap(inputImage, New Drawing.Size(value, CInt((inputImage.Height / inputImage.Width) * value)))
+        Return New System.Drawing.Bitmap(inputImage, New System.Drawing.Size(value, CInt((inputImage.Height / inputImage.Width) * value)))
     End Function
     Public Sub HideShowImage(value As Boolean)
         'Use to hide or show the image property

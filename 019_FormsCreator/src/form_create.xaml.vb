@@ -168,7 +168,7 @@ Partial Public Class FormDesignReadJSON
     End Sub
 
     'Finds the first ID, counting up from 1, that no control in the form uses yet (to avoid collisions).
-    Private Function GetNewID(ByRef controlStackPanel As Telerik.Windows.Controls.RadListBox) As Integer
+    Friend Function GetNewID(ByRef controlStackPanel As Telerik.Windows.Controls.RadListBox) As Integer
         ' Counting up from 1 returns the lowest unused ID, not the maximum plus one. With IDs 1, 2
         ' and 4 in use the result is 3, and the next call, once 3 is in the list, gives 5. Each
         ' caller must add its control to the list before the next call, or two controls get the

@@ -22,6 +22,12 @@ Namespace NotificationService
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
         Retrieve = 4
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        ListNotificationTemplates = 5
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        SavetNotificationTemplates = 6
     End Enum
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _

@@ -27,6 +27,18 @@ Namespace UserManagementSvc
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
         User = 4
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        ClientUser = 5
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        StromaClientUser = 6
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        StromaUser = 7
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        [Operator] = 8
     End Enum
     
     ''' <summary>
@@ -57,6 +69,15 @@ Namespace UserManagementSvc
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
         Activate = 4
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        InsertType = 5
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        AddOrUpdate = 6
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        Delete = 7
     End Enum
     
     ''' <summary>
@@ -288,5 +309,26 @@ Namespace UserManagementSvc
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
         GroupPermissions = 12
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        PasswordReset = 13
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        ForgotPassword = 14
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        ChangePassword = 15
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        ChangeUserPasswordByAdmin = 16
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        Delete = 17
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        AddOrUpdate = 18
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        Recall = 19
     End Enum
 End Namespace

@@ -2,8 +2,8 @@ Imports System.IO
 Imports System.Windows.Controls
 Imports FormsManagerServiceConnector.FormsManagerSvc
 Imports FormsCreatorServiceConnector.FormsCreatorSvc
-Imports MigraDoc.DocumentObjectModel
-Imports MigraDoc.Rendering
+Imports MigraDocCore.DocumentObjectModel
+Imports MigraDocCore.Rendering
 
 Namespace PDF
 ''' <summary>
@@ -1684,7 +1684,7 @@ Public Class MigradocCreate
         End Try
     End Sub
 
-    Private Sub DrawWatermarkPerPage(ByVal pdfPage As PdfSharp.Pdf.PdfPage)
+    Private Sub DrawWatermarkPerPage(ByVal pdfPage As PdfSharpCore.Pdf.PdfPage)
         ' get an XGraphics object for drawing 'beneath' the existing content
         Dim gfx As PdfSharp.Drawing.XGraphics = PdfSharp.Drawing.XGraphics.FromPdfPage(pdfPage, PdfSharp.Drawing.XGraphicsPdfPageOptions.Prepend)
 

@@ -1,0 +1,54 @@
+''' <summary>
+''' One row of a street-works export, as CsvImport reads it from the spreadsheet, shows it in its grid,
+''' keeps it between sessions (XmlSerializer) and turns it into a filled form for the chosen user.
+''' </summary>
+Public Class StreetWorks
+    Public Property work_reference_number As String
+    Public Property street_name As String
+    Public Property area_name As String
+    Public Property usrn As String
+    Public Property highway_authority As String
+    Public Property road_category As String
+    Public Property works_location As String
+    Public Property works_location_description As String
+    Public Property works_location_coordinates As String
+    Public Property designations_applicable_to_works As String
+    Public Property promoter_organisation As String
+    Public Property promoter_contact_details As String
+    Public Property approved_contractor As String
+    Public Property contractor_contact_details As String
+    Public Property additional_contact As String
+    Public Property additional_contact_number As String
+    Public Property additional_contact_email As String
+    Public Property proposed_start_date As String
+    Public Property proposed_start_time As String
+    Public Property proposed_end_date As String
+    Public Property proposed_end_time As String
+    Public Property total_works_duration As String
+    Public Property activity_type As String
+    Public Property description_of_work As String
+    Public Property is_an_excavation_required As String
+    Public Property works_category As String
+    Public Property project_reference_number As String
+    Public Property traffic_management_type As String
+    Public Property assessment_status As String
+    Public Property is_deemed As String
+    Public Property footway_closure As String
+    Public Property is_lane_rental_applicable As String
+    Public Property is_traffic_management_plan_required As String
+    Public Property is_environmental_health_notifiable As String
+    Public Property is_there_collaborative_working As String
+    Public Property permit_conditions As String
+    Public Property work_status As String
+    Public Property deadline_date As String
+    Public Property permit_status As String
+    Public Property reasons_for_refusal As String
+    Public Property assessment_comments As String
+    Public Property status_changed_date As String
+    Public Property lane_rental_assessment_outcome_id As String
+    Public Property lane_rental_assessment_charges_agreed As String
+    ''' <summary>The user the row is assigned to (0 = none yet).</summary>
+    Public Property UserId As Integer
+    Public Property Username As String
+    Public Property Processed As Boolean
+End Class

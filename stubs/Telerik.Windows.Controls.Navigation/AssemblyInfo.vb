@@ -1,0 +1,5 @@
+' Stand-in for Telerik UI for WPF (assembly Telerik.Windows.Controls.Navigation), written from the Formation parts' use of it.
+Imports System.Windows.Markup
+
+<Assembly: XmlnsDefinition("http://schemas.telerik.com/2008/xaml/presentation", "Telerik.Windows.Controls")>
+<Assembly: XmlnsPrefix("http://schemas.telerik.com/2008/xaml/presentation", "telerik")>
