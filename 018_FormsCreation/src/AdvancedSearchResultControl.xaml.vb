@@ -35,7 +35,7 @@ Public Class AdvancedSearchResultControl
 
     Private Function CreateListOfTabRecords(LstInsDetData As List(Of AdvancedSearchResult.InstanceDetailData))
         Dim returnedLst As New List(Of TabRecordData)
-        For Each Data In LstInsDetData
+        For Each Data As AdvancedSearchResult.InstanceDetailData In LstInsDetData
             ' Each tab starts on page 1 with only its first page stored; later pages are added as
             ' they are fetched.
             Dim tabOfDat As TabRecordData = CreateTabOfData(Data, 1, 1) '//First page of first tab.
@@ -132,7 +132,7 @@ Public Class AdvancedSearchResultControl
 
     Private Sub ChangeSelectedTabUi(tabId As Integer)
         '//Change the UI of the tab so the user can see which tab is selected.
-        For Each tab In stkTabControl.Children
+        For Each tab As UIElement In stkTabControl.Children
             ' Every child of stkTabControl is an AdvancedResTab, because CreateTabsForData is the
             ' only place that adds to it.
             Dim adTab As AdvancedResTab = CType(tab, AdvancedResTab)

@@ -162,7 +162,7 @@ Partial Public Class ConfigurableGrid
                     ' Each column may have at most one calculation, rule or currency entry.
                     ' SingleOrDefault throws on duplicates, and nothing in this method catches
                     ' that. A calculated column is disabled so it cannot be typed into.
-                    Dim Calculation = Me._calculationColumns.Where(Function(c) c.Column = Content.Id - 1).SingleOrDefault
+                    Dim Calculation = Me._calculationColumns.Where(Function(c) c.Index = Content.Id - 1).SingleOrDefault
                     If Calculation IsNot Nothing
                         NewRadMaskedNumericInput.IsEnabled = False
                     End If
@@ -174,7 +174,7 @@ Partial Public Class ConfigurableGrid
                     Me.GrdContent.ColumnDefinitions(Content.Id).Width = GridLength.Auto
 
 
-                    Dim Rule = Me._ruleColumns.Where(Function(r) r.Column = Content.Id - 1).SingleOrDefault
+                    Dim Rule = Me._ruleColumns.Where(Function(r) r.Index = Content.Id - 1).SingleOrDefault
                     If Rule IsNot Nothing
                         ' Rule.Rule supplies the part after the dot, so a rule of 2 gives "#15.2".
                         NewRadMaskedNumericInput.Mask = "#15." & Rule.Rule.ToString
@@ -197,7 +197,7 @@ Partial Public Class ConfigurableGrid
                     If Me._calculation
                         AddHandler TryCast(NewRadMaskedNumericInput, Telerik.Windows.Controls.RadMaskedNumericInput).ValueChanged, AddressOf Me.DoCalculation
                     End If
-                    Dim Calculation = Me._calculationColumns.Where(Function(c) c.Column = Content.Id - 1).SingleOrDefault
+                    Dim Calculation = Me._calculationColumns.Where(Function(c) c.Index = Content.Id - 1).SingleOrDefault
                     If Calculation IsNot Nothing
                         NewRadMaskedNumericInput.IsEnabled = False
                     End If
@@ -211,7 +211,7 @@ Partial Public Class ConfigurableGrid
                 ElseIf Me._Columns.Values(Content.Id - 1) = "input" Or Me._Columns.Values(Content.Id - 1) = "observer" Then
                     NewRadMaskedNumericInput = New System.Windows.Controls.TextBox
                     NewRadMaskedNumericInput.AcceptsReturn = True
-                    Dim Rule = Me._ruleColumns.Where(Function(r) r.Column = Content.Id - 1).SingleOrDefault
+                    Dim Rule = Me._ruleColumns.Where(Function(r) r.Index = Content.Id - 1).SingleOrDefault
                     If Rule IsNot Nothing
                         AddHandler TryCast(NewRadMaskedNumericInput, System.Windows.Controls.TextBox).TextChanged, AddressOf RuleTextChanged
                     End If
@@ -224,7 +224,7 @@ Partial Public Class ConfigurableGrid
                     If Me._calculation
                         AddHandler TryCast(NewRadMaskedNumericInput, RadMaskedCurrencyInput).ValueChanged, AddressOf Me.DoCalculation
                     End If
-                    Dim Calculation = Me._calculationColumns.Where(Function(c) c.Column = Content.Id - 1).SingleOrDefault
+                    Dim Calculation = Me._calculationColumns.Where(Function(c) c.Index = Content.Id - 1).SingleOrDefault
                     If Calculation IsNot Nothing
                         NewRadMaskedNumericInput.IsEnabled = False
                     End If
@@ -234,13 +234,13 @@ Partial Public Class ConfigurableGrid
                     End If
                     Me.GrdContent.ColumnDefinitions(Content.Id).Width = GridLength.Auto
 
-                    Dim Rule = Me._ruleColumns.Where(Function(r) r.Column = Content.Id - 1).SingleOrDefault
+                    Dim Rule = Me._ruleColumns.Where(Function(r) r.Index = Content.Id - 1).SingleOrDefault
 
                     If Rule IsNot Nothing
                         NewRadMaskedNumericInput.Mask = "c9." & Rule.Rule.ToString
                     End If
 
-                    Dim Currency_ = Me._currencies.Where(Function(c) c.Column = Content.Id - 1).SingleOrDefault
+                    Dim Currency_ = Me._currencies.Where(Function(c) c.Index = Content.Id - 1).SingleOrDefault
                     If Not Currency_ Is Nothing Then
                         If Currency_.Currency.Equals("EUR")
                             ' Only EUR and USD set a culture; any other code keeps the control's

@@ -187,21 +187,21 @@ Partial Public Class ConfigurableGrid
                                 Select Case calc.Output 'Else calc days decimal
                                     Case "days"
 
-                                        UpdateControl.Text = GetDisplayDate(UpdateControl.Value, DateType.Days)
+                                        UpdateControl.Text = GetDisplayDate(UpdateControl.Value, Globals.DateType.Days)
 
                                     Case "weeks"
 
                                         ' This turns weeks back into days before display, so a
                                         ' value of 2 is passed on as 14.
-                                        UpdateControl.Text = GetDisplayDate(CDbl(UpdateControl.Value * 7), DateType.Weeks)
+                                        UpdateControl.Text = GetDisplayDate(CDbl(UpdateControl.Value * 7), Globals.DateType.Weeks)
 
                                     Case "months"
 
-                                        UpdateControl.Text = GetDisplayDate(CDbl(UpdateControl.Value * _daysinMonth), DateType.Months)
+                                        UpdateControl.Text = GetDisplayDate(CDbl(UpdateControl.Value * _daysinMonth), Globals.DateType.Months)
 
                                     Case "years"
 
-                                        UpdateControl.Text = GetDisplayDate(CDbl(UpdateControl.Value * _daysinYear), DateType.Years)
+                                        UpdateControl.Text = GetDisplayDate(CDbl(UpdateControl.Value * _daysinYear), Globals.DateType.Years)
 
                                 End Select
                             End If
@@ -308,19 +308,19 @@ Partial Public Class ConfigurableGrid
                         Select Case calccol.Output 'else calc days decimal
                             Case "days"
 
-                                thissum.Text = GetDisplayDate(CDbl(TotalSum), DateType.Days)
+                                thissum.Text = GetDisplayDate(CDbl(TotalSum), Globals.DateType.Days)
 
                             Case "weeks"
 
-                                thissum.Text = GetDisplayDate(CDbl(TotalSum) * 7, DateType.Weeks)
+                                thissum.Text = GetDisplayDate(CDbl(TotalSum) * 7, Globals.DateType.Weeks)
 
                             Case "months"
 
-                                thissum.Text = GetDisplayDate(CDbl(TotalSum * _daysinMonth), DateType.Months)
+                                thissum.Text = GetDisplayDate(CDbl(TotalSum * _daysinMonth), Globals.DateType.Months)
 
                             Case "years"
 
-                                thissum.Text = GetDisplayDate(CDbl(TotalSum * _daysinYear), DateType.Years)
+                                thissum.Text = GetDisplayDate(CDbl(TotalSum * _daysinYear), Globals.DateType.Years)
 
                         End Select
                         calculationdone = True

@@ -87,18 +87,5 @@ Partial Public Class ConfigurableGrid
 
     Private _currImage As System.Windows.Controls.Image
 
-#Region "Controls"
-    ''' <summary>
-    ''' These controls reach their Handles methods only while each field holds the live instance.
-    ''' </summary>
-    Friend WithEvents GrdMain As System.Windows.Controls.Grid
-    Friend WithEvents CheckBorder As System.Windows.Controls.Border
-    Friend WithEvents GrdContent As System.Windows.Controls.Grid
-    Friend WithEvents SaveUerButton As System.Windows.Controls.Border
-    Friend WithEvents RemoveRow As System.Windows.Controls.Border
-    Friend WithEvents ExportToCsv As System.Windows.Controls.Border
-    Friend WithEvents BusyIndicator As Telerik.Windows.Controls.RadBusyIndicator
-    Friend WithEvents MyToolTip As Tooltip
-#End Region
 
 End Class

@@ -144,7 +144,7 @@ Public Class EmailTemplateStatusAssign
 
             If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
                 ' Joins the error texts, each followed by a new line.
-                Dim someErrors = e.Result.Errors.Aggregate("", Function(current As String, errs) current & errs.ErrorText & vbNewLine)
+                Dim someErrors = e.Result.Errors.Aggregate("", Function(current, errs) current & errs.ErrorText & vbNewLine)
                 MessageBox.Show("There was a problem retrieving the form details" & vbNewLine & someErrors, "Custom Status", MessageBoxButton.OK)
             Else
                 MessageBox.Show("The service is unavailable at this time, please try again shortly", "Custom Status", MessageBoxButton.OK)

@@ -45,11 +45,11 @@ Partial Public Class FormClass
 
                 End If
 
-                Dim MySumm As New Summary With {.Id = MyObject.ID, .MySummary = MyObject.Summary}
+                Dim MySumm As New Summary With {.Id = MyObject.ID, .Summary = MyObject.Summary, .ControlRef = MyObject.Ref}
 
-                If MySumm.MySummary.Contains("{") Then
+                If MySumm.Summary.Contains("{") Then
 
-                    Dim MyTempSumm As String = MySumm.MySummary
+                    Dim MyTempSumm As String = MySumm.Summary
 
 
                     While MyTempSumm.Contains("{")

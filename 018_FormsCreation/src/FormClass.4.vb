@@ -13,9 +13,9 @@ Partial Public Class FormClass
     Private Sub SetSummaryFromCultureChange(ItemId As Integer)
         ' ItemId must be unique in AllSummaries and Items. SingleOrDefault throws on
         ' duplicates.
-        Dim mysummary = AllSummaries.Where(Function(b) b.ItemId = ItemId).SingleOrDefault
+        Dim mysummary = AllSummaries.Where(Function(b) b.ID = ItemId).SingleOrDefault
         If mysummary IsNot Nothing Then
-            Dim possNumberitem = Items.Where(Function(b) b.ItemId = ItemId).SingleOrDefault
+            Dim possNumberitem = Items.Where(Function(b) b.ID = ItemId).SingleOrDefault
             Dim possDifferent As CurrencyListDetails = Nothing
             ' Conversion happens only while the summary's currency selector is visible.
             ' Otherwise the summary is left untouched.
@@ -24,7 +24,7 @@ Partial Public Class FormClass
                     possDifferent = CType(CType(possNumberitem.ItemOption, SummaryNumber).CultureSelection.SelectedItem, CurrencyListDetails)
                 End If
                 For Each MyReference In mysummary.Refs
-                    Dim referenceItem = Items.Where(Function(b) b.ItemId = MyReference.Id).SingleOrDefault
+                    Dim referenceItem = Items.Where(Function(b) b.ID = MyReference.Id).SingleOrDefault
                     If referenceItem IsNot Nothing Then
                         If referenceItem.ItemType = ItemClass.Type.Currency Then
                             Dim mymoney As String = CType(referenceItem.ItemOption, Currency).TxtContent.Value.Value
@@ -155,14 +155,14 @@ Partial Public Class FormClass
             ' 12.
             Dim arrNewKeyID = value.BaseControlId.ToString.Split("."c)
             If arrNewKeyID.Count > 1 Then
-                Dim possParent = Items.Where(Function(b) b.ItemId = Val(arrNewKeyID(0))).SingleOrDefault
+                Dim possParent = Items.Where(Function(b) b.ID = Val(arrNewKeyID(0))).SingleOrDefault
                 If possParent IsNot Nothing Then
                     If possParent.ItemType = ItemClass.Type.VerticalGrid Then
                         SetConfigConditionalLogic(possParent.ItemOption, value)
                     End If
                 End If
             Else
-                Dim possParent = Items.Where(Function(b) b.ItemId = value.BaseControlId).SingleOrDefault
+                Dim possParent = Items.Where(Function(b) b.ID = value.BaseControlId).SingleOrDefault
                 If possParent IsNot Nothing Then
                     Select Case possParent.ItemType
                         Case ItemClass.Type.CheckGroup
@@ -201,8 +201,8 @@ Partial Public Class FormClass
                             ' Dotted targets are grid rows. Their default hiding is done in
                             ' SetConfigConditionalLogic instead.
                             If Not juncondition.controlId.ToString.Contains(".") Then
-                                Dim targetItem = Items.Where(Function(b) b.ItemId = juncondition.controlId).SingleOrDefault
-                                Dim HidingItem = Items.Where(Function(b) b.ItemId = juncondition.goveningControlId).SingleOrDefault
+                                Dim targetItem = Items.Where(Function(b) b.ID = juncondition.controlId).SingleOrDefault
+                                Dim HidingItem = Items.Where(Function(b) b.ID = juncondition.goveningControlId).SingleOrDefault
                                 ' The target collapses at load only when both it and the
                                 ' governing item exist in Items.
                                 If targetItem IsNot Nothing AndAlso HidingItem IsNot Nothing Then

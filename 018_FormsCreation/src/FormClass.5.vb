@@ -9,7 +9,7 @@ Partial Public Class FormClass
     '6/13/22 - Checks individual condition to see if it still applies
     Private Function CheckIndividualCondition(ByVal conditionId As Integer, Optional ByVal rowID As Integer = 0) As Boolean
         '1. If condition does not exist (because it's since been deleted by user, return default value)
-        Dim condition = (From conds In AllConditions Where conds.id = conditionId).FirstOrDefault
+        Dim condition = (From conds In AllConditions Where conds.conditionId = conditionId).FirstOrDefault
         ' A condition whose id is no longer in AllConditions counts as not applying.
         If condition Is Nothing Then Return False
 
@@ -17,8 +17,8 @@ Partial Public Class FormClass
         If Not IsNothing(condition.condition.controlA) AndAlso Not IsNothing(condition.condition.controlB) Then
             '2. Check conditions
             '2a. Both controls values are same
-            Dim controlA = (From i In Items Where i.ControlId = condition.condition.controlA).SingleOrDefault
-            Dim controlB = (From i In Items Where i.ControlId = condition.condition.controlB).SingleOrDefault
+            Dim controlA = (From i In Items Where i.ID = condition.condition.controlA).SingleOrDefault
+            Dim controlB = (From i In Items Where i.ID = condition.condition.controlB).SingleOrDefault
 
             ' If either control is no longer in Items, the two-control comparison is skipped and
             ' the governing-control check runs instead.
@@ -28,13 +28,13 @@ Partial Public Class FormClass
                 ' rule fail. MultiSelect controls are exempt from this visibility test.
                 If Not condition.activateIfHidden Then
                     If Not controlA.ItemType = ItemClass.Type.MultiSelect Then
-                        If controlA.ItemOption.Visibility = Visibility.Collapsed Then
+                        If controlA.ItemOption.Visibility = System.Windows.Visibility.Collapsed Then
                             Return False
                         End If
                     End If
                     If Not condition.activateIfHidden Then
                         If Not controlB.ItemType = ItemClass.Type.MultiSelect Then
-                            If controlB.ItemOption.Visibility = Visibility.Collapsed Then
+                            If controlB.ItemOption.Visibility = System.Windows.Visibility.Collapsed Then
                                 Return False
                             End If
                         End If
@@ -231,7 +231,7 @@ Partial Public Class FormClass
 
         '3. Check condition against the governing control
         If Not condition.goveningControlId.ToString.Contains(".") Then
-            Dim governingControl = (From i In Items Where i.ControlId = condition.goveningControlId).SingleOrDefault
+            Dim governingControl = (From i In Items Where i.ID = condition.goveningControlId).SingleOrDefault
 
             If governingControl IsNot Nothing Then
 
@@ -239,7 +239,7 @@ Partial Public Class FormClass
                 ' exempt as above.
                 If Not condition.activateIfHidden Then
                     If Not governingControl.ItemType = ItemClass.Type.MultiSelect Then
-                        If governingControl.ItemOption.Visibility = Visibility.Collapsed Then
+                        If governingControl.ItemOption.Visibility = System.Windows.Visibility.Collapsed Then
                             Return False
                         End If
                     End If
@@ -344,7 +344,7 @@ Partial Public Class FormClass
         Else
             'Governing control is a row of a vertical grid (parent id before the dot)
             Dim parentControlId = Convert.ToInt32(condition.goveningControlId.ToString.Split("."c)(0))
-            Dim gridControl = (From i In Items Where i.ControlId = parentControlId).SingleOrDefault
+            Dim gridControl = (From i In Items Where i.ID = parentControlId).SingleOrDefault
 
             If gridControl IsNot Nothing Then
                 ' rowID picks which tab, meaning which grid row instance, is examined. The default
@@ -357,11 +357,11 @@ Partial Public Class FormClass
 
                 Dim panel As StackPanel = CType(CType(tab.Content, Grid).Children(0), StackPanel)
                 ' Rows are matched on the full dotted id, not the parent id.
-                Dim row = (From r As VerticalGridRow In panel.Children Where r.ControlId = condition.goveningControlId).SingleOrDefault
+                Dim row = (From r As VerticalGridRow In panel.Children Where r.ID = condition.goveningControlId).SingleOrDefault
 
                 If row Is Nothing Then Return False
                 ' A collapsed grid row always fails, whatever activateIfHidden says.
-                If row.Visibility = Visibility.Collapsed Then Return False
+                If row.Visibility = System.Windows.Visibility.Collapsed Then Return False
 
                 Dim rowGrid As Grid = CType(row.Content, Grid)
 

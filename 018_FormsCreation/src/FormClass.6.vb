@@ -88,7 +88,7 @@ Partial Public Class FormClass
     ''' </summary>
     Public Sub SetLanguage(currLang As LanguageClass)
         For Each item In currLang.LanguageSettings
-            Dim currentItem As ItemClass = Me.Items.Where(Function(x) x.ID = item.FormItemId).SingleOrDefault
+            Dim currentItem As ItemClass = Me.Items.Where(Function(x) x.ID = item.Id).SingleOrDefault
 
             If currentItem IsNot Nothing Then
                 ' MyType must name the control type held in ItemOption, or the CType calls throw

@@ -268,7 +268,7 @@ Partial Public Class FormClass
                     'We can extract the Index of it, which is the number in between the []
                     Dim ListOfStuff = jValue.Key.Split("[").ToList
                     'Gets the item that matches the first word in ListofStuff (case sensitive)
-                    Dim ThisItem As ItemClass = Items.Where(Function(ItmClass) ItmClass.Custom.Equals(ListOfStuff.First)).SingleOrDefault
+                    Dim ThisItem As ItemClass = Items.Where(Function(ItmClass) ItmClass.ID.ToString.Equals(ListOfStuff.First)).SingleOrDefault
                     ' Keys that match no item are ignored. SingleOrDefault throws if two items
                     ' share the same Custom name.
                     If ThisItem IsNot Nothing Then
@@ -332,7 +332,7 @@ Partial Public Class FormClass
 
                     Else
                         'Gets the item that matches jValue.Key (case sensitive)
-                        Dim ThisItem As ItemClass = Items.Where(Function(ItmClass) ItmClass.Custom.Equals(jValue.Key)).SingleOrDefault
+                        Dim ThisItem As ItemClass = Items.Where(Function(ItmClass) ItmClass.ID.ToString.Equals(jValue.Key)).SingleOrDefault
                         If ThisItem IsNot Nothing Then
                             Try
                                 ' Empty values are skipped, so an item keeps its current value

@@ -557,7 +557,7 @@ Public Class FormHistory
         _main.BusyIndicator.IsBusy = False
 
         If e.Error Is Nothing AndAlso Not e.Result Is Nothing AndAlso e.Result.Success Then
-            ToastMessage.ShowToast("Filled Form Saving", "Form was successfully saved")
+            Themes.ToastMessage.ShowToast("Filled Form Saving", "Form was successfully saved")
 
             _main.MainContentControl.Content = _myInstances
 

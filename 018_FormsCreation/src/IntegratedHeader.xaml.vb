@@ -38,7 +38,7 @@ Public Class IntegratedHeader
             ' SingleOrDefault throws if two entries share this id.
             Dim oIntegrated = Globals.IntegratedList.Where(Function(item) item.Integration.IntegrationID.Equals(_integrationID)).SingleOrDefault()
             If oIntegrated IsNot Nothing Then
-                oIntegrated.Integration.Status = Utilities.Common.Enums.IntegrationStatus.Queued
+                oIntegrated.Integration.Status = Global.Utilities.Common.Enums.IntegrationStatus.Queued
             End If
             RaiseEvent RefreshIntegrated()
             _instanceDetails.RaiseIt()

@@ -238,7 +238,7 @@ Public Class MainView
 #Region "Populate Form"
     Public Sub SetLanguage(ByVal lang As String)
 
-        For Each language In CompanyLanguages
+        For Each language As LanguageClass In CompanyLanguages
             If language.MyName.Equals(lang) Then
                 FormDetails.SetLanguage(language)
             End If

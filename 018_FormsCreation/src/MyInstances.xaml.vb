@@ -57,7 +57,7 @@ Public Class MyInstances
         ' these clients lands in this control.
         formsManagerService = FormsManagerServiceConnector.FormsManagerServiceInstance.GetNewInstance
         creatorNewService = FormsCreatorServiceInstance.GetNewInstance
-        UserService = UserServiceInstance.GetNewInstance
+        UserService = UserManagementServiceInstance.GetNewInstance
         ' This call is required by the designer.
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.

@@ -89,11 +89,11 @@ Public Class NewImageControl : Implements INotifyPropertyChanged
             Dim thumbPath As String = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Formation\Images\Thumbnails\"
             Dim thumbName As String = thumbPath & Guid.NewGuid().ToString + ".png"
 
-            Dim Img As Drawing.Image
-            Img = Drawing.Image.FromFile(dlg.FileName)
+            Dim Img As System.Drawing.Image
+            Img = System.Drawing.Image.FromFile(dlg.FileName)
             ' This keeps the aspect ratio at a width of 40. "/" is floating division, so CInt
             ' rounds: a 1200x700 image gives 40*700/1200 = 23.33, which becomes 23.
-            Dim thumb As Drawing.Image = Img.GetThumbnailImage(40, CInt((40 * Img.Height) / Img.Width), Nothing, Nothing)
+            Dim thumb As System.Drawing.Image = Img.GetThumbnailImage(40, CInt((40 * Img.Height) / Img.Width), Nothing, Nothing)
             thumb.Save(thumbName)
 
             ImageList.Add(New Image() With {.Source = New BitmapImage(New Uri(thumbName)), .Cursor = Cursors.Hand})
@@ -314,9 +314,9 @@ Public Class NewImageControl : Implements INotifyPropertyChanged
                 Dim thumbPath As String = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Formation\Images\Thumbnails\"
                 Dim thumbName As String = thumbPath & Guid.NewGuid().ToString + ".png"
 
-                Dim Img As Drawing.Image
-                Img = Drawing.Image.FromFile(fname)
-                Dim thumb As Drawing.Image = Img.GetThumbnailImage(40, CInt((40 * Img.Height) / Img.Width), Nothing, Nothing)
+                Dim Img As System.Drawing.Image
+                Img = System.Drawing.Image.FromFile(fname)
+                Dim thumb As System.Drawing.Image = Img.GetThumbnailImage(40, CInt((40 * Img.Height) / Img.Width), Nothing, Nothing)
                 thumb.Save(thumbName)
 
                 ImageList.Add(New Image() With {.Source = New BitmapImage(New Uri(thumbName)), .Cursor = Cursors.Hand})
@@ -381,11 +381,11 @@ Public Class NewImageControl : Implements INotifyPropertyChanged
         Dim fname As String = path & Guid.NewGuid().ToString + ".png"
 
         ' A blank 1200x700 white canvas is saved first so that the editor has an image to open.
-        Using bitmap As New Drawing.Bitmap(1200, 700)
-            Dim graphics As Drawing.Graphics = Drawing.Graphics.FromImage(bitmap)
+        Using bitmap As New System.Drawing.Bitmap(1200, 700)
+            Dim graphics As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(bitmap)
 
             ' Fill rectangle into Bitmap with white brush 
-            graphics.FillRectangle(New Drawing.SolidBrush(Drawing.Color.White), New Drawing.Rectangle(0, 0, 1200, 700))
+            graphics.FillRectangle(New System.Drawing.SolidBrush(System.Drawing.Color.White), New System.Drawing.Rectangle(0, 0, 1200, 700))
 
             bitmap.Save(fname)
         End Using
@@ -434,11 +434,11 @@ Public Class NewImageControl : Implements INotifyPropertyChanged
             Dim thumbPath As String = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Formation\Images\Thumbnails\"
             Dim thumbName As String = thumbPath & Guid.NewGuid().ToString + ".png"
 
-            Dim Img As Drawing.Image
-            Img = Drawing.Image.FromFile(fname2)
+            Dim Img As System.Drawing.Image
+            Img = System.Drawing.Image.FromFile(fname2)
             ' The thumbnail is made from the edited file. A 1200x700 image gives a 40x23
             ' thumbnail.
-            Dim thumb As Drawing.Image = Img.GetThumbnailImage(40, CInt((40 * Img.Height) / Img.Width), Nothing, Nothing)
+            Dim thumb As System.Drawing.Image = Img.GetThumbnailImage(40, CInt((40 * Img.Height) / Img.Width), Nothing, Nothing)
             thumb.Save(thumbName)
 
             ImageList.Add(New Image() With {.Source = New BitmapImage(New Uri(thumbName)), .Cursor = Cursors.Hand})

@@ -199,7 +199,7 @@ Public Class OutputGeneration
 		If String.IsNullOrEmpty(toReplaceWith) Then toReplaceWith = " "
 
 		Dim searchString As String = SetupRegularExpression(toSearch)
-		Dim searchRegex As New Text.RegularExpressions.Regex(searchString)
+		Dim searchRegex As New System.Text.RegularExpressions.Regex(searchString)
 		Dim textSearch As New DocumentTextSearch(_outPut.Document)
 
 		Dim allRanges As New List(Of TextRange)
@@ -226,7 +226,7 @@ Public Class OutputGeneration
 	Private Sub ReplaceAllMatchesHeadFoot(document As RadDocument, toSearch As String, toReplaceWith As String)
 
 		Dim searchString As String = SetupRegularExpression(toSearch)
-		Dim searchRegex As New Text.RegularExpressions.Regex(searchString)
+		Dim searchRegex As New System.Text.RegularExpressions.Regex(searchString)
 		Dim textSearch As New DocumentTextSearch(document)
 
 		Dim allRanges As New List(Of TextRange)
@@ -268,7 +268,7 @@ Public Class OutputGeneration
 		_outPut.Document.Selection.Clear()
 
 		Dim searchString As String = SetupRegularExpression(toSearch)
-		Dim searchRegex As New Text.RegularExpressions.Regex(searchString)
+		Dim searchRegex As New System.Text.RegularExpressions.Regex(searchString)
 		Dim textSearch As New DocumentTextSearch(_outPut.Document)
 
 		Dim allRanges As New List(Of TextRange)
@@ -340,7 +340,7 @@ Public Class OutputGeneration
 			End Select
 
 			Dim searchString As String = SetupRegularExpression(search)
-			Dim searchRegex As New Text.RegularExpressions.Regex(searchString)
+			Dim searchRegex As New System.Text.RegularExpressions.Regex(searchString)
 			Dim textSearch As New DocumentTextSearch(_outPut.Document)
 
 			Dim allRanges As New List(Of TextRange)
@@ -770,7 +770,7 @@ Public Class OutputGeneration
 			fs1.Write(binaryData, 0, binaryData.Length)
 			fs1.Close()
 
-			Dim bm As New Drawing.Bitmap(New MemoryStream(binaryData))
+			Dim bm As New System.Drawing.Bitmap(New MemoryStream(binaryData))
 			If image.Height = 0 Then
 				image.Height = 100
 			End If
@@ -785,7 +785,7 @@ Public Class OutputGeneration
 	End Sub
 
 	Private Function CorrectSize(data As Byte(), currImage As Telerik.Windows.Documents.Model.ImageInline) As Byte()
-		Dim bm As New Drawing.Bitmap(New MemoryStream(data))
+		Dim bm As New System.Drawing.Bitmap(New MemoryStream(data))
 		' A zero height would give a target bitmap with no height, so 100 is used in its place.
 		If currImage.Height < 0.000001 Then
 			currImage.Height = 100
@@ -793,7 +793,7 @@ Public Class OutputGeneration
 		' The bitmap is rendered at twice the placeholder's size. Example: a 150×100 placeholder
 		' gives a 300×200 bitmap. The Double sizes are converted to Integer by VB rounding.
 		bm = ResizeImage(bm, currImage.Width * 2, currImage.Height * 2)
-		Dim converter1 As New Drawing.ImageConverter
+		Dim converter1 As New System.Drawing.ImageConverter
 		Dim retData As Byte() = DirectCast(converter1.ConvertTo(bm, GetType(Byte())), Byte())
 		Return retData
 	End Function
@@ -804,7 +804,7 @@ Public Class OutputGeneration
 	''' </summary>
 	Public Shared Function ResizeImage(bmSource As System.Drawing.Bitmap, TargetWidth As Integer, TargetHeight As Integer) As System.Drawing.Bitmap
 
-		Dim bmDest As Drawing.Bitmap = New Drawing.Bitmap(TargetWidth, TargetHeight, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
+		Dim bmDest As System.Drawing.Bitmap = New System.Drawing.Bitmap(TargetWidth, TargetHeight, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
 
 		Dim nSourceAspectRatio As Double = CDbl(bmSource.Width) / bmSource.Height
 		Dim nDestAspectRatio As Double = CDbl(bmDest.Width) / bmDest.Height
@@ -834,14 +834,14 @@ Public Class OutputGeneration
 
 		End If
 
-		Using g As Drawing.Graphics = Drawing.Graphics.FromImage(bmDest)
+		Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(bmDest)
 
 			With g
-				.CompositingQuality = Drawing.Drawing2D.CompositingQuality.HighQuality
-				.InterpolationMode = Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
-				.PixelOffsetMode = Drawing.Drawing2D.PixelOffsetMode.HighQuality
-				.SmoothingMode = Drawing.Drawing2D.SmoothingMode.AntiAlias
-				.CompositingMode = Drawing.Drawing2D.CompositingMode.SourceOver
+				.CompositingQuality = System.Drawing.Drawing2D.CompositingQuality.HighQuality
+				.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
+				.PixelOffsetMode = System.Drawing.Drawing2D.PixelOffsetMode.HighQuality
+				.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
+				.CompositingMode = System.Drawing.Drawing2D.CompositingMode.SourceOver
 
 				.DrawImage(bmSource, NewX, NewY, NewWidth, NewHeight)
 
@@ -993,7 +993,7 @@ Public Class OutputGeneration
 
 		If String.IsNullOrEmpty(data) Then data = " "
 		Dim searchString As String = SetupRegularExpression(itm)
-		Dim searchRegex As New Text.RegularExpressions.Regex(searchString)
+		Dim searchRegex As New System.Text.RegularExpressions.Regex(searchString)
 		Dim textSearch As New DocumentTextSearch(_outPut.Document)
 		Dim allRanges As New List(Of TextRange)
 		For Each rng As TextRange In textSearch.FindAll(searchRegex.ToString())
@@ -1423,7 +1423,7 @@ Public Class OutputGeneration
 
 
 		Dim searchString As String = SetupRegularExpression(itm1)
-		Dim searchRegex As New Text.RegularExpressions.Regex(searchString)
+		Dim searchRegex As New System.Text.RegularExpressions.Regex(searchString)
 		Dim textSearch As New DocumentTextSearch(_outPut.Document)
 
 		Dim allRanges As New List(Of TextRange)
@@ -1474,7 +1474,7 @@ Public Class OutputGeneration
 			newTable.Borders = New TableBorders(New Telerik.Windows.Documents.Model.Border(1, CType(2, BorderStyle), Windows.Media.Colors.Black))
 
 			Dim searchString As String = SetupRegularExpression(itm1)
-			Dim searchRegex As New Text.RegularExpressions.Regex(searchString)
+			Dim searchRegex As New System.Text.RegularExpressions.Regex(searchString)
 			Dim textSearch As New DocumentTextSearch(_outPut.Document)
 
 			Dim allRanges As New List(Of TextRange)

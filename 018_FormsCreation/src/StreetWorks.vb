@@ -47,6 +47,27 @@ Public Class StreetWorks
     Public Property status_changed_date As String
     Public Property lane_rental_assessment_outcome_id As String
     Public Property lane_rental_assessment_charges_agreed As String
+    Public Property lane_rental_assessment_charge_band As String
+    Public Property lane_rental_assessment_chargeable_days As String
+    Public Property lane_rental_assessment_additional_details As String
+    Public Property permit_reference_number As String
+    Public Property assessment_discount As String
+    Public Property assessment_discount_reason As String
+    Public Property workstream_prefix As String
+    Public Property hs2_in_act_limits As String
+    Public Property hs2_consultation_requested_response_date As String
+    Public Property hs2_highway_exemption As String
+    Public Property hs2_is_consent As String
+    Public Property hs2_is_consultation As String
+    Public Property hs2_acknowledged As String
+    Public Property hs2_acknowledged_date_time As String
+    Public Property ever_modification_requested As String
+    Public Property is_duration_challenged As String
+    Public Property actual_start_date As Date
+    Public Property actual_end_date As Date
+    Public Property revoke_reason As String
+    Public Property reasonable_period_end_date As String
+    Public Property town As String
     ''' <summary>The user the row is assigned to (0 = none yet).</summary>
     Public Property UserId As Integer
     Public Property Username As String

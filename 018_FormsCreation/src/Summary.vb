@@ -9,6 +9,8 @@ Public Class Summary
     Public Property Id As Integer
     Public Property Summary As String
     Public Property Refs As List(Of References)
+    ''' <summary>Ref of the SummaryNumber/SummaryText field that shows this summary.</summary>
+    Public Property ControlRef As String
 
     Public Class References
         Public Sub New()

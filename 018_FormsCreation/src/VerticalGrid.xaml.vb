@@ -622,7 +622,7 @@ Public Class VerticalGrid
             ElseIf item.Value.Type = "time" Then
 
                 Dim timePicker = New RadDateTimePicker
-                timePicker.InputMode = InputMode.DateTimePicker
+                timePicker.InputMode = Telerik.Windows.Controls.InputMode.DateTimePicker
                 timePicker.Cursor = Cursors.Hand
                 timePicker.Width = 150
                 timePicker.Margin = New Thickness(5)
@@ -811,7 +811,7 @@ Public Class VerticalGrid
 
                     expressionString = expressionString.Replace("^", "^")
 
-                    Dim expr As Expression = New Expression(expressionString)
+                    Dim expr As NCalc.Expression = New NCalc.Expression(expressionString)
 
                     For i As Integer = 0 To expressionString.Length - 1
 
@@ -1155,7 +1155,7 @@ Public Class VerticalGrid
 
                     expressionString = uniqueLetters.Aggregate(expressionString, Function(current, para) current.Replace(para, "[" & para & "]"))
 
-                    Dim expr As Expression = New Expression(expressionString)
+                    Dim expr As NCalc.Expression = New NCalc.Expression(expressionString)
 
                     ' The formula is evaluated only when every letter in it has a date or time.
                     ' Otherwise the result keeps its old value and no error is shown.

@@ -342,4 +342,16 @@ Partial Public Class MainWindow
         Return True
     End Function
 
+    ''' <summary>
+    ''' Asks for this designer's stored structure (a subform opened from its tile); the reply goes
+    ''' through GetFormFunctionsComplete to GotFormStructure, which fills the designer.
+    ''' </summary>
+    Public Sub LoadFormStructure()
+        If MainFid = 0 Then Exit Sub
+        serviceAction = FormsCreatorServiceConnector.FormsCreatorSvc.FormMethodForm.GetForm
+        Dim request As New FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass With {.Method = serviceAction, .FormID = MainFid, .ParentFormID = _parentfId, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .Active = True, .CompanyID = Globals.CompanyId}
+        newFormsCreatorService.FormsFunctionsAsync(request)
+        BusyIndicator.IsBusy = True
+    End Sub
+
 End Class

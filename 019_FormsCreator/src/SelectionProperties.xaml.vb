@@ -98,4 +98,13 @@ Public Class SelectionProperties
         If selected < DefaultCombo.Items.Count Then DefaultCombo.SelectedIndex = selected
     End Sub
 
+    Private Sub MyConditionalLogic_OnUnCheckHideControl(sender As Object, e As EventArgs)
+        ShowByDefaultCheckBox.IsChecked = False
+        ShowByDefaultCheckBox.IsEnabled = False
+    End Sub
+
+    Private Sub MyConditionalLogic_OnCheckShowControl(sender As Object, e As EventArgs)
+        ShowByDefaultCheckBox.IsEnabled = True
+    End Sub
+
 End Class

@@ -92,4 +92,13 @@ Public Class Simple
         End If
     End Sub
 
+    Private Sub MyConditionalLogic_OnUnCheckHideControl(sender As Object, e As EventArgs)
+        ShowByDefaultCheckBox.IsChecked = False
+        ShowByDefaultCheckBox.IsEnabled = False
+    End Sub
+
+    Private Sub MyConditionalLogic_OnCheckShowControl(sender As Object, e As EventArgs)
+        ShowByDefaultCheckBox.IsEnabled = True
+    End Sub
+
 End Class

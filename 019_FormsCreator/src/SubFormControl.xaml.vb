@@ -56,6 +56,7 @@ Public Class SubFormControl
         If ForLanguages OrElse _mainWindow Is Nothing OrElse _mainWindow.ContentControl Is Nothing Then Exit Sub
         Dim subDesigner As New MainWindow(MyProperties.MyLabel, SubFid, ParentFid, MainParentID, _mainWindow, _mainWindow.ContentControl, _mainWindow.BreadCrumbStackPanel, Me, _mainWindow.FormProperties.StatusID, Nothing, False, 0, _tag)
         _mainWindow.ContentControl.Content = subDesigner
+        subDesigner.LoadFormStructure()
         Globals.AddBreadCrumb("Subform (" & MyProperties.MyLabel & ")", subDesigner, _mainWindow.BreadCrumbStackPanel, False)
     End Sub
 

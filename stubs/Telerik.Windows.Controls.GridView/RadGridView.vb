@@ -84,6 +84,30 @@ Namespace Telerik.Windows.Controls
 
         Public ReadOnly Property FilterDescriptors As FilterDescriptorCollection
 
+        Public Shared Shadows ReadOnly HeadersVisibilityProperty As DependencyProperty =
+            DependencyProperty.Register("HeadersVisibility", GetType(String), GetType(RadGridView), New PropertyMetadata("All", AddressOf OnHeadersVisibilityChanged))
+
+        ''' <summary>Which headers show: "All", "None", "Row", and "Column" or "Header" for the column headers.</summary>
+        Public Shadows Property HeadersVisibility As String
+            Get
+                Return CStr(GetValue(HeadersVisibilityProperty))
+            End Get
+            Set(value As String)
+                SetValue(HeadersVisibilityProperty, value)
+            End Set
+        End Property
+
+        Private Shared Sub OnHeadersVisibilityChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            Dim value = If(CStr(e.NewValue), "All")
+            Dim headers As DataGridHeadersVisibility
+            If value.Equals("Header", StringComparison.OrdinalIgnoreCase) Then
+                headers = DataGridHeadersVisibility.Column
+            ElseIf Not [Enum].TryParse(value, True, headers) Then
+                headers = DataGridHeadersVisibility.All
+            End If
+            DirectCast(d, DataGrid).HeadersVisibility = headers
+        End Sub
+
         Public Property ShowGroupPanel As Boolean
             Get
                 Return CBool(GetValue(ShowGroupPanelProperty))
@@ -241,10 +265,12 @@ Namespace Telerik.Windows.Controls
         ''' <summary>Applies the look properties that the DataGrid can show: headers, row header, column widths.</summary>
         Private Shared Sub OnLookChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
             Dim grid = DirectCast(d, RadGridView)
-            Dim headers = DataGridHeadersVisibility.None
-            If grid.ShowColumnHeaders Then headers = headers Or DataGridHeadersVisibility.Column
-            If grid.RowIndicatorVisibility = Visibility.Visible Then headers = headers Or DataGridHeadersVisibility.Row
-            grid.HeadersVisibility = headers
+            If e.Property Is ShowColumnHeadersProperty OrElse e.Property Is RowIndicatorVisibilityProperty Then
+                Dim headers = DataGridHeadersVisibility.None
+                If grid.ShowColumnHeaders Then headers = headers Or DataGridHeadersVisibility.Column
+                If grid.RowIndicatorVisibility = Visibility.Visible Then headers = headers Or DataGridHeadersVisibility.Row
+                DirectCast(grid, DataGrid).HeadersVisibility = headers
+            End If
             If e.Property Is AutoDistributeColumnsProperty AndAlso CBool(e.NewValue) Then grid.ColumnWidth = New DataGridLength(1, DataGridLengthUnitType.Star)
             If e.Property Is ColumnHeaderStylesProperty AndAlso e.NewValue IsNot Nothing Then grid.ColumnHeaderStyle = CopyStyle(CType(e.NewValue, Style), GetType(Primitives.DataGridColumnHeader))
             If e.Property Is CellStylesProperty AndAlso e.NewValue IsNot Nothing Then grid.CellStyle = CopyStyle(CType(e.NewValue, Style), GetType(DataGridCell))

@@ -276,6 +276,8 @@ Namespace Telerik.Windows.Controls
             header.SetValue(ContentPresenter.MarginProperty, New Thickness(4, 4, 4, 2))
             root.AppendChild(header)
             root.AppendChild(New FrameworkElementFactory(GetType(ItemsPresenter)))
+            ' The template below is the look; no theme style of the WPF base replaces it.
+            DefaultStyleKeyProperty.OverrideMetadata(GetType(ImageToolsSection), New FrameworkPropertyMetadata(GetType(ImageToolsSection)))
             TemplateProperty.OverrideMetadata(GetType(ImageToolsSection), New FrameworkPropertyMetadata(New ControlTemplate(GetType(ImageToolsSection)) With {.VisualTree = root}))
         End Sub
     End Class

@@ -1,5 +1,5 @@
-' Stand-in for Telerik UI for WPF: RadDatePicker on the WPF DatePicker, and RadDateTimePicker, a TextBox that reads a
-' date and/or time from its text.
+' Stand-in for Telerik UI for WPF: RadDateTimePicker and RadDatePicker (a RadDateTimePicker showing only the date).
+' The date is picked in a WPF DatePicker and the time typed in a TextBox beside it; InputMode shows one or both.
 Imports System.Globalization
 
 Namespace Telerik.Windows.Controls
@@ -10,65 +10,42 @@ Namespace Telerik.Windows.Controls
         DateTimePicker
     End Enum
 
-    Public Class RadDatePicker
-        Inherits DatePicker
-
-        Public Shared ReadOnly IsReadOnlyProperty As DependencyProperty =
-            DependencyProperty.Register("IsReadOnly", GetType(Boolean), GetType(RadDatePicker), New PropertyMetadata(False, AddressOf OnIsReadOnlyChanged))
-
-        ''' <summary>Raised when the selected date changes.</summary>
-        Public Event SelectionChanged As SelectionChangedEventHandler
-
-        Public Property SelectedValue As DateTime?
-            Get
-                Return SelectedDate
-            End Get
-            Set(value As DateTime?)
-                SelectedDate = value
-            End Set
-        End Property
-
-        Public ReadOnly Property DateTimeText As String
-            Get
-                Return Text
-            End Get
-        End Property
-
-        Public Property IsReadOnly As Boolean
-            Get
-                Return CBool(GetValue(IsReadOnlyProperty))
-            End Get
-            Set(value As Boolean)
-                SetValue(IsReadOnlyProperty, value)
-            End Set
-        End Property
-
-        Private Shared Sub OnIsReadOnlyChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
-            Dim picker = DirectCast(d, RadDatePicker)
-            picker.IsHitTestVisible = Not CBool(e.NewValue)
-            picker.Focusable = Not CBool(e.NewValue)
-        End Sub
-
-        Protected Overrides Sub OnSelectedDateChanged(e As SelectionChangedEventArgs)
-            MyBase.OnSelectedDateChanged(e)
-            RaiseEvent SelectionChanged(Me, e)
-        End Sub
-    End Class
-
     Public Class RadDateTimePicker
-        Inherits TextBox
+        Inherits ContentControl
 
         Public Shared ReadOnly SelectedValueProperty As DependencyProperty =
             DependencyProperty.Register("SelectedValue", GetType(DateTime?), GetType(RadDateTimePicker),
                                         New FrameworkPropertyMetadata(Nothing, FrameworkPropertyMetadataOptions.BindsTwoWayByDefault, AddressOf OnSelectedValueChanged))
         Public Shared ReadOnly InputModeProperty As DependencyProperty =
-            DependencyProperty.Register("InputMode", GetType(InputMode), GetType(RadDateTimePicker), New PropertyMetadata(InputMode.DateTimePicker, AddressOf OnInputModeChanged))
+            DependencyProperty.Register("InputMode", GetType(InputMode), GetType(RadDateTimePicker), New PropertyMetadata(InputMode.DateTimePicker, AddressOf OnLookChanged))
         Public Shared ReadOnly DateTimeWatermarkContentProperty As DependencyProperty =
-            DependencyProperty.Register("DateTimeWatermarkContent", GetType(Object), GetType(RadDateTimePicker), New PropertyMetadata(Nothing, AddressOf OnInputModeChanged))
+            DependencyProperty.Register("DateTimeWatermarkContent", GetType(Object), GetType(RadDateTimePicker), New PropertyMetadata(Nothing, AddressOf OnLookChanged))
+        Public Shared ReadOnly IsReadOnlyProperty As DependencyProperty =
+            DependencyProperty.Register("IsReadOnly", GetType(Boolean), GetType(RadDateTimePicker), New PropertyMetadata(False, AddressOf OnLookChanged))
 
-        Private _writing As Boolean
+        Private ReadOnly _datePart As New DatePicker With {.VerticalContentAlignment = VerticalAlignment.Center}
+        Private ReadOnly _timePart As New TextBox With {.VerticalContentAlignment = VerticalAlignment.Center, .MinWidth = 50}
+        Private ReadOnly _layout As New Grid
+        Private _updating As Boolean
 
+        ''' <summary>Raised when the selected value changes.</summary>
         Public Event SelectionChanged As SelectionChangedEventHandler
+        Public Event SelectedDateChanged As EventHandler(Of SelectionChangedEventArgs)
+        ''' <summary>Raised when the shown text changes.</summary>
+        Public Event TextChanged As EventHandler
+
+        Public Sub New()
+            _layout.ColumnDefinitions.Add(New ColumnDefinition With {.Width = New GridLength(1, GridUnitType.Star)})
+            _layout.ColumnDefinitions.Add(New ColumnDefinition With {.Width = New GridLength(1, GridUnitType.Star)})
+            Grid.SetColumn(_timePart, 1)
+            _layout.Children.Add(_datePart)
+            _layout.Children.Add(_timePart)
+            Content = _layout
+            AddHandler _datePart.SelectedDateChanged, AddressOf DatePartChanged
+            AddHandler _timePart.TextChanged, AddressOf TimePartChanged
+            AddHandler _timePart.LostKeyboardFocus, Sub() ShowValue()
+            ApplyLook()
+        End Sub
 
         Public Property SelectedValue As DateTime?
             Get
@@ -79,6 +56,7 @@ Namespace Telerik.Windows.Controls
             End Set
         End Property
 
+        ''' <summary>The date part of the selected value; setting it keeps the time.</summary>
         Public Property SelectedDate As DateTime?
             Get
                 Return If(SelectedValue.HasValue, CType(SelectedValue.Value.Date, DateTime?), Nothing)
@@ -98,9 +76,18 @@ Namespace Telerik.Windows.Controls
             End Set
         End Property
 
+        ''' <summary>The value as shown: date, time or both, as InputMode says.</summary>
         Public ReadOnly Property DateTimeText As String
             Get
-                Return Text
+                If Not SelectedValue.HasValue Then Return ""
+                Select Case InputMode
+                    Case InputMode.TimePicker
+                        Return SelectedValue.Value.ToString("t", CultureInfo.CurrentCulture)
+                    Case InputMode.DatePicker
+                        Return SelectedValue.Value.ToString("d", CultureInfo.CurrentCulture)
+                    Case Else
+                        Return SelectedValue.Value.ToString("g", CultureInfo.CurrentCulture)
+                End Select
             End Get
         End Property
 
@@ -122,64 +109,79 @@ Namespace Telerik.Windows.Controls
             End Set
         End Property
 
-        Private Function Format(value As DateTime) As String
-            Select Case InputMode
-                Case InputMode.TimePicker
-                    Return value.ToString("t", CultureInfo.CurrentCulture)
-                Case InputMode.DatePicker
-                    Return value.ToString("d", CultureInfo.CurrentCulture)
-                Case Else
-                    Return value.ToString("g", CultureInfo.CurrentCulture)
-            End Select
-        End Function
+        Public Property IsReadOnly As Boolean
+            Get
+                Return CBool(GetValue(IsReadOnlyProperty))
+            End Get
+            Set(value As Boolean)
+                SetValue(IsReadOnlyProperty, value)
+            End Set
+        End Property
 
-        Private Sub WriteText()
-            _writing = True
-            Text = If(SelectedValue.HasValue, Format(SelectedValue.Value), "")
-            ToolTip = If(SelectedValue.HasValue, Nothing, DateTimeWatermarkContent)
-            _writing = False
+        Private Shared Sub OnLookChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            DirectCast(d, RadDateTimePicker).ApplyLook()
+        End Sub
+
+        Private Sub ApplyLook()
+            _datePart.Visibility = If(InputMode = InputMode.TimePicker, Visibility.Collapsed, Visibility.Visible)
+            _timePart.Visibility = If(InputMode = InputMode.DatePicker, Visibility.Collapsed, Visibility.Visible)
+            Grid.SetColumnSpan(_datePart, If(InputMode = InputMode.DatePicker, 2, 1))
+            Grid.SetColumn(_timePart, If(InputMode = InputMode.TimePicker, 0, 1))
+            Grid.SetColumnSpan(_timePart, If(InputMode = InputMode.TimePicker, 2, 1))
+            _datePart.IsHitTestVisible = Not IsReadOnly
+            _timePart.IsReadOnly = IsReadOnly
+            _timePart.ToolTip = DateTimeWatermarkContent
+            ShowValue()
+        End Sub
+
+        Private Sub ShowValue()
+            _updating = True
+            _datePart.SelectedDate = SelectedDate
+            If Not _timePart.IsKeyboardFocusWithin Then _timePart.Text = If(SelectedValue.HasValue, SelectedValue.Value.ToString("t", CultureInfo.CurrentCulture), "")
+            _updating = False
+        End Sub
+
+        Private Sub DatePartChanged(sender As Object, e As SelectionChangedEventArgs)
+            e.Handled = True
+            If _updating Then Return
+            SelectedDate = _datePart.SelectedDate
+        End Sub
+
+        ''' <summary>Reads the typed time (on the selected date, or today).</summary>
+        Private Sub TimePartChanged(sender As Object, e As TextChangedEventArgs)
+            If _updating Then Return
+            Dim time As TimeSpan
+            Dim value As DateTime
+            If String.IsNullOrWhiteSpace(_timePart.Text) Then
+                If InputMode = InputMode.TimePicker Then SelectedValue = Nothing
+            ElseIf TimeSpan.TryParse(_timePart.Text, CultureInfo.CurrentCulture, time) Then
+                SelectedTime = time
+            ElseIf DateTime.TryParse(_timePart.Text, CultureInfo.CurrentCulture, DateTimeStyles.NoCurrentDateDefault, value) Then
+                SelectedTime = value.TimeOfDay
+            End If
         End Sub
 
         Private Shared Sub OnSelectedValueChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
             Dim picker = DirectCast(d, RadDateTimePicker)
-            If Not picker.IsKeyboardFocusWithin Then picker.WriteText()
+            picker.ShowValue()
             Dim removed As IList = If(e.OldValue Is Nothing, New Object() {}, New Object() {e.OldValue})
             Dim added As IList = If(e.NewValue Is Nothing, New Object() {}, New Object() {e.NewValue})
-            picker.RaiseSelectionChanged(New SelectionChangedEventArgs(Primitives.Selector.SelectionChangedEvent, removed, added))
+            picker.RaiseChanged(New SelectionChangedEventArgs(Primitives.Selector.SelectionChangedEvent, removed, added))
         End Sub
 
-        Private Sub RaiseSelectionChanged(e As SelectionChangedEventArgs)
+        Private Sub RaiseChanged(e As SelectionChangedEventArgs)
             RaiseEvent SelectionChanged(Me, e)
+            RaiseEvent SelectedDateChanged(Me, e)
+            RaiseEvent TextChanged(Me, EventArgs.Empty)
         End Sub
+    End Class
 
-        Private Shared Sub OnInputModeChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
-            DirectCast(d, RadDateTimePicker).WriteText()
-        End Sub
+    ''' <summary>A RadDateTimePicker that shows only the date.</summary>
+    Public Class RadDatePicker
+        Inherits RadDateTimePicker
 
-        ''' <summary>Reads a date and time, or a time alone (on the selected or today's date).</summary>
-        Protected Overrides Sub OnTextChanged(e As TextChangedEventArgs)
-            MyBase.OnTextChanged(e)
-            If _writing Then Return
-            If String.IsNullOrWhiteSpace(Text) Then
-                SelectedValue = Nothing
-                Return
-            End If
-            Dim time As TimeSpan
-            Dim value As DateTime
-            If InputMode = InputMode.TimePicker AndAlso TimeSpan.TryParse(Text, CultureInfo.CurrentCulture, time) Then
-                SelectedTime = time
-            ElseIf DateTime.TryParse(Text, CultureInfo.CurrentCulture, DateTimeStyles.None, value) Then
-                If InputMode = InputMode.TimePicker Then
-                    SelectedTime = value.TimeOfDay
-                Else
-                    SelectedValue = value
-                End If
-            End If
-        End Sub
-
-        Protected Overrides Sub OnLostKeyboardFocus(e As KeyboardFocusChangedEventArgs)
-            MyBase.OnLostKeyboardFocus(e)
-            WriteText()
+        Shared Sub New()
+            InputModeProperty.OverrideMetadata(GetType(RadDatePicker), New PropertyMetadata(InputMode.DatePicker))
         End Sub
     End Class
 

@@ -59,6 +59,8 @@ Namespace Telerik.Windows.Controls
             content.SetBinding(ContentPresenter.ContentProperty, New Binding("SelectedContent") With {.RelativeSource = RelativeSource.TemplatedParent})
             body.AppendChild(content)
             root.AppendChild(body)
+            ' The template below is the look; no theme style of the WPF base replaces it.
+            DefaultStyleKeyProperty.OverrideMetadata(GetType(RadRibbonView), New FrameworkPropertyMetadata(GetType(RadRibbonView)))
             TemplateProperty.OverrideMetadata(GetType(RadRibbonView), New FrameworkPropertyMetadata(New ControlTemplate(GetType(RadRibbonView)) With {.VisualTree = root}))
         End Sub
 
@@ -121,6 +123,8 @@ Namespace Telerik.Windows.Controls
             layout.AppendChild(header)
             layout.AppendChild(New FrameworkElementFactory(GetType(ItemsPresenter)))
             root.AppendChild(layout)
+            ' The template below is the look; no theme style of the WPF base replaces it.
+            DefaultStyleKeyProperty.OverrideMetadata(GetType(RadRibbonGroup), New FrameworkPropertyMetadata(GetType(RadRibbonGroup)))
             TemplateProperty.OverrideMetadata(GetType(RadRibbonGroup), New FrameworkPropertyMetadata(New ControlTemplate(GetType(RadRibbonGroup)) With {.VisualTree = root}))
             Dim panel As New FrameworkElementFactory(GetType(StackPanel))
             panel.SetValue(StackPanel.OrientationProperty, Orientation.Horizontal)

@@ -61,6 +61,8 @@ Namespace Telerik.Windows.Controls
             panel.AppendChild(bar)
             overlay.AppendChild(panel)
             root.AppendChild(overlay)
+            ' The template below is the look; no theme style of the WPF base replaces it.
+            DefaultStyleKeyProperty.OverrideMetadata(GetType(RadBusyIndicator), New FrameworkPropertyMetadata(GetType(RadBusyIndicator)))
             TemplateProperty.OverrideMetadata(GetType(RadBusyIndicator), New FrameworkPropertyMetadata(New ControlTemplate(GetType(RadBusyIndicator)) With {.VisualTree = root}))
         End Sub
 

@@ -78,7 +78,14 @@ Namespace Telerik.Windows.DragDrop
     Friend Class DragPayload
         Implements IDragPayload
 
+        ''' <summary>Format that marks a data object as a payload made here.</summary>
+        Friend Const Marker As String = "Telerik.Windows.DragDrop.Payload"
+
         Friend ReadOnly Property DataObject As New DataObject()
+
+        Public Sub New()
+            DataObject.SetData(Marker, True)
+        End Sub
 
         Public Sub SetData(format As String, data As Object) Implements IDragPayload.SetData
             DataObject.SetData(format, data)
@@ -142,14 +149,30 @@ Namespace Telerik.Windows.DragDrop
             Dim ui = TryCast(element, UIElement)
             If ui Is Nothing Then Return
             ui.AllowDrop = True
-            AddHandler ui.DragOver, Sub(s, e) handler(s, New DragEventArgs(e))
+            ui.AddHandler(UIElement.DragOverEvent, New System.Windows.DragEventHandler(Sub(s, e)
+                                                                                         AcceptPayload(e)
+                                                                                         handler(s, New DragEventArgs(e))
+                                                                                     End Sub), True)
         End Sub
 
         Public Shared Sub AddDropHandler(element As DependencyObject, handler As DragEventHandler)
             Dim ui = TryCast(element, UIElement)
             If ui Is Nothing Then Return
             ui.AllowDrop = True
-            AddHandler ui.Drop, Sub(s, e) handler(s, New DragEventArgs(e))
+            ui.AddHandler(UIElement.DragEnterEvent, New System.Windows.DragEventHandler(AddressOf AcceptPayload), True)
+            ui.AddHandler(UIElement.DragOverEvent, New System.Windows.DragEventHandler(AddressOf AcceptPayload), True)
+            ui.AddHandler(UIElement.DropEvent, New System.Windows.DragEventHandler(Sub(s, e) handler(s, New DragEventArgs(e))), True)
+        End Sub
+
+        ''' <summary>Lets a payload made here be dropped even on controls (such as text boxes) that refuse data they do not know.</summary>
+        Private Shared Sub AcceptPayload(sender As Object, e As System.Windows.DragEventArgs)
+            AcceptPayload(e)
+        End Sub
+
+        Private Shared Sub AcceptPayload(e As System.Windows.DragEventArgs)
+            If Not e.Data.GetDataPresent(DragPayload.Marker) Then Return
+            e.Effects = If(e.AllowedEffects.HasFlag(DragDropEffects.Copy), DragDropEffects.Copy, e.AllowedEffects)
+            e.Handled = True
         End Sub
 
         Private Shared Sub OnPreviewMouseDown(sender As Object, e As MouseButtonEventArgs)

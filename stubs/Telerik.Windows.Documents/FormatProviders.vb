@@ -14,13 +14,13 @@ Namespace Telerik.Windows.Documents.FormatProviders.Xaml
     Public Class XamlFormatProvider
 
         Public Function Export(document As RadDocument) As String
-            Return DocumentElementXml(document).ToString()
+            Return DocumentElementXml(document).ToString(SaveOptions.DisableFormatting)
         End Function
 
         Public Function Import(input As String) As RadDocument
             Dim document As New RadDocument()
             If String.IsNullOrWhiteSpace(input) Then Return document
-            ReadDocument(XElement.Parse(input), document)
+            ReadDocument(XElement.Parse(input, LoadOptions.PreserveWhitespace), document)
             Return document
         End Function
 
@@ -355,6 +355,8 @@ Namespace Telerik.Windows.Documents.FormatProviders.Html
                                 f.Size = 24 - 2 * (AscW(name(1)) - AscW("1"c))
                             End If
                             formats.Push(f)
+                            ' A paragraph element is a paragraph even when it holds no text.
+                            If name <> "div" Then current()
                         End If
                     Case "br"
                         current()

@@ -20,14 +20,28 @@ Namespace Telerik.Windows.Documents.Layout
         Bottom
     End Enum
 
-    ''' <summary>The laid-out box of a span; here only the span it shows.</summary>
+    ''' <summary>The laid-out box of a document element; here only the element it shows.</summary>
+    Public Class LayoutBox
+
+        Public Sub New(element As Model.DocumentElement)
+            AssociatedDocumentElement = element
+        End Sub
+
+        Public ReadOnly Property AssociatedDocumentElement As Model.DocumentElement
+    End Class
+
     Public Class SpanLayoutBox
+        Inherits LayoutBox
 
         Public Sub New(span As Model.Span)
-            AssociatedSpan = span
+            MyBase.New(span)
         End Sub
 
         Public ReadOnly Property AssociatedSpan As Model.Span
+            Get
+                Return DirectCast(AssociatedDocumentElement, Model.Span)
+            End Get
+        End Property
     End Class
 
 End Namespace
@@ -129,6 +143,15 @@ Namespace Telerik.Windows.Documents.Model
 
     Public MustInherit Class Block
         Inherits DocumentElement
+
+        ''' <summary>The boxes of the block's parts: a paragraph's inlines, a table's rows.</summary>
+        Public ReadOnly Property Children As List(Of LayoutBox)
+            Get
+                Return Parts().Select(Function(part) If(TypeOf part Is Span, New SpanLayoutBox(DirectCast(part, Span)), New LayoutBox(part))).ToList()
+            End Get
+        End Property
+
+        Friend MustOverride Function Parts() As IEnumerable(Of DocumentElement)
     End Class
 
     Public MustInherit Class Inline
@@ -357,11 +380,15 @@ Namespace Telerik.Windows.Documents.Model
 
         Public ReadOnly Property Inlines As DocumentElementCollection(Of Inline)
 
-        Public ReadOnly Property Children As DocumentElementCollection(Of Inline)
+        Public Shadows ReadOnly Property Children As DocumentElementCollection(Of Inline)
             Get
                 Return Inlines
             End Get
         End Property
+
+        Friend Overrides Function Parts() As IEnumerable(Of DocumentElement)
+            Return Inlines
+        End Function
 
         Public Property TextAlignment As RadTextAlignment = RadTextAlignment.Left
         Public Property SpacingAfter As Double
@@ -449,11 +476,15 @@ Namespace Telerik.Windows.Documents.Model
 
         Public ReadOnly Property Rows As DocumentElementCollection(Of TableRow)
 
-        Public ReadOnly Property Children As DocumentElementCollection(Of TableRow)
+        Public Shadows ReadOnly Property Children As DocumentElementCollection(Of TableRow)
             Get
                 Return Rows
             End Get
         End Property
+
+        Friend Overrides Function Parts() As IEnumerable(Of DocumentElement)
+            Return Rows
+        End Function
 
         Public Property Borders As New TableBorders()
         Public Property PreferredWidth As TableWidthUnit
@@ -500,6 +531,15 @@ Namespace Telerik.Windows.Documents.Model
         Public Property VerticalAlignment As RadVerticalAlignment = RadVerticalAlignment.Top
         Public Property PreferredWidth As TableWidthUnit
         Public Property Background As Color = Colors.Transparent
+
+        ''' <summary>The grid column the cell starts in: the column spans of the cells before it in its row.</summary>
+        Public ReadOnly Property GridColumnIndex As Integer
+            Get
+                Dim row = TryCast(Parent, TableRow)
+                If row Is Nothing Then Return 0
+                Return row.Cells.TakeWhile(Function(c) c IsNot Me).Sum(Function(c) c.ColumnSpan)
+            End Get
+        End Property
     End Class
 
     ''' <summary>A header or footer: its own small document.</summary>

@@ -138,6 +138,14 @@ Namespace Telerik.Windows.Documents.Model
             Return found
         End Function
 
+        ''' <summary>The picture or UI element that starts at the offset, if any.</summary>
+        Friend Function ObjectAt(offset As Integer) As Inline
+            For Each piece In Pieces()
+                If piece.Start = offset AndAlso piece.Inline IsNot Nothing AndAlso Not TypeOf piece.Inline Is Span Then Return piece.Inline
+            Next
+            Return Nothing
+        End Function
+
         ''' <summary>Makes sure there is a paragraph to write into.</summary>
         Friend Sub EnsureParagraph()
             If Pieces().Count > 0 Then Return

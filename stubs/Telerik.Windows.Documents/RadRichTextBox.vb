@@ -68,12 +68,15 @@ Namespace Telerik.Windows.Controls
             doc.InsertBlock(doc.CaretPosition.Offset, table)
         End Sub
 
-        ''' <summary>Removes the selection, or else one character before (deletePrevious) or after the caret.</summary>
+        ''' <summary>Removes the selection; else a picture or UI element that starts at the caret (where moving the caret to
+        ''' an element's start puts it); else one character before (deletePrevious) or after the caret.</summary>
         Public Sub Delete(deletePrevious As Boolean)
             Dim doc = Document
             If DeleteSelection(doc) Then Return
             Dim at = doc.CaretPosition.Offset
-            If deletePrevious Then
+            If doc.ObjectAt(at) IsNot Nothing Then
+                doc.DeleteText(at, at + 1)
+            ElseIf deletePrevious Then
                 If at > 0 Then doc.DeleteText(at - 1, at)
             Else
                 doc.DeleteText(at, at + 1)
@@ -236,22 +239,29 @@ Namespace Telerik.Windows.Controls
             Dim offset = 0
             For Each leaf In Leaves(MyBase.Document.Blocks)
                 Dim element = leaf.Item1
-                If TypeOf element Is Flow.Run AndAlso element.ContentStart.CompareTo(pointer) <= 0 AndAlso element.ContentEnd.CompareTo(pointer) >= 0 Then
-                    Return offset + element.ContentStart.GetOffsetToPosition(pointer)
+                If TypeOf element Is Flow.Run Then
+                    If element.ContentStart.CompareTo(pointer) <= 0 AndAlso element.ContentEnd.CompareTo(pointer) >= 0 Then Return offset + element.ContentStart.GetOffsetToPosition(pointer)
+                    If element.ElementStart.CompareTo(pointer) >= 0 Then Return offset
+                ElseIf TypeOf element Is Flow.Paragraph Then
+                    If element.ContentEnd.CompareTo(pointer) >= 0 Then Return offset
+                ElseIf element.ElementStart.CompareTo(pointer) >= 0 Then
+                    Return offset
                 End If
-                If element.ContentStart.CompareTo(pointer) >= 0 Then Return offset
                 offset += leaf.Item2
             Next
             Return Math.Max(0, offset - 1)
         End Function
 
+        ''' <summary>The place in the view of a model offset.</summary>
         Private Function PointerAt(offset As Integer) As Flow.TextPointer
             Dim position = 0
             For Each leaf In Leaves(MyBase.Document.Blocks)
-                If offset <= position + leaf.Item2 AndAlso TypeOf leaf.Item1 Is Flow.Run Then
-                    Return leaf.Item1.ContentStart.GetPositionAtOffset(offset - position)
+                Dim element = leaf.Item1
+                If TypeOf element Is Flow.Run Then
+                    If offset <= position + leaf.Item2 Then Return element.ContentStart.GetPositionAtOffset(offset - position)
+                ElseIf offset <= position Then
+                    Return If(TypeOf element Is Flow.Paragraph, element.ContentEnd, element.ElementStart)
                 End If
-                If offset <= position Then Return leaf.Item1.ContentStart
                 position += leaf.Item2
             Next
             Return MyBase.Document.ContentEnd
@@ -355,7 +365,6 @@ Namespace Telerik.Windows.Controls
                     Dim model = TryCast(inline.Tag, Inline)
                     If model Is Nothing Then
                         Dim element = DirectCast(inline, Flow.InlineUIContainer).Child
-                        Dim picture = TryCast(element, Image)
                         model = New Model.InlineUIContainer(element, If(element Is Nothing, Size.Empty, element.RenderSize))
                     End If
                     target.Add(model)

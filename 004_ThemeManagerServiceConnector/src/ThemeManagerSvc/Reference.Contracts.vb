@@ -189,6 +189,12 @@ Namespace ThemeManagerSvc
         <System.NonSerializedAttribute()>  _
         Private extensionDataField As System.Runtime.Serialization.ExtensionDataObject
         
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private ImageDataField As Byte()
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private ImageNameField As String
+        
         <Global.System.ComponentModel.BrowsableAttribute(false)>  _
         Public Property ExtensionData() As System.Runtime.Serialization.ExtensionDataObject Implements System.Runtime.Serialization.IExtensibleDataObject.ExtensionData
             Get
@@ -196,6 +202,32 @@ Namespace ThemeManagerSvc
             End Get
             Set
                 Me.extensionDataField = value
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property ImageData() As Byte()
+            Get
+                Return Me.ImageDataField
+            End Get
+            Set
+                If (Object.ReferenceEquals(Me.ImageDataField, value) <> true) Then
+                    Me.ImageDataField = value
+                    Me.RaisePropertyChanged("ImageData")
+                End If
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property ImageName() As String
+            Get
+                Return Me.ImageNameField
+            End Get
+            Set
+                If (Object.ReferenceEquals(Me.ImageNameField, value) <> true) Then
+                    Me.ImageNameField = value
+                    Me.RaisePropertyChanged("ImageName")
+                End If
             End Set
         End Property
         
@@ -220,6 +252,9 @@ Namespace ThemeManagerSvc
         <System.NonSerializedAttribute()>  _
         Private extensionDataField As System.Runtime.Serialization.ExtensionDataObject
         
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private SuccessField As Boolean
+        
         <Global.System.ComponentModel.BrowsableAttribute(false)>  _
         Public Property ExtensionData() As System.Runtime.Serialization.ExtensionDataObject Implements System.Runtime.Serialization.IExtensibleDataObject.ExtensionData
             Get
@@ -227,6 +262,19 @@ Namespace ThemeManagerSvc
             End Get
             Set
                 Me.extensionDataField = value
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property Success() As Boolean
+            Get
+                Return Me.SuccessField
+            End Get
+            Set
+                If (Me.SuccessField.Equals(value) <> true) Then
+                    Me.SuccessField = value
+                    Me.RaisePropertyChanged("Success")
+                End If
             End Set
         End Property
         

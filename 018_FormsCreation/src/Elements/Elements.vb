@@ -241,7 +241,7 @@ Namespace Elements
 
         Protected Overrides Function CurrentText() As String
             Dim index = GetChecked()
-            Return If(index < 0, "", CStr(StkPanel.Children.OfType(Of RadioButton)(index).Content))
+            Return If(index < 0, "", CStr(StkPanel.Children.OfType(Of RadioButton).ElementAt(index).Content))
         End Function
     End Class
 
@@ -396,8 +396,12 @@ Namespace Elements
             If Globals.Currencies IsNot Nothing Then CultureSelection.ItemsSource = Globals.Currencies
             Body.Children.Add(TxtContent)
             Body.Children.Add(CultureSelection)
-            AddHandler TxtContent.ValueChanged, Sub() Changed(CurrentText())
-            AddHandler CultureSelection.SelectionChanged, Sub() Changed(CurrentText())
+            AddHandler TxtContent.ValueChanged, Sub() UpdateCalc()
+            AddHandler CultureSelection.SelectionChanged, Sub() UpdateCalc()
+        End Sub
+
+        Public Sub UpdateCalc()
+            Changed(CurrentText())
         End Sub
 
         Protected Overrides Function CurrentText() As String

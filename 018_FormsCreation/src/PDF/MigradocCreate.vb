@@ -73,15 +73,15 @@ Public Class MigradocCreate
         '' Create the form content
         CreateDocument()
         Try
-            Dim renderer As MigraDoc.Rendering.PdfDocumentRenderer
+            Dim renderer As MigraDocCore.Rendering.PdfDocumentRenderer
             ' True selects Unicode text encoding for the rendered PDF.
-            renderer = New MigraDoc.Rendering.PdfDocumentRenderer(True, PdfSharp.Pdf.PdfFontEmbedding.Default)
+            renderer = New MigraDocCore.Rendering.PdfDocumentRenderer(True)
             renderer.Document = _doc
             ' renderer.PdfDocument and its pages exist only after RenderDocument, so the per-page
             ' loop must follow it.
             renderer.RenderDocument()
             ' draw the watermark on each page
-            For Each page As PdfSharp.Pdf.PdfPage In renderer.PdfDocument.Pages
+            For Each page As PdfSharpCore.Pdf.PdfPage In renderer.PdfDocument.Pages
                 DrawWatermarkPerPage(page)
             Next
             renderer.PdfDocument.Save(para)
@@ -695,7 +695,7 @@ Public Class MigradocCreate
             For index As Integer = 0 To ColumnList.Count - 1
                 ' Create a paragraph for title 
                 Dim titleStyle = DirectCast(_section, DocumentObject).Document.Styles.Item("Normal")
-                Dim heightOf As New MigraDoc.DocumentObjectModel.TextMeasurement(titleStyle.Font.Clone())
+                Dim heightOf As New MigraDocCore.DocumentObjectModel.TextMeasurement(PdfSharpCore.Drawing.XGraphics.CreateMeasureContext(New PdfSharpCore.Drawing.XSize(2000, 2000), PdfSharpCore.Drawing.XGraphicsUnit.Point, PdfSharpCore.Drawing.XPageDirection.Downwards), titleStyle.Font.Clone())
                 Dim height As Double = heightOf.MeasureString(ColumnList(index).ColumnHeader, UnitType.Millimeter).Height
                 Dim width As Double = heightOf.MeasureString(ColumnList(index).ColumnHeader, UnitType.Millimeter).Width
                 ' A header wider than its column gets one hyphen, inserted at a position scaled by
@@ -1686,11 +1686,11 @@ Public Class MigradocCreate
 
     Private Sub DrawWatermarkPerPage(ByVal pdfPage As PdfSharpCore.Pdf.PdfPage)
         ' get an XGraphics object for drawing 'beneath' the existing content
-        Dim gfx As PdfSharp.Drawing.XGraphics = PdfSharp.Drawing.XGraphics.FromPdfPage(pdfPage, PdfSharp.Drawing.XGraphicsPdfPageOptions.Prepend)
+        Dim gfx As PdfSharpCore.Drawing.XGraphics = PdfSharpCore.Drawing.XGraphics.FromPdfPage(pdfPage, PdfSharpCore.Drawing.XGraphicsPdfPageOptions.Prepend)
 
         ' measure the size of the watermark text
-        Dim font = New PdfSharp.Drawing.XFont("Arial", 200)
-        Dim size As PdfSharp.Drawing.XSize = gfx.MeasureString("DRAFT", font)
+        Dim font = New PdfSharpCore.Drawing.XFont("Arial", 200)
+        Dim size As PdfSharpCore.Drawing.XSize = gfx.MeasureString("DRAFT", font)
 
         ' calculate a diagonal matrix for lower left to upper right for landscape 
         gfx.TranslateTransform(pdfPage.Width.Value / 2, pdfPage.Height.Value / 2)
@@ -1698,11 +1698,11 @@ Public Class MigradocCreate
         gfx.TranslateTransform(-pdfPage.Width.Value / 2, -pdfPage.Height.Value / 2)
 
         ' set up string formatting
-        Dim format = New PdfSharp.Drawing.XStringFormat()
-        format.Alignment = PdfSharp.Drawing.XStringAlignment.Near
-        format.LineAlignment = PdfSharp.Drawing.XLineAlignment.Near
-        Dim color = PdfSharp.Drawing.XColors.LightGray
-        Dim brush As PdfSharp.Drawing.XBrush = New PdfSharp.Drawing.XSolidBrush(color)
+        Dim format = New PdfSharpCore.Drawing.XStringFormat()
+        format.Alignment = PdfSharpCore.Drawing.XStringAlignment.Near
+        format.LineAlignment = PdfSharpCore.Drawing.XLineAlignment.Near
+        Dim color = PdfSharpCore.Drawing.XColors.LightGray
+        Dim brush As PdfSharpCore.Drawing.XBrush = New PdfSharpCore.Drawing.XSolidBrush(color)
     End Sub
 #End Region
 End Class
