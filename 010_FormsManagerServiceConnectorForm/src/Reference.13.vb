@@ -518,6 +518,9 @@ Partial Public Class Instance
     Private NameField As String
 
     <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+    Private NotesField As String
+
+    <System.Runtime.Serialization.OptionalFieldAttribute()>  _
     Private StatusField As Integer
 
     <Global.System.ComponentModel.BrowsableAttribute(false)>  _
@@ -565,6 +568,19 @@ Partial Public Class Instance
             If (Object.ReferenceEquals(Me.NameField, value) <> true) Then
                 Me.NameField = value
                 Me.RaisePropertyChanged("Name")
+            End If
+        End Set
+    End Property
+
+    <System.Runtime.Serialization.DataMemberAttribute()>  _
+    Public Property Notes() As String
+        Get
+            Return Me.NotesField
+        End Get
+        Set
+            If (Object.ReferenceEquals(Me.NotesField, value) <> true) Then
+                Me.NotesField = value
+                Me.RaisePropertyChanged("Notes")
             End If
         End Set
     End Property

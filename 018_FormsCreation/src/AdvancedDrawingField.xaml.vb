@@ -18,7 +18,7 @@ Imports System.IO
 ''' the font, colour and line width in the application settings.
 ''' </summary>
 Public Class AdvancedDrawingField
-    Private mruManager As MruManager
+    Private mruManager As New MruManager
     Private fileName As String
 
     Public Property MySecurity As Boolean

@@ -123,7 +123,7 @@ Partial Public Class FormClass
 
                                 ' Only visible columns, or the row ID column, feed a summary.
                                 If DbColObj IsNot Nothing AndAlso (DbColObj.ColumnVisible Or DbColObj.ColumnHeader = "Stro_Row_ID") Then
-                                    Dim DbColValue = value.ColumnData.Where(Function(y) y.ColumnHeader = DbColObj.ColumnHeader).SingleOrDefault
+                                    Dim DbColValue = value.ColumnData.Where(Function(y) y.ColumnName = DbColObj.ColumnHeader).SingleOrDefault
                                     RefDbObj.Value = DbColValue.ColumnValue
                                     SetSummaryValue(DbControl, s, RefDbObj, DbColValue.ColumnValue)
                                 End If
@@ -283,8 +283,8 @@ Partial Public Class FormClass
                                 ' matched by Currency; otherwise the rates on the selected items
                                 ' are used as they are.
                                 If ExistingCurrencyDetails IsNot Nothing AndAlso ExistingCurrencyDetails.Count > 0 Then
-                                    getFromCurrency = ExistingCurrencyDetails.Where(Function(item) item.Currency = getFromCurrency.Currency).FirstOrDefault
-                                    getToCurrency = ExistingCurrencyDetails.Where(Function(item) item.Currency = getToCurrency.Currency).FirstOrDefault
+                                    getFromCurrency = ExistingCurrencyDetails.Where(Function(item) item.Code = getFromCurrency.Code).FirstOrDefault
+                                    getToCurrency = ExistingCurrencyDetails.Where(Function(item) item.Code = getToCurrency.Code).FirstOrDefault
                                 End If
 
                                 ' An empty or non-numeric amount counts as zero, so the converted

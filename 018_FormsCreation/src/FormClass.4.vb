@@ -37,8 +37,8 @@ Partial Public Class FormClass
                                     ' ExistingCurrencyDetails entries by CultureName, so the
                                     ' rates come from that list and not from the combo items.
                                     ' A CultureName missing from the list yields Nothing here.
-                                    possSumDifferentCulture = ExistingCurrencyDetails.Where(Function(b) b.CultureName = possSumDifferentCulture.CultureName).FirstOrDefault
-                                    possDifferent = ExistingCurrencyDetails.Where(Function(b) b.CultureName = possDifferent.CultureName).FirstOrDefault
+                                    possSumDifferentCulture = ExistingCurrencyDetails.Where(Function(b) b.Code = possSumDifferentCulture.Code).FirstOrDefault
+                                    possDifferent = ExistingCurrencyDetails.Where(Function(b) b.Code = possDifferent.Code).FirstOrDefault
                                 End If
                                 ' The reference amount is rescaled from its own currency into
                                 ' the summary's currency. For example, 100 at a reference rate

@@ -327,6 +327,7 @@ Public Class FormListItem
         window.Height = 650
         window.WindowStyle = WindowStyle.ToolWindow
         window.WindowStartupLocation = WindowStartupLocation.CenterScreen
+        window.Content = New CreateNotification(Globals.CompanyId, _users, FilledFormData, _instanceDetails)
         window.ShowDialog()
     End Sub
 End Class

@@ -138,6 +138,10 @@ Public Class ConfigGridSimple
         Return result.IsValid
     End Function
 
+    Private Sub FormulaTextBlock_LostFocus(sender As Object, e As RoutedEventArgs) Handles FormulaTextBlock.LostFocus
+        If HasFormulaCheckBox.IsChecked = True Then ValidateCalc()
+    End Sub
+
     Private Sub HasFormulaCheckBox_Unchecked(sender As Object, e As RoutedEventArgs) Handles HasFormulaCheckBox.Unchecked
         FormulaTextBlock.Text = ""
     End Sub

@@ -67,7 +67,9 @@ Public Class EditPreLoadedImageProperties
         Dim MyWindow As Window = New Window With {.Width = 800, .Height = 650, .WindowStartupLocation = WindowStartupLocation.CenterScreen}
         MyWindow.BorderThickness = New Thickness(0)
         MyWindow.Title = "Image Editor"
-        Dim MyEditor As NewImageEditor = New NewImageEditor()
+        ' The image editor window of Forms Creation (018); its editor element is reached by name.
+        Dim MyEditor As FormsCreation.NewImageEditor = New FormsCreation.NewImageEditor()
+        Dim editorUi As Telerik.Windows.Controls.RadImageEditorUI = CType(MyEditor.FindName("ImageEditorUi"), Telerik.Windows.Controls.RadImageEditorUI)
         MyWindow.Content = MyEditor
 
         ' The current image is re-encoded as PNG for the editor, so cancelling the dialog leaves
@@ -81,13 +83,13 @@ Public Class EditPreLoadedImageProperties
             ' The stream is rewound so RadBitmap reads from the start rather than the end written
             ' by Save.
             ms.Position = 0
-            MyEditor.ImageEditorUi.Image = New RadBitmap(ms)
+            editorUi.Image = New RadBitmap(ms)
         End If
         Try
             Dim win = MyWindow.ShowDialog()
             ' ShowDialog returns a nullable Boolean; only an explicit True applies the edit.
             If win = True Then
-                EditImage.Source = MyEditor.ImageEditorUi.ImageEditor.Image.Bitmap
+                EditImage.Source = editorUi.ImageEditor.Image.Bitmap
                 ' The edit exists only on screen until saved, so saving is offered and downloading
                 ' the stored copy is hidden.
                 SaveImageButton.Visibility = Visibility.Visible

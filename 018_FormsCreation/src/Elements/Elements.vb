@@ -245,7 +245,7 @@ Namespace Elements
         End Function
     End Class
 
-    ''' <summary>Shared by the date fields: a date shown for the first time takes its default (today when "default_value" asks for it).</summary>
+    ''' <summary>Shared by the date fields: a date shown for the first time takes the current date/time when the field's DefaultDateTime is set.</summary>
     Public MustInherit Class DateElement
         Inherits ElementBase
         Private _shown As Boolean
@@ -257,8 +257,7 @@ Namespace Elements
         Public Sub SetDateDefaultIfNotBeenShownBefore()
             If _shown Then Return
             _shown = True
-            Dim defaultValue = Setting("default_value").ToLower
-            If defaultValue = "today" OrElse defaultValue = "now" OrElse defaultValue = "true" Then SetToNow()
+            If Setting("DefaultDateTime").ToLower = "true" Then SetToNow()
         End Sub
 
         Protected MustOverride Sub SetToNow()

@@ -42,6 +42,10 @@ Public Class MigradocCreate
     ''' <returns>Path to file.</returns>
     Public Function Create_Document(formClass As FormClass, logo As Byte()) As String
         _formClass = formClass
+        ' MigraDocCore reads image files through an ImageSource implementation chosen once.
+        If MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.ImageSourceImpl Is Nothing Then
+            MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.ImageSourceImpl = New PdfSharpCore.Utils.ImageSharpImageSource(Of SixLabors.ImageSharp.PixelFormats.Rgba32)
+        End If
         Dim pdfPath As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
         ' All output lives under Formation in the user's Documents folder: reports go in Forms,
         ' and logos and exported grid images go in Images.
@@ -198,7 +202,7 @@ Public Class MigradocCreate
         Dim row1 = table.AddRow()
         row1.Cells(0).Format.Alignment = ParagraphAlignment.Right
         If Not String.IsNullOrEmpty(_logo) Then
-            Dim image = row1.Cells(0).AddImage(_logo)
+            Dim image = row1.Cells(0).AddImage(MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.FromFile(_logo))
             '    ' Height and width may be set instead of scale.
             image.Width = "3cm"
             image.LockAspectRatio = True
@@ -1033,12 +1037,12 @@ Public Class MigradocCreate
                     ' pixel width as a plain number, which MigraDoc reads as points, so a
                     ' 300-pixel image becomes 300pt, about 10.6cm wide.
                     If ImageSized.Width > 370 Then
-                        Dim image = row.Cells(1).AddImage(CStr(imageListObj.ImageUrl))
+                        Dim image = row.Cells(1).AddImage(MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.FromFile(CStr(imageListObj.ImageUrl)))
                         '    ' Height and width may be set instead of scale.
                         image.Width = "11cm"
                         image.LockAspectRatio = True
                     Else
-                        Dim image = row.Cells(1).AddImage(CStr(imageListObj.ImageUrl))
+                        Dim image = row.Cells(1).AddImage(MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.FromFile(CStr(imageListObj.ImageUrl)))
                         '    ' Height and width may be set instead of scale.
                         image.Width = ImageSized.Width
                         image.LockAspectRatio = True
@@ -1139,7 +1143,7 @@ Public Class MigradocCreate
 
 
             row.Cells(1).Format.Alignment = ParagraphAlignment.Center
-            Dim image = row.Cells(1).AddImage(path)
+            Dim image = row.Cells(1).AddImage(MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.FromFile(path))
             '    ' Height and width may be set instead of scale.
             image.Width = "11.5cm"
             image.LockAspectRatio = True
@@ -1178,7 +1182,7 @@ Public Class MigradocCreate
 
         ' A signature without an ImageUrl prints "Not provided..." in place of the image.
         If docusign.MyImage.ImageUrl IsNot Nothing Then
-            Dim image = row.Cells(1).AddImage(docusign.MyImage.ImageUrl)
+            Dim image = row.Cells(1).AddImage(MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.FromFile(docusign.MyImage.ImageUrl))
             '    ' Height and width may be set instead of scale.
             image.Width = "11.8cm"
             image.LockAspectRatio = True
@@ -1213,7 +1217,7 @@ Public Class MigradocCreate
         row.Cells(0).VerticalAlignment = Tables.VerticalAlignment.Center
 
         If docusign.MyImageSelected.ImageUrl IsNot Nothing Then
-            Dim image = row.Cells(1).AddImage(docusign.MyImageSelected.ImageUrl)
+            Dim image = row.Cells(1).AddImage(MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.FromFile(docusign.MyImageSelected.ImageUrl))
             '    ' Height and width may be set instead of scale.
             image.Width = "11.8cm"
             image.LockAspectRatio = True
@@ -1406,7 +1410,7 @@ Public Class MigradocCreate
                 If CType(gridItem.GrdContent.Children.Item(index), Windows.Controls.Image).Tag IsNot Nothing Then
                     Dim outputString = CType(CType(gridItem.GrdContent.Children.Item(index), Windows.Controls.Image).Tag, GridImage)
                     If outputString.MyImage.ImageUrl IsNot Nothing Then
-                        Dim image = table.Rows(rowNum).Cells(columnNum).AddImage(CType(CType(gridItem.GrdContent.Children.Item(index), Windows.Controls.Image).Tag, GridImage).MyImage.ImageUrl)
+                        Dim image = table.Rows(rowNum).Cells(columnNum).AddImage(MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.FromFile(CType(CType(gridItem.GrdContent.Children.Item(index), Windows.Controls.Image).Tag, GridImage).MyImage.ImageUrl))
 
                         ' Column width and paddings are subtracted as raw numbers, so they only
                         ' combine correctly when all are in centimetres. With four 4cm grid
@@ -1510,7 +1514,7 @@ Public Class MigradocCreate
                         If Not Directory.Exists(imageFolder) Then Directory.CreateDirectory(imageFolder)
                         Dim imageDir As String = imageFolder & Guid.NewGuid().ToString() & ".png"
                         File.WriteAllBytes(imageDir, pc.ToArray())
-                        Dim imageImg = tableRow.Cells(1).AddImage(imageDir)
+                        Dim imageImg = tableRow.Cells(1).AddImage(MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.FromFile(imageDir))
                         imageImg.Width = "11cm"
 
                         imageImg.LockAspectRatio = True
