@@ -200,16 +200,17 @@ Partial Public Class MainWindow
                 c.option = kl
                 c.rule = Setting(Function() CInt(props.DecimalNumericUpDown.Value), 0)
                 c.hasDefault = Setting(Function() props.IncludeDefault.IsChecked = True, False)
-                If c.hasDefault Then c.default_value = Setting(Function() CStr(props.DefaultTextBox.Text), Nothing)
+                If c.hasDefault Then c.default_value = Setting(Function() CStr(props.DefaultTextBox.Value), Nothing)
             Case "numeric"
                 c.rule = Setting(Function() CInt(props.DecimalNumericUpDown.Value), 0)
                 c.hasDefault = Setting(Function() props.IncludeDefault.IsChecked = True, False)
-                If c.hasDefault Then c.default_value = Setting(Function() CStr(props.DefaultTextBox.Text), Nothing)
+                If c.hasDefault Then c.default_value = Setting(Function() CStr(props.DefaultTextBox.Value), Nothing)
                 c.HasLimits = Setting(Function() props.ChkLimits.IsChecked = True, False)
                 If c.HasLimits Then
-                    c.MiniumumValue = Setting(Function() CDbl(props.MinimumTextBox.Text), 0)
-                    c.MaximumValue = Setting(Function() CDbl(props.MaximumTextBox.Text), 0)
+                    c.MiniumumValue = Setting(Function() CDbl(props.MinimumTextBox.Value), 0)
+                    c.MaximumValue = Setting(Function() CDbl(props.MaximumTextBox.Value), 0)
                 End If
+                c.showGridRow = SetBooleanValue(Setting(Function() props.ShowGridRowCheckbox.IsChecked = True, False))
             Case "lookupDropdown"
                 Dim lookup As New ControlsClass.OptionForLookupDDL
                 c.child = New List(Of ControlsClass.ChildControls)
