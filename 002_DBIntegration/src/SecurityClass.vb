@@ -30,12 +30,12 @@ Public Class SecurityClass
 
     ''' <summary>
     ''' The security data for a service call: the stored passphrase hash as EncryptKey, and as
-    ''' Encrypt the hash of the company id with that key.
+    ''' Encrypt a hash of the shared secret with that key, as the connectors' Globals build theirs.
     ''' </summary>
     Public Shared Function GetSecurity() As DBIntegrationSvc.SecurityClass
         Return New DBIntegrationSvc.SecurityClass With {
             .EncryptKey = securityEncryptKey,
-            .Encrypt = SHA256Hash(FormCreatorCompanyID & securityEncryptKey)
+            .Encrypt = SHA256Hash("Formation" & "YOUR_SHARED_SECRET" & securityEncryptKey)
         }
     End Function
 

@@ -74,13 +74,13 @@ Partial Public Class SubmissionResults
 
                             Dim submission As New DBIntegrationSubmission
                             ' Status and details are written to the grid row object itself.
-                            ' Success only marks it InProgress; the Completed colour appears once
+                            ' Success only marks it Pending; the Completed colour appears once
                             ' the server reports that status.
                             .Details = ReturnInfo.ResultDetails
                             If ReturnInfo.Success Then
-                                .Status = SubmissionStatus.InProgress
+                                .Status = SubmissionStatus.Pending
                             Else
-                                .Status = SubmissionStatus.Error
+                                .Status = SubmissionStatus.Failed
                             End If
                             submission.SubmissionData = submitItem
                             formsManagerService.UpdateIntegrationSubmission(submission, FormsManagerServiceConnector.Globals.SecurityData)

@@ -55,7 +55,7 @@ Public Class DefaultExportDocumentSettings
         Dim documentSvc = DocumentGenerationServiceInstance.GetNewInstance()
         AddHandler documentSvc.GetEnumsCompleted, AddressOf GotEnums
         'This needs to be called regardless of everything else, this data is UI specific and is not client or user dependent
-        documentSvc.GetEnumsAsync()
+        documentSvc.GetEnumsAsync(Globals.SecurityData)
     End Sub
 
     ''' <summary>

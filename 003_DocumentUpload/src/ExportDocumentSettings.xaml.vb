@@ -45,7 +45,7 @@ Public Class ExportDocumentSettings
         ' the busy indicator itself.
         Dim serviceInstance = DocumentGenerationServiceInstance.GetNewInstance
         AddHandler serviceInstance.GetEnumsCompleted, AddressOf GotEnums
-        serviceInstance.GetEnumsAsync()
+        serviceInstance.GetEnumsAsync(DocumentUploadConnector.Globals.SecurityData)
 
         ' This gives the UseDefault binding an object to use until the saved details arrive.
         FileDetails = New FileDetailsClass

@@ -607,12 +607,6 @@ Public Enum FormMethodForm As Integer
     FormStructure = 35
     
     <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    GetData = 36
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    GetDraft = 37
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
     GetEmailDesign = 38
     
     <System.Runtime.Serialization.EnumMemberAttribute()>  _

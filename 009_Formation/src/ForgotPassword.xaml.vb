@@ -52,7 +52,7 @@ UserManagementServiceConnector.UserManagementServiceInstance.GetNewInstance
 
     Private Sub RequestButton_MouseLeftButtonDown(sender As Object, e As MouseButtonEventArgs) Handles RequestButton.MouseLeftButtonUp
         Dim PasswordRequest As New UserManagementServiceConnector.UserManagementSvc.UserClass
-        PasswordRequest.Method = UserManagementServiceConnector.UserManagementSvc.MethodTypeProcedure.PasswordReset
+        PasswordRequest.Method = UserManagementServiceConnector.UserManagementSvc.MethodTypeProcedure.ResetPassword
         PasswordRequest.UserDetail = New UserManagementServiceConnector.UserManagementSvc.PersonalDetails
         PasswordRequest.UserSecurity = New UserManagementServiceConnector.UserManagementSvc.SecurityClass
         PasswordRequest.UserSecurity.Transaction = "njb"
@@ -96,7 +96,7 @@ UserManagementServiceConnector.UserManagementServiceInstance.GetNewInstance
         End If
 
         Dim ChangePassword As New UserManagementServiceConnector.UserManagementSvc.UserClass
-        ChangePassword.Method = UserManagementServiceConnector.UserManagementSvc.MethodTypeProcedure.ForgotPassword
+        ChangePassword.Method = UserManagementServiceConnector.UserManagementSvc.MethodTypeProcedure.ForgotPassword_Reset
         ChangePassword.UserDetail = New UserManagementServiceConnector.UserManagementSvc.PersonalDetails
         ChangePassword.UserSecurity = New UserManagementServiceConnector.UserManagementSvc.SecurityClass
         ChangePassword.UserSecurity.Transaction = "njb"

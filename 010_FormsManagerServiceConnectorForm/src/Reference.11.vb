@@ -366,20 +366,17 @@ Public Enum FormMethodForm
     ViewData = 5
     
     <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    Add = 6
+    Form = 6
     
     <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    Form = 7
+    ChangeInstance = 7
     
     <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    ChangeInstance = 8
+    DELETEINSTANCE = 8
     
     <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    DELETEINSTANCE = 9
+    SAVEINSTANCE = 9
     
     <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    SAVEINSTANCE = 10
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    Save = 11
+    Save = 10
 End Enum

@@ -84,43 +84,7 @@ Public Enum MetaDataDataType As Integer
     DataTableReference = 7
     
     <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    Datetime = 8
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    DropDown = 9
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    LISTBOX = 10
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    MetaDataDataset = 11
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    Textbox = 12
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    date_only = 13
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    date_time = 14
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    gps = 15
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    lookup = 16
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    numeric = 17
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    reference = 18
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    sublevel = 19
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    text = 20
+    LISTBOX = 8
 End Enum
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
@@ -140,25 +104,7 @@ Public Enum MetaDataTypes As Integer
     Item = 3
     
     <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    BuildingMetaData = 4
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    CompanyMetaData = 5
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    Contact = 6
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    Form = 7
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    FormMetaData = 8
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    PersonMetaData = 9
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    [Property] = 10
+    Form = 4
 End Enum
 
 <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
@@ -180,10 +126,4 @@ Public Enum SubmissionStatus As Integer
     ''' </summary>
     <System.Runtime.Serialization.EnumMemberAttribute()>  _
     Failed = 99
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    InProgress = 3
-    
-    <System.Runtime.Serialization.EnumMemberAttribute()>  _
-    [Error] = 4
 End Enum

@@ -230,46 +230,19 @@ Public Class FormInputs
         multiSelect = 7
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        Calculated = 8
+        YesNo = 8
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        CheckBox = 9
+        float = 9
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        Combobox = 10
+        profile = 10
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        DropDownMulti = 11
+        signature = 11
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        DropDownSingle = 12
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        InputBox = 13
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        Number = 14
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        RadioButton = 15
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        YesNo = 16
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        dropdown = 17
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        float = 18
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        profile = 19
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        signature = 20
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        table = 21
+        table = 12
     End Enum
 End Class
 
@@ -568,51 +541,27 @@ Public Class FormProperties
         FilledFormID = 10
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        Building = 11
+        ChangeDate = 11
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        BuildingMeta = 12
+        Comment = 12
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        ChangeDate = 13
+        FormData = 13
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        Comment = 14
+        FormTemplateStatus = 14
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        Company = 15
+        PersonComboBox = 15
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        CompanyMeta = 16
+        Status = 16
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        DateRange = 17
+        Submitter = 17
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        FormData = 18
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        FormSet = 19
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        FormTemplateStatus = 20
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        Person = 21
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        PersonComboBox = 22
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        PersonMeta = 23
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        Status = 24
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        Submitter = 25
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        TemplateName = 26
+        TemplateName = 18
     End Enum
 End Class

@@ -136,7 +136,7 @@ Public Class AdvancedSearch
             For Each row As SearchItemRow In searchItem.CriteriaStackPanel.Children
                 If Not row.SelectedSearchProperty Is Nothing Then
                     ' DateRange rows skip the item and operator check.
-                    If Not row.SelectedSearchProperty.Type = FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.DateRange Then
+                    If Not row.SelectedSearchProperty.Type = FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.Dates Then
                         If row.ItemsBox.SelectedItem Is Nothing Or row.OperatorBox.SelectedItem Is Nothing Then
                             AllChildrenHaveSearchItems = False
                             ' Skips the remaining rows of this item. The flag then stops the outer
@@ -149,9 +149,9 @@ Public Class AdvancedSearch
                 ' as properties.
                 If Not row.SelectedSearchItem Is Nothing Then
                     Select Case row.SelectedSearchItem.MyType
-                        Case FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Checkbox,
-                         FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Combobox,
-                         FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Number,
+                        Case FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Check,
+                         FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Selection,
+                         FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Numeric,
                          FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.YesNo
                             If row.ResultBox.SelectedItem Is Nothing Then
                                 AllChildrenHaveSearchItems = False
@@ -177,14 +177,14 @@ Public Class AdvancedSearch
                                 Else
                                     row.SelectedSearchProperty.UserID = CType(row.UsersCombobox.SelectedItem, SearchItemRow.User).UserID
                                 End If
-                            Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.FormSet
+                            Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.FormSetID
                                 row.SelectedSearchProperty.FormSetID = row.ResultTextBox.Text
                             Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.FilledFormID
                                 row.SelectedSearchProperty.FilledFormID = CInt(row.FilledFormIDBox.Value)
-                            Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.Person,
+                            Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.MetadataPerson,
                              FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.PersonComboBox,
-                             FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.Company,
-                             FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.Building
+                             FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.MetadataCompany,
+                             FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.MetadataBuilding
                                 If row.ResultTextBox.Text = "" Or row.MetaNameTextBox.Text = "" Then
                                     AllChildrenHaveSearchItems = False
                                     GoTo ExitDoNext
@@ -511,16 +511,16 @@ ExitDoNext:
         For Each row As SearchItemRow In seaItem.CriteriaStackPanel.Children
             ' DateRange rows are exempt from the item and operator check. Or evaluates both sides.
             If row.ItemsBox.SelectedItem Is Nothing Or row.OperatorBox.SelectedItem Is Nothing Then
-                If Not row.SelectedSearchProperty.Type = FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.DateRange Then
+                If Not row.SelectedSearchProperty.Type = FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.Dates Then
                     Passed = False
                     Exit For
                 End If
             End If
             If Not row.SelectedSearchItem Is Nothing Then
                 Select Case row.SelectedSearchItem.MyType
-                    Case FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Checkbox,
-                        FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Combobox,
-                        FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Number,
+                    Case FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Check,
+                        FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Selection,
+                        FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Numeric,
                         FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.YesNo
 
                         If row.ResultBox.SelectedItem Is Nothing Then
@@ -548,7 +548,7 @@ ExitDoNext:
                         Else
                             row.SelectedSearchProperty.UserID = CType(row.UsersCombobox.SelectedItem, SearchItemRow.User).UserID
                         End If
-                    Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.FormSet
+                    Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.FormSetID
                         If String.IsNullOrEmpty(row.ResultNumericBox.Value) Then
                             ErrorMessage = "Text missing from one of the text fields."
                             Passed = False
@@ -561,7 +561,7 @@ ExitDoNext:
                             Exit For
                         End If
                         row.SelectedSearchProperty.FilledFormID = CInt(row.FilledFormIDBox.Value)
-                    Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.Person
+                    Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.MetadataPerson
                         If row.ResultTextBox.Text = "" Or row.MetaNameTextBox.Text = "" Then
                             ErrorMessage = "Text missing from the meta name text field."
                             Passed = False
@@ -584,7 +584,7 @@ ExitDoNext:
                             row.SelectedSearchProperty.MetaDataItem.Name = SelectedItem.Name
                             row.SelectedSearchProperty.MetaDataItem.Value = row.ResultTextBox.Text
                         End If
-                    Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.Company
+                    Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.MetadataCompany
                         If row.ResultTextBox.Text = "" Or row.MetaCompanyComboBox.Text = "" Then
                             ErrorMessage = "Text missing from the company text field."
                             Passed = False
@@ -595,7 +595,7 @@ ExitDoNext:
                             row.SelectedSearchProperty.MetaDataItem.Name = SelectedItem.Content
                             row.SelectedSearchProperty.MetaDataItem.Value = row.ResultTextBox.Text
                         End If
-                    Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.Building
+                    Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.MetadataBuilding
                         If row.ResultTextBox.Text = "" Or row.MetaBuildingComboBox.Text = "" Then
                             ErrorMessage = "Text missing from the building text field."
                             Passed = False
@@ -608,7 +608,7 @@ ExitDoNext:
                         End If
                     ' A missing date does not leave the loop either, and the property is still
                     ' added before the caller discards the search.
-                    Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.DateRange
+                    Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.Dates
                         If row.dtTo.SelectedDate Is Nothing Or row.dtFrom.SelectedDate Is Nothing Then
                             ErrorMessage = "Date missing from the selected date range."
                             Passed = False

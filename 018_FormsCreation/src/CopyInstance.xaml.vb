@@ -58,7 +58,7 @@ Public Class CopyInstance
                 ' into the record that gets saved.
                 newContent.MyPerson = _newInstance.person
                 MetaContent.Content = newContent
-            Case MetaDataTypes.Property
+            Case MetaDataTypes.Building
                 Dim newContent As New PropertyM(Nothing, Globals.DefaultInstanceStatusID)
                 newContent.FunctionRow.Height = New GridLength(0)
                 _newInstance.Building.Email = _currInstance.Building.Email
@@ -182,7 +182,7 @@ Public Class CopyInstance
         Dim result As MessageBoxResult = MessageBox.Show("Click 'Yes' to copy the instance details selected", "Save as New Instance", MessageBoxButton.YesNo, MessageBoxImage.Question)
         If (result = MessageBoxResult.Yes) Then
             _newInstance.InstanceDetails.Name = InstanceNameTextBox.Text
-            _newInstance.Method = FormMethodForm.Add
+            _newInstance.Method = FormMethodForm.Insert
             _newInstance.FormDetails = New ObjectModel.ObservableCollection(Of FormsManagerServiceConnector.FormsManagerSvc.FormClass)
             _newInstance.Status = Globals.DefaultInstanceStatusID
             ' Only CopyFormLine controls are ever added to this panel, which is what this cast

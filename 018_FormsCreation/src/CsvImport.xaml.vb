@@ -459,14 +459,14 @@ Public Class CsvImport
                 objFilledForm.FormDetails = New ObservableCollection(Of FormsManagerServiceConnector.FormsManagerSvc.FormClass)
                 objFilledForm.InstanceDetails.Notes = ""
 
-                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType.DropDown, "Zone/Team", fh.promoter_organisation))
+                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType._DropDown, "Zone/Team", fh.promoter_organisation))
                 ' Today's date in the current culture's short format, not a date from the permit.
-                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType.Datetime, "Date", Now.ToShortDateString))
-                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType.Textbox, "Contractor", fh.approved_contractor))
-                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType.Textbox, "End_Date", fh.proposed_end_date))
-                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType.Textbox, "Footway_Closure", fh.footway_closure))
-                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType.Textbox, "Highway_authority", fh.highway_authority))
-                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType.Textbox, "Region", fh.additional_contact))
+                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType._DateTime, "Date", Now.ToShortDateString))
+                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType._Text, "Contractor", fh.approved_contractor))
+                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType._Text, "End_Date", fh.proposed_end_date))
+                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType._Text, "Footway_Closure", fh.footway_closure))
+                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType._Text, "Highway_authority", fh.highway_authority))
+                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType._Text, "Region", fh.additional_contact))
                 ' Street name followed by each of area, town and location description that is not
                 ' Nothing, joined with ", ". An empty string is not Nothing, so it still adds a
                 ' separator.
@@ -482,16 +482,16 @@ Public Class CsvImport
                     location = location & ", " & fh.works_location_description
                 End If
 
-                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType.Textbox, "Location", location))
+                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType._Text, "Location", location))
 
-                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType.Textbox, "Start_Date", fh.proposed_start_date))
-                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType.Textbox, "Traffic_Type", fh.traffic_management_type))
+                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType._Text, "Start_Date", fh.proposed_start_date))
+                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType._Text, "Traffic_Type", fh.traffic_management_type))
                 Dim wrkdesc = fh.works_location
                 If fh.description_of_work IsNot Nothing Then
                     wrkdesc = wrkdesc & ", " & fh.description_of_work
                 End If
-                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType.Textbox, "Works_Description", wrkdesc))
-                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType.Textbox, "Works_Ref", fh.work_reference_number))
+                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType._Text, "Works_Description", wrkdesc))
+                objFilledForm.Item.Add(MakeMdItem(FormsManagerServiceConnector.FormsManagerSvc.MetaDataDataType._Text, "Works_Ref", fh.work_reference_number))
 
                 objFilledForm.FormDetails.Add(New FormsManagerServiceConnector.FormsManagerSvc.FormClass With {
                    .ACTIVE = True,
@@ -516,7 +516,7 @@ Public Class CsvImport
         ' Drop-down items get the fixed region list. Their value is then normalised by substring.
         ' The checks run in order and later matches win, e.g. "South Tyne" first becomes "Tyne &
         ' Wear", then "South Yorkshire".
-        If type.Equals(MetaDataDataType.DropDown) Then
+        If type.Equals(MetaDataDataType._DropDown) Then
             item.Values = New System.Collections.ObjectModel.ObservableCollection(Of String)
             item.Values.Add("Northumberland & County Durham")
             item.Values.Add("Tyne & Wear")

@@ -63,7 +63,7 @@ Partial Public Class DatePicker
             If Not String.IsNullOrEmpty(mditem) Then
                 Try
                     Select Case FormManager.MetaDataType
-                        Case MetaDataTypes.PersonMetaData
+                        Case MetaDataTypes.Person
                             ' Spaces are removed so the caption can match a property name.
                             ' GetProperty matches names case-sensitively, and an unknown name
                             ' leaves the date empty.
@@ -74,19 +74,19 @@ Partial Public Class DatePicker
                                 ' it. The text is parsed with the current culture.
                                 DatePicker.SelectedDate = CDate(pl.GetValue(FormManager.person, Nothing).ToString)
                             End If
-                        Case MetaDataTypes.BuildingMetaData
+                        Case MetaDataTypes.Building
                             mditem = mditem.Replace(" ", "")
                             Dim pl As System.Reflection.PropertyInfo = FormManager.Building.[GetType]().GetProperty(mditem)
                             If pl IsNot Nothing Then
                                 DatePicker.SelectedDate = CDate(pl.GetValue(FormManager.Building, Nothing).ToString)
                             End If
-                        Case MetaDataTypes.CompanyMetaData
+                        Case MetaDataTypes.Company
                             mditem = mditem.Replace(" ", "")
                             Dim pl As System.Reflection.PropertyInfo = FormManager.Company.[GetType]().GetProperty(mditem)
                             If pl IsNot Nothing Then
                                 DatePicker.SelectedDate = CDate(pl.GetValue(FormManager.Company, Nothing).ToString)
                             End If
-                        Case MetaDataTypes.FormMetaData
+                        Case MetaDataTypes.Item
                             ' Items are matched by exact Description, and spaces are not removed
                             ' here. If a matching item's value fails to convert, the error is
                             ' swallowed and the loop tries the next match. The first value that

@@ -280,7 +280,7 @@ Partial Public Class FormClass
                                 getToCurrency = DirectCast(SummaryControl.ItemOption, SummaryNumber).CultureSelection.SelectedItem
 
                                 ' Rates come from the stored currency list when it has entries,
-                                ' matched by Currency; otherwise the rates on the selected items
+                                ' matched by Code; otherwise the rates on the selected items
                                 ' are used as they are.
                                 If ExistingCurrencyDetails IsNot Nothing AndAlso ExistingCurrencyDetails.Count > 0 Then
                                     getFromCurrency = ExistingCurrencyDetails.Where(Function(item) item.Code = getFromCurrency.Code).FirstOrDefault

@@ -34,9 +34,9 @@ Partial Public Class FormClass
 
                                 If ExistingCurrencyDetails IsNot Nothing Then
                                     ' Both selections are swapped for the matching
-                                    ' ExistingCurrencyDetails entries by CultureName, so the
+                                    ' ExistingCurrencyDetails entries by Code, so the
                                     ' rates come from that list and not from the combo items.
-                                    ' A CultureName missing from the list yields Nothing here.
+                                    ' A Code missing from the list yields Nothing here.
                                     possSumDifferentCulture = ExistingCurrencyDetails.Where(Function(b) b.Code = possSumDifferentCulture.Code).FirstOrDefault
                                     possDifferent = ExistingCurrencyDetails.Where(Function(b) b.Code = possDifferent.Code).FirstOrDefault
                                 End If

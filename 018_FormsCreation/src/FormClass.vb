@@ -270,7 +270,7 @@ Partial Public Class FormClass
                     'Gets the item that matches the first word in ListofStuff (case sensitive)
                     Dim ThisItem As ItemClass = Items.Where(Function(ItmClass) ItmClass.ID.ToString.Equals(ListOfStuff.First)).SingleOrDefault
                     ' Keys that match no item are ignored. SingleOrDefault throws if two items
-                    ' share the same Custom name.
+                    ' share the same ID.
                     If ThisItem IsNot Nothing Then
                         ' For a non-subform key, only the last bracket part is used. For example,
                         ' "S_01[2]" splits into "S_01" and "2]", and the item receives "2,"

@@ -319,7 +319,8 @@ Public Class FormListItem
     End Sub
 
     ''' <summary>
-    ''' This opens an empty modal tool window. It blocks until closed.
+    ''' This opens the form's notifications (CreateNotification) in a modal tool window. It blocks
+    ''' until closed.
     ''' </summary>
     Private Sub CmdNotification_OnClick(sender As Object, e As RoutedEventArgs)
         Dim window As New Window

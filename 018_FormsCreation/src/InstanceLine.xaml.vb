@@ -53,7 +53,7 @@ Public Class InstanceLine
                 NewInstance.person.FirstName = CurrInstance.person.FirstName
                 NewInstance.person.LastName = CurrInstance.person.LastName
                 NewInstance.person.Telephone = CurrInstance.person.Telephone
-            Case MetaDataTypes.PROPERTY
+            Case MetaDataTypes.BUILDING
                 NewInstance.Building.Email = CurrInstance.Building.Email
                 NewInstance.Building.Active = CurrInstance.Building.Active
                 NewInstance.Building.AddressLine1 = CurrInstance.Building.AddressLine1
@@ -103,7 +103,7 @@ Public Class InstanceLine
         ' The name is read from the text box at this point, so any rename typed into the row is
         ' applied.
         NewInstance.InstanceDetails.Name = TxtInstanceName.Text
-        NewInstance.Method = FormMethodForm.ADD
+        NewInstance.Method = FormMethodForm.INSERT
         ' This resets FormDetails to empty. The form methods must run after this call, or the
         ' forms they added are lost.
         NewInstance.FormDetails = New ObservableCollection(Of FormsManagerServiceConnector.FormsManagerSvc.FormClass)

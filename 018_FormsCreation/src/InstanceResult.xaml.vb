@@ -57,7 +57,7 @@ Public Class InstanceResult
                     newCompany.MyCompany = e.Result.FilledForms.Company
                     newCompany.FunctionRow.Height = New GridLength(0)
                     MyToolTip.Child = newCompany
-                Case MetaDataTypes.Property
+                Case MetaDataTypes.Building
                     Dim newBuilding = New PropertyM(Nothing, e.Result.FilledForms.Status)
                     newBuilding.MyProperty = e.Result.FilledForms.Building
                     newBuilding.FunctionRow.Height = New GridLength(0)

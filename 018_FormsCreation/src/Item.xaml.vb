@@ -52,27 +52,27 @@ Public Class Item
                 ' receive this flag.
                 _isInstance = True
                 Select Case mdi.Type
-                    Case FormsManagerSvc.MetaDataDataType.date_time
+                    Case FormsManagerSvc.MetaDataDataType._DateTime
                         Dim dateTimeBox As New DateTimeType(ItemStackPanel, _myItem)
                         dateTimeBox.MyItem = mdi
                         ItemStackPanel.Children.Add(dateTimeBox)
 
-                    Case FormsManagerSvc.MetaDataDataType.date_only
+                    Case FormsManagerSvc.MetaDataDataType._Date
                         Dim dateOnly As New DateType(ItemStackPanel, _myItem)
                         dateOnly.MyItem = mdi
                         ItemStackPanel.Children.Add(dateOnly)
 
-                    Case FormsManagerSvc.MetaDataDataType.numeric
+                    Case FormsManagerSvc.MetaDataDataType._Numeric
                         Dim numericBox As New Numeric(ItemStackPanel, _myItem)
                         numericBox.MyItem = mdi
                         ItemStackPanel.Children.Add(numericBox)
 
-                    Case FormsManagerSvc.MetaDataDataType.text
+                    Case FormsManagerSvc.MetaDataDataType._Text
                         Dim textControl As New Text(ItemStackPanel, _myItem)
                         textControl.MyItem = mdi
                         ItemStackPanel.Children.Add(textControl)
 
-                    Case FormsManagerSvc.MetaDataDataType.lookup
+                    Case FormsManagerSvc.MetaDataDataType._DropDown
                         Dim dropDownBox As New DropDown(ItemStackPanel, _myItem)
                         dropDownBox.MyItem = mdi
                         If dropDownBox.MyItem.Values Is Nothing Then
@@ -86,15 +86,15 @@ Public Class Item
                         ItemStackPanel.Children.Add(dropDownBox)
 
 
-                    Case FormsManagerSvc.MetaDataDataType.gps
+                    Case FormsManagerSvc.MetaDataDataType._Gps
                         Dim textControl As New Text(ItemStackPanel, _myItem)
                         textControl.MyItem = mdi
                         ItemStackPanel.Children.Add(textControl)
 
-                    Case FormsManagerSvc.MetaDataDataType.sublevel
+                    Case FormsManagerSvc.MetaDataDataType.DataTable
                         Dim database As New MetaDataTable(ItemStackPanel, _myItem, _isInstance, mdi)
                         ItemStackPanel.Children.Add(database)
-                    Case FormsManagerSvc.MetaDataDataType.reference
+                    Case FormsManagerSvc.MetaDataDataType.DataTableReference
                         Dim databaseReference As New MetaDataReference(ItemStackPanel, _myItem, _isInstance, mdi)
                         databaseReference.MyItem = mdi
                         ItemStackPanel.Children.Add(databaseReference)
@@ -254,7 +254,7 @@ Public Class Item
     Private Sub DateButton_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles DateButton.MouseLeftButtonUp
         ' Dates start at the current time converted to UTC.
         Dim dateOnly As New FormsManagerSvc.MDItem With
-        {.Type = FormsManagerSvc.MetaDataDataType.date_only,
+        {.Type = FormsManagerSvc.MetaDataDataType._Date,
             .Value = Now.ToUniversalTime}
         ' Each add handler appends the item before its control, so the collection and the panel
         ' stay in the same order.
@@ -265,7 +265,7 @@ Public Class Item
 
     Private Sub DateTimeButton_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles DateTimeButton.MouseLeftButtonUp
         Dim dateTimeItem As New FormsManagerSvc.MDItem With
-        {.Type = FormsManagerSvc.MetaDataDataType.date_time,
+        {.Type = FormsManagerSvc.MetaDataDataType._DateTime,
             .Value = Now.ToUniversalTime}
         _myItem.Add(dateTimeItem)
         ItemStackPanel.Children.Add(New DateTimeType(ItemStackPanel, _myItem) With {.MyItem = dateTimeItem})
@@ -275,7 +275,7 @@ Public Class Item
     Private Sub DatabaseButton_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles DatabaseButton.MouseLeftButtonUp
 
         Dim database As New FormsManagerSvc.MDItem With
-        {.Type = FormsManagerSvc.MetaDataDataType.sublevel,
+        {.Type = FormsManagerSvc.MetaDataDataType.DataTable,
             .Value = ""}
 
         _myItem.Add(database)
@@ -286,7 +286,7 @@ Public Class Item
     Private Sub DatabaseReferenceButton_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles DatabaseReferenceButton.MouseLeftButtonUp
 
         Dim database As New FormsManagerSvc.MDItem With
-        {.Type = FormsManagerSvc.MetaDataDataType.reference,
+        {.Type = FormsManagerSvc.MetaDataDataType.DataTableReference,
             .Value = ""}
 
         _myItem.Add(database)
@@ -297,7 +297,7 @@ Public Class Item
 
     Private Sub NumericButton_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles NumericButton.MouseLeftButtonUp
         Dim numericItem As New FormsManagerSvc.MDItem With
-        {.Type = FormsManagerSvc.MetaDataDataType.numeric,
+        {.Type = FormsManagerSvc.MetaDataDataType._Numeric,
             .Value = "0"}
         _myItem.Add(numericItem)
         ItemStackPanel.Children.Add(New Numeric(ItemStackPanel, _myItem) With {.MyItem = numericItem})
@@ -306,7 +306,7 @@ Public Class Item
     Private Sub TextButton_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles TextButton.MouseLeftButtonUp
         ' Text and GPS fields start with no value set.
         Dim textItem As New FormsManagerSvc.MDItem With
-        {.Type = FormsManagerSvc.MetaDataDataType.text}
+        {.Type = FormsManagerSvc.MetaDataDataType._Text}
         _myItem.Add(textItem)
         ItemStackPanel.Children.Add(New Text(ItemStackPanel, _myItem) With {.MyItem = textItem})
 
@@ -314,7 +314,7 @@ Public Class Item
 
     Private Sub GpsButton_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles GpsButton.MouseLeftButtonUp
         Dim gps As New FormsManagerSvc.MDItem With
-        {.Type = FormsManagerSvc.MetaDataDataType.gps}
+        {.Type = FormsManagerSvc.MetaDataDataType._Gps}
         _myItem.Add(gps)
         ItemStackPanel.Children.Add(New Text(ItemStackPanel, _myItem) With {.MyItem = gps})
     End Sub
@@ -323,7 +323,7 @@ Public Class Item
     Private Sub LookupButton_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles LookUpButton.MouseLeftButtonUp
 
         Dim lookup As New FormsManagerSvc.MDItem With
-            {.Type = FormsManagerSvc.MetaDataDataType.lookup}
+            {.Type = FormsManagerSvc.MetaDataDataType._DropDown}
         lookup.Values = New ObservableCollection(Of String)
         ' New lookups start with only the edit entry, matching what the panel keeps on every
         ' lookup list.
@@ -379,29 +379,29 @@ Public Class Item
 
                 Select Case rec.Type
 
-                    Case FormsManagerSvc.MetaDataDataType.date_time
+                    Case FormsManagerSvc.MetaDataDataType._DateTime
                         ' Controls get a reference to the shared collection before the item is
                         ' added to it at the end of the loop.
                         Dim dateTimeBox As New DateTimeType(ItemStackPanel, _myItem)
                         dateTimeBox.MyItem = mdi
                         ItemStackPanel.Children.Add(dateTimeBox)
 
-                    Case FormsManagerSvc.MetaDataDataType.date_only
+                    Case FormsManagerSvc.MetaDataDataType._Date
                         Dim dateOnly As New DateType(ItemStackPanel, _myItem)
                         dateOnly.MyItem = mdi
                         ItemStackPanel.Children.Add(dateOnly)
 
-                    Case FormsManagerSvc.MetaDataDataType.numeric
+                    Case FormsManagerSvc.MetaDataDataType._Numeric
                         Dim numericBox As New Numeric(ItemStackPanel, _myItem)
                         numericBox.MyItem = mdi
                         ItemStackPanel.Children.Add(numericBox)
 
-                    Case FormsManagerSvc.MetaDataDataType.text
+                    Case FormsManagerSvc.MetaDataDataType._Text
                         Dim textControl As New Text(ItemStackPanel, _myItem)
                         textControl.MyItem = mdi
                         ItemStackPanel.Children.Add(textControl)
 
-                    Case FormsManagerSvc.MetaDataDataType.lookup
+                    Case FormsManagerSvc.MetaDataDataType._DropDown
                         Dim dropDownBox As New DropDown(ItemStackPanel, _myItem)
                         dropDownBox.MyItem = mdi
                         If mdi.Values Is Nothing Then
@@ -411,16 +411,16 @@ Public Class Item
                         dropDownBox.MyItem.Values.Add("< Edit .. >")
                         ItemStackPanel.Children.Add(dropDownBox)
 
-                    Case FormsManagerSvc.MetaDataDataType.gps
+                    Case FormsManagerSvc.MetaDataDataType._Gps
                         Dim textControl As New Text(ItemStackPanel, _myItem)
                         textControl.MyItem = mdi
                         ItemStackPanel.Children.Add(textControl)
 
-                    Case FormsManagerSvc.MetaDataDataType.sublevel
+                    Case FormsManagerSvc.MetaDataDataType.DataTable
                         Dim database As New MetaDataTable(ItemStackPanel, _myItem, _isInstance, mdi)
                         ItemStackPanel.Children.Add(database)
 
-                    Case FormsManagerSvc.MetaDataDataType.reference
+                    Case FormsManagerSvc.MetaDataDataType.DataTableReference
                         Dim databaseReference As New MetaDataReference(ItemStackPanel, _myItem, _isInstance, mdi)
                         ItemStackPanel.Children.Add(databaseReference)
 

@@ -48,7 +48,7 @@ Public Class MetaDataReference
             ' The dataset list is a snapshot taken at construction. Datasets added to items later
             ' do not appear in this row.
             For Each metaDataItem As MDItem In items
-                If metaDataItem.Type = MetaDataDataType.MetaDataDataset Then
+                If metaDataItem.Type = MetaDataDataType.DataTable Then
                     _databaseItems.add(metaDataItem)
                 End If
             Next

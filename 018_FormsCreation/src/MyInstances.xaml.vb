@@ -368,11 +368,11 @@ Public Class MyInstances
             Dim instanceclass As InstanceDetails = InstanceGridViews.SelectedItem
             ' A type outside these four leaves the previous details view in place.
             Select Case e.Result.FilledForms.MetaDataType
-                Case FormsManagerSvc.MetaDataTypes.Contact
+                Case FormsManagerSvc.MetaDataTypes.Person
                     Dim personDetails As New Person(Me, instanceclass.Instance.Status)
                     personDetails.MyPerson = e.Result.FilledForms.person
                     MetaContentControl.Content = personDetails
-                Case FormsManagerSvc.MetaDataTypes.property
+                Case FormsManagerSvc.MetaDataTypes.Building
                     Dim myProperty As New PropertyM(Me, instanceclass.Instance.Status)
                     myProperty.MyProperty = e.Result.FilledForms.Building
                     MetaContentControl.Content = myProperty

@@ -227,7 +227,7 @@ Public Class SearchItem
 
             If item.First("type").ToString.Equals("input") Then
                 _formInputs.Add(New FormsManagerSvc.FormInputs With {
-                                .MyType = FormsManagerSvc.FormInputs.Type.InputBox,
+                                .MyType = FormsManagerSvc.FormInputs.Type.Text,
                                 .Id = key,
                                 .FormID = form.FormStrucId,
                                 .Label = If(subLabel.Equals(""), item.First("label"), subLabel & ": " & item.First("label").ToString),
@@ -235,7 +235,7 @@ Public Class SearchItem
                             })
             ElseIf item.First("type").ToString.Equals("checkGroup") Then
                 _formInputs.Add(New FormsManagerSvc.FormInputs With {
-                                .MyType = FormsManagerSvc.FormInputs.Type.CheckBox,
+                                .MyType = FormsManagerSvc.FormInputs.Type.Check,
                                 .Id = key,
                                 .FormID = form.FormStrucId,
                                 .Label = If(subLabel.Equals(""), item.First("label"), subLabel & ": " & item.First("label").ToString),
@@ -248,7 +248,7 @@ Public Class SearchItem
                 _formInputs.Last.SelectionList.Add("true")
             ElseIf item.First("type").ToString.Equals("radioGroup") Then
                 _formInputs.Add(New FormsManagerSvc.FormInputs With {
-                                .MyType = FormsManagerSvc.FormInputs.Type.RadioButton,
+                                .MyType = FormsManagerSvc.FormInputs.Type.Radio,
                                 .Id = key,
                                 .FormID = form.FormStrucId,
                                 .Label = If(subLabel.Equals(""), item.First("label"), subLabel & ": " & item.First("label").ToString),
@@ -262,7 +262,7 @@ Public Class SearchItem
                 Next
             ElseIf item.First("type").ToString.Equals("selectGroup") Then
                 _formInputs.Add(New FormsManagerSvc.FormInputs With {
-                                .MyType = FormsManagerSvc.FormInputs.Type.DropDownSingle,
+                                .MyType = FormsManagerSvc.FormInputs.Type.Selection,
                                 .Id = key,
                                 .FormID = form.FormStrucId,
                                 .Label = If(subLabel.Equals(""), item.First("label"), subLabel & ": " & item.First("label").ToString),
@@ -274,7 +274,7 @@ Public Class SearchItem
                 Next
             ElseIf item.First("type").ToString.Equals("multiSelectGroup") Then
                 _formInputs.Add(New FormsManagerSvc.FormInputs With {
-                                .MyType = FormsManagerSvc.FormInputs.Type.DropDownMulti,
+                                .MyType = FormsManagerSvc.FormInputs.Type.multiSelect,
                                 .Id = key,
                                 .FormID = form.FormStrucId,
                                 .Label = If(subLabel.Equals(""), item.First("label"), subLabel & ": " & item.First("label").ToString),
@@ -302,7 +302,7 @@ Public Class SearchItem
                                 })
             ElseIf item.First("type").ToString.Equals("summarynumeric") Then
                 _formInputs.Add(New FormsManagerSvc.FormInputs With {
-                                .MyType = FormsManagerSvc.FormInputs.Type.Calculated,
+                                .MyType = FormsManagerSvc.FormInputs.Type.NumberSummary,
                                 .Id = key,
                                 .FormID = form.FormStrucId,
                                 .Label = If(subLabel.Equals(""), item.First("label"), subLabel & ": " & item.First("label").ToString),

@@ -70,9 +70,9 @@ Public Class SearchItemRow
         dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.FilledFormID})
         dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.User})
         dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.FormData})
-        dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.PersonMeta})
-        dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.CompanyMeta})
-        dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.BuildingMeta})
+        dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.MetadataPerson})
+        dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.MetadataCompany})
+        dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.MetadataBuilding})
         dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.ChangeDate})
 
 
@@ -111,9 +111,9 @@ Public Class SearchItemRow
         dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.FilledFormID})
         dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.User})
         dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.FormData})
-        dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.PersonMeta})
-        dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.CompanyMeta})
-        dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.BuildingMeta})
+        dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.MetadataPerson})
+        dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.MetadataCompany})
+        dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.MetadataBuilding})
         dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.ChangeDate})
 
 
@@ -156,11 +156,11 @@ Public Class SearchItemRow
                 ItemsBox.SelectedIndex = 4
             Case FormProperties.PropertyType.FormData
                 ItemsBox.SelectedIndex = 5
-            Case FormProperties.PropertyType.PersonMeta
+            Case FormProperties.PropertyType.MetadataPerson
                 ItemsBox.SelectedIndex = 6
-            Case FormProperties.PropertyType.CompanyMeta
+            Case FormProperties.PropertyType.MetadataCompany
                 ItemsBox.SelectedIndex = 7
-            Case FormProperties.PropertyType.BuildingMeta
+            Case FormProperties.PropertyType.MetadataBuilding
                 ItemsBox.SelectedIndex = 8
             Case FormProperties.PropertyType.ChangeDate
                 ItemsBox.SelectedIndex = 9
@@ -202,7 +202,7 @@ Public Class SearchItemRow
 
             Select Case SelectedSearchItem.MyType
                 ' All list-like field types share the dropdown editor, fed from SelectionList.
-                Case FormInputs.Type.dropdown, FormInputs.Type.table, FormInputs.Type.profile, FormInputs.Type.signature
+                Case FormInputs.Type.Selection, FormInputs.Type.table, FormInputs.Type.profile, FormInputs.Type.signature
                     EqualsItem.Visibility = Windows.Visibility.Visible
                     NotEqualsItem.Visibility = Windows.Visibility.Visible
                     ResultBox.Visibility = Windows.Visibility.Visible
@@ -301,14 +301,14 @@ Public Class SearchItemRow
                     ' Metadata property types expect MetaDataItem to be set.
                     MetaNameTextBox.Text = selectedProperty.MetaDataItem.Name
                     ResultTextBox.Text = selectedProperty.MetaDataItem.Value
-                Case FormProperties.PropertyType.PersonMeta
+                Case FormProperties.PropertyType.MetadataPerson
                     OperatorBox.Visibility = Windows.Visibility.Visible
                     MetaDataStackPanel.Visibility = Windows.Visibility.Visible
                     ContainsItem.Visibility = Windows.Visibility.Visible
                     ResultTextBox.Visibility = Windows.Visibility.Visible
                     MetaNameTextBox.Text = selectedProperty.MetaDataItem.Name
                     ResultTextBox.Text = selectedProperty.MetaDataItem.Value
-                Case FormProperties.PropertyType.CompanyMeta
+                Case FormProperties.PropertyType.MetadataCompany
                     OperatorBox.Visibility = Windows.Visibility.Visible
                     MetaDataStackPanel.Visibility = Windows.Visibility.Visible
                     ContainsItem.Visibility = Windows.Visibility.Visible
@@ -316,7 +316,7 @@ Public Class SearchItemRow
                     MetaNameTextBox.Text = selectedProperty.MetaDataItem.Name
                     ResultTextBox.Text = selectedProperty.MetaDataItem.Value
 
-                Case FormProperties.PropertyType.BuildingMeta
+                Case FormProperties.PropertyType.MetadataBuilding
                     OperatorBox.Visibility = Windows.Visibility.Visible
                     MetaDataStackPanel.Visibility = Windows.Visibility.Visible
                     ContainsItem.Visibility = Windows.Visibility.Visible
@@ -424,7 +424,7 @@ Public Class SearchItemRow
             If TypeOf (ItemsBox.SelectedItem) Is FormInputs Then
                 SelectedSearchItem = CType(ItemsBox.SelectedItem, FormInputs)
                 Select Case SelectedSearchItem.MyType
-                    Case FormInputs.Type.dropdown, FormInputs.Type.table, FormInputs.Type.profile, FormInputs.Type.signature
+                    Case FormInputs.Type.Selection, FormInputs.Type.table, FormInputs.Type.profile, FormInputs.Type.signature
                         EqualsItem.Visibility = Windows.Visibility.Visible
                         NotEqualsItem.Visibility = Windows.Visibility.Visible
                         ResultBox.Visibility = Windows.Visibility.Visible
@@ -490,20 +490,20 @@ Public Class SearchItemRow
                         ResultTextBox.Visibility = Windows.Visibility.Visible
                         OperatorBox.Visibility = Windows.Visibility.Visible
                         MetaNameTextBox.Visibility = Windows.Visibility.Visible
-                    Case FormProperties.PropertyType.PersonMeta
+                    Case FormProperties.PropertyType.MetadataPerson
                         MetaDataStackPanel.Visibility = Windows.Visibility.Visible
                         ContainsItem.Visibility = Windows.Visibility.Visible
                         ResultTextBox.Visibility = Windows.Visibility.Visible
                         OperatorBox.Visibility = Windows.Visibility.Visible
                         MetaPersonComboBox.Visibility = Windows.Visibility.Visible
 
-                    Case FormProperties.PropertyType.CompanyMeta
+                    Case FormProperties.PropertyType.MetadataCompany
                         MetaDataStackPanel.Visibility = Windows.Visibility.Visible
                         ContainsItem.Visibility = Windows.Visibility.Visible
                         ResultTextBox.Visibility = Windows.Visibility.Visible
                         OperatorBox.Visibility = Windows.Visibility.Visible
                         MetaCompanyComboBox.Visibility = Windows.Visibility.Visible
-                    Case FormProperties.PropertyType.BuildingMeta
+                    Case FormProperties.PropertyType.MetadataBuilding
                         MetaDataStackPanel.Visibility = Windows.Visibility.Visible
                         ContainsItem.Visibility = Windows.Visibility.Visible
                         ResultTextBox.Visibility = Windows.Visibility.Visible

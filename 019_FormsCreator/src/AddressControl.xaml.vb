@@ -11,6 +11,7 @@ Public Class AddressControl
 
     Public Sub New(sp As RadListBox)
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
         _sp = sp
         ' The property panel shows only the settings that apply to an address. Rows set to zero
         ' height are hidden.

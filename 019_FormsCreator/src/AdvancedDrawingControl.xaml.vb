@@ -11,6 +11,7 @@ Public Class AdvancedDrawingControl
 
     Public Sub New(sp As RadListBox)
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
         _sp = sp
 
         ' Rows set to zero height hide settings that do not apply to an advanced drawing.

@@ -36,6 +36,7 @@ Public Class ConfigrableGridControl
 
         ' This call is required by the designer.
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
 
         '' Add any initialization after the InitializeComponent() call.
         Globals.MainWindow = getMainContent

@@ -103,6 +103,7 @@ Partial Public Class ConfigurableGridProperties
 
     Public Sub New()
         InitializeComponent()
+        LabelTextBox.SetBinding(TextBox.TextProperty, New Binding("MyLabel") With {.Source = Me, .Mode = BindingMode.TwoWay, .UpdateSourceTrigger = UpdateSourceTrigger.PropertyChanged})
 
         ' Icons are loaded from the Images folder under the executable's startup path, not from
         ' embedded resources.

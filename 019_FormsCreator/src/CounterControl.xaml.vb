@@ -20,6 +20,7 @@ Public Class CounterControl
     Public Sub New(sp As RadListBox)
 
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
         _sp = sp
         MyProperties.MyTypeImage.Source = New BitmapImage(New Uri(System.Windows.Forms.Application.StartupPath + "\Images\Creator\Misc\Count.png"))
         MyProperties.TypeTextBlock.Text = "Counter"

@@ -4,6 +4,11 @@ Imports System.ComponentModel
 Public Class CounterProperties
     Implements INotifyPropertyChanged
 
+    Public Sub New()
+        InitializeComponent()
+        LabelTextBox.SetBinding(TextBox.TextProperty, New Binding("MyLabel") With {.Source = Me, .Mode = BindingMode.TwoWay, .UpdateSourceTrigger = UpdateSourceTrigger.PropertyChanged})
+    End Sub
+
     Private _myLabel As String
     Public Property MyLabel() As String
         Get

@@ -20,6 +20,7 @@ Public Class CurrencyFieldControl
     Public Sub New(sp As RadListBox)
 
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
         _sp = sp
         ' Currency allows at most two decimal places.
         MyProperties.DecimalNumericUpDown.Maximum = 2

@@ -4,6 +4,11 @@ Imports System.Windows
 Public Class CurrencyProperties
     Implements INotifyPropertyChanged
 
+    Public Sub New()
+        InitializeComponent()
+        LabelTextBox.SetBinding(TextBox.TextProperty, New Binding("MyLabel") With {.Source = Me, .Mode = BindingMode.TwoWay, .UpdateSourceTrigger = UpdateSourceTrigger.PropertyChanged})
+    End Sub
+
     Private _myLabel As String
 
 #Region "Functions that must be copied from control to control"

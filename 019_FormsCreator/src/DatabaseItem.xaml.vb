@@ -20,6 +20,7 @@ Public Class DatabaseItem
     Public Sub New(sp As RadListBox, datatableID As Integer)
 
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
         _sp = sp
         MyProperties.MyTypeImage.Source = New BitmapImage(New Uri(System.Windows.Forms.Application.StartupPath + "\Images\Creator\Advanced\Database.png"))
         MyProperties.TypeTextBlock.Text = "Database Item"

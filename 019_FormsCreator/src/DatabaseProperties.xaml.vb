@@ -76,6 +76,7 @@ Public Class DatabaseProperties
         ' This initializes all elements in XAML ... Weird, right?
 
         InitializeComponent()
+        LabelTextBox.SetBinding(TextBox.TextProperty, New Binding("MyLabel") With {.Source = Me, .Mode = BindingMode.TwoWay, .UpdateSourceTrigger = UpdateSourceTrigger.PropertyChanged})
 
 
         ' ..  You need this too ..
@@ -179,9 +180,9 @@ Public Class DatabaseProperties
 
     Private Sub SetupRowDataValues()
         For Each myDatarow In currentDataTable.DataTableData
-            ' A row with no Ralviza_RowDeleted value counts as live, and any non-zero value hides
+            ' A row with no Stro_RowDeleted value counts as live, and any non-zero value hides
             ' it.
-            Dim columnOfInterest = myDatarow.ColumnData.Where(Function(myList) myList.ColumnName = "Ralviza_RowDeleted").FirstOrDefault
+            Dim columnOfInterest = myDatarow.ColumnData.Where(Function(myList) myList.ColumnName = "Stro_RowDeleted").FirstOrDefault
             If columnOfInterest Is Nothing OrElse columnOfInterest.ColumnValue = 0 Then
                 Dim myNewRow = DataTableData.NewRow
                 For Each myColumn In myDatarow.ColumnData

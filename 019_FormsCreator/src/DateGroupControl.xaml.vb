@@ -9,6 +9,7 @@ Public Class DateGroupControl
     Property ForLanguages As Boolean
     Public Sub New(ByVal sp As RadListBox)
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
         _sp = sp
         MyProperties.MyTypeImage.Source = New BitmapImage(New Uri(System.Windows.Forms.Application.StartupPath() & "\Images\Creator\Date\Date.png"))
         MyProperties.TypeTextBlock.Text = "Date"

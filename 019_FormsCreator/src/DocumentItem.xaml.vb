@@ -12,6 +12,7 @@ Public Class DocumentItem
     Property ForLanguages As Boolean
     Public Sub New(ByVal sp As RadListBox)
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
         _sp = sp
         ' The panel image and the list icon load the same file from the Images folder under the
         ' executable's directory.

@@ -10,6 +10,11 @@ Imports FormsManagerServiceConnector
 
 Public Class DocumentProperties
     Implements INotifyPropertyChanged
+
+    Public Sub New()
+        InitializeComponent()
+        LabelTextBox.SetBinding(TextBox.TextProperty, New Binding("MyLabel") With {.Source = Me, .Mode = BindingMode.TwoWay, .UpdateSourceTrigger = UpdateSourceTrigger.PropertyChanged})
+    End Sub
     ''' <summary>
     ''' WithEvents lets Uploaded handle UpLoadMediaCompleted for uploads started by this control.
     ''' </summary>

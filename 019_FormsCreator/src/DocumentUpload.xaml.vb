@@ -16,6 +16,7 @@ Public Class DocumentUpload
 #Region "Addact"
     Public Sub New(sp As RadListBox)
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
         _sp = sp
         MyProperties.MyTypeImage.Source = New BitmapImage(New Uri(System.Windows.Forms.Application.StartupPath + "\Images\Creator\Media\FileUpload.png"))
         MyProperties.TypeTextBlock.Text = "Document Upload"

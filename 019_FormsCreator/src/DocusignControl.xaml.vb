@@ -26,6 +26,7 @@ Public Class DocusignControl
 
         ' This call is required by the designer.
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
         _sp = sp
         MyProperties.MyTypeImage.Source = (New BitmapImage(New Uri(Forms.Application.StartupPath + "\Images\Creator\Media\Sign.png")))
         MyProperties.TypeTextBlock.Text = "Signature"

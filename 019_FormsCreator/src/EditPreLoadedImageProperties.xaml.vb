@@ -35,6 +35,7 @@ Public Class EditPreLoadedImageProperties
 
         ' This call is required by the designer.
         InitializeComponent()
+        LabelTextBox.SetBinding(TextBox.TextProperty, New Binding("MyLabel") With {.Source = Me, .Mode = BindingMode.TwoWay, .UpdateSourceTrigger = UpdateSourceTrigger.PropertyChanged})
 
     End Sub
     Public Event PropertyChanged(obj As Object, e As PropertyChangedEventArgs) Implements INotifyPropertyChanged.PropertyChanged
@@ -117,7 +118,7 @@ Public Class EditPreLoadedImageProperties
                 .FileExtension = "png",
                 .UserID = Globals.UserId,
                 .LocationID = MyImageId,
-                .MediaType = MediaTypeMedia.Photo,
+                .MediaType = MediaTypeMedia.PreloadImage,
                 .FrmStrucID = _FormId,
                 .SecurityDetails = FormsManagerServiceConnector.Globals.SecurityData
                                     }
@@ -160,7 +161,7 @@ Public Class EditPreLoadedImageProperties
     Private Sub BtnDownload_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles BtnDownload.MouseLeftButtonUp
         Dim MyNewsocialMediaDetail = New MediaDetails() With {
             .LocationID = MyImageId,
-            .MediaType = MediaTypeMedia.Photo,
+            .MediaType = MediaTypeMedia.PreloadImage,
             .SecurityDetails = FormsManagerServiceConnector.Globals.SecurityData,
             .UserID = Globals.UserId,
             .CompanyID = Globals.CompanyId

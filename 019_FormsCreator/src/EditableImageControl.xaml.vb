@@ -27,6 +27,7 @@ Public Class EditableImageControl
 
         ' This call is required by the designer.
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
         _sp = sp
         _formId = formId
         ' The form id is passed to the panel once, here, and is not updated if the block moves to

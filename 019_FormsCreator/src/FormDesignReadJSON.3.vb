@@ -312,9 +312,7 @@ Partial Public Class FormDesignReadJSON
         calcOptions = CType(itm.First("option"), Newtonsoft.Json.Linq.JObject)
 
 
-        ' label1 is assigned the JProperty itself while label2 and result_label take .Value, so
-        ' these lines differ in what reaches the text box.
-        CalculatorCtrl.MyProperties.FirstTermTextBox.Text = calcOptions.Property("label1")
+        CalculatorCtrl.MyProperties.FirstTermTextBox.Text = calcOptions.Property("label1").Value
         CalculatorCtrl.MyProperties.SecondTermTextBox.Text = calcOptions.Property("label2").Value
         CalculatorCtrl.MyProperties.ResultTextBox.Text = calcOptions.Property("result_label").Value
         ' The saved operation is mapped to a combo index by formControlsObj.GetTypeOfOperation.

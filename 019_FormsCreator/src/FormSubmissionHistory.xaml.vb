@@ -24,6 +24,7 @@ Public Class FormSubmissionHistory
 
         ' This call is required by the designer.
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
         _sp = sp
         MyProperties.MyTypeImage.Source = (New BitmapImage(New Uri(Forms.Application.StartupPath + "\Images\Creator\history.png")))
         MyProperties.TypeTextBlock.Text = "Form History"

@@ -18,6 +18,7 @@ Public Class LookupDropdownControl
     Public Sub New(sp As RadListBox)
         ' This call is required by the designer.
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
 
         ' Add any initialization after the InitializeComponent() call.
         _sp = sp

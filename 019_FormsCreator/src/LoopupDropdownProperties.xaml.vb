@@ -58,6 +58,7 @@ Public Class LoopupDropdownProperties
 
         ' This call is required by the designer.
         InitializeComponent()
+        LabelTextBox.SetBinding(TextBox.TextProperty, New Binding("MyLabel") With {.Source = Me, .Mode = BindingMode.TwoWay, .UpdateSourceTrigger = UpdateSourceTrigger.PropertyChanged})
 
         ' Add any initialization after the InitializeComponent() call.
 

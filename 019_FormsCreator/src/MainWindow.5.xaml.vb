@@ -317,7 +317,7 @@ Partial Public Class MainWindow
         ' each request overwrites just before sending. A second request started before the first
         ' completes makes the first reply go through the second's branch.
         Select Case serviceAction
-            Case FormsCreatorSvc.FormMethodForm.GetForm, FormsCreatorSvc.FormMethodForm.GetDraft, FormsCreatorSvc.FormMethodForm.Add_new_form_from_template
+            Case FormsCreatorSvc.FormMethodForm.GetForm, FormsCreatorSvc.FormMethodForm.ViewDraftData, FormsCreatorSvc.FormMethodForm.Add_new_form_from_template
                 GotFormStructure(sender, e)
             Case FormsCreatorSvc.FormMethodForm.DeleteDraft
                 DraftFormStructureDeleted(sender, e)

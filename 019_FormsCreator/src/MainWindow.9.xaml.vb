@@ -222,7 +222,13 @@ Partial Public Class MainWindow
                 Next
                 c.option = lookup
             Case "document"
-                c.option = New ControlsClass.DocumentDetails With {.DocumentId = props.DocumentId, .DocumentName = props.DocumentName, .Description = Setting(Function() CStr(props.DescriptionTextBox.Text), "")}
+                c.option = New ControlsClass.DocumentDetails With {.DocumentId = props.DocumentId, .DocumentName = props.DocumentName, .Description = Setting(Function() CStr(props.DefaultTextBox.Text), "")}
+            Case "calculator"
+                Dim calc As New ControlsClass.Calc With {.label1 = props.FirstTermTextBox.Text, .label2 = props.SecondTermTextBox.Text, .result_label = props.ResultTextBox.Text, .operation = _formObj.SetTypeOfOperation(props.OperatorComboBox.SelectedIndex)}
+                For Each row As TextBox In props.RowsStackPanel.Children
+                    calc.rows.Add(row.Text)
+                Next
+                c.option = calc
             Case "subform"
                 If Setting(Function() props.cbxClonableSubform.IsChecked = True, False) Then c.type = "clonableSubform"
                 c.option = New ControlsClass.optionList With {.tab_id = CType(content, SubFormControl).SubFid.ToString}
@@ -241,7 +247,7 @@ Partial Public Class MainWindow
                 c.counterCheck = Setting(Function() CInt(props.CounterValue), 0)
             Case "formSubmissionHistory"
                 For Each row As HistoryLine In props.RowsStackPanel.Children
-                    Dim chosen = TryCast(row.CboSelection.SelectedItem, SummaryItem)
+                    Dim chosen = row.selectedItem
                     If chosen Is Nothing Then Continue For
                     c.formSubmissionHistoryItems.Add(chosen.Index + 1)
                     c.formSubmissionHistoryItemsTitles.Add(row.TxtSelection.Text)

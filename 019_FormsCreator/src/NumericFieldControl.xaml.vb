@@ -19,6 +19,7 @@ Public Class NumericFieldControl
     Public Sub New(sp As RadListBox)
         ' This call is required by the designer.
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
 
         ' Add any initialization after the InitializeComponent() call.
         _sp = sp

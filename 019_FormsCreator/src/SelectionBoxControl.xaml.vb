@@ -13,6 +13,7 @@ Partial Public Class SelectionBoxControl
 
     Public Sub New(sp As RadListBox)
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
         _sp = sp
         ' Resolved from the executable's folder, not the working directory.
         MyProperties.MyTypeImage.Source = New BitmapImage(New System.Uri(System.Windows.Forms.Application.StartupPath & "\Images\Creator\Selection\Selection.png"))

@@ -13,6 +13,7 @@ Partial Public Class SketchControl
 
     Public Sub New(sp As RadListBox)
         InitializeComponent()
+        Label.SetBinding(TextBox.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
         _sp = sp
         MyProperties.MyTypeImage.Source = New BitmapImage(New System.Uri(System.Windows.Forms.Application.StartupPath & "\Images\Creator\Media\Sign.png"))
         MyProperties.TypeTextBlock.Text = "Signiture"

@@ -21,6 +21,7 @@ Public Class SubFormControl
 
     Public Sub New(mainWindow As MainWindow, sp As RadListBox, tag As String)
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
         _mainWindow = mainWindow
         _sp = sp
         _tag = tag

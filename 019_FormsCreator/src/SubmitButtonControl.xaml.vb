@@ -19,6 +19,7 @@ Partial Public Class SubmitButtonControl
     Public Sub New(sp As RadListBox)
         MyProperties = New Simple()
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
 
         _sp = sp
 

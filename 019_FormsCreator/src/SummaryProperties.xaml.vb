@@ -32,6 +32,7 @@ Public Class SummaryProperties
 
         ' This call is required by the designer.
         InitializeComponent()
+        LabelTextBox.SetBinding(TextBox.TextProperty, New Binding("MyLabel") With {.Source = Me, .Mode = BindingMode.TwoWay, .UpdateSourceTrigger = UpdateSourceTrigger.PropertyChanged})
 
         ' Add any initialization after the InitializeComponent() call.
 
@@ -397,7 +398,7 @@ Public Class SummaryProperties
     Private Sub SubFormCheck_Checked(sender As Object, e As RoutedEventArgs) Handles SubformCheck.Checked
 
         Dim CurrForm As New FormStructureClass
-        CurrForm.Method = FormMethodForm.GetData
+        CurrForm.Method = FormMethodForm.ViewData
         CurrForm.ParentFormID = 0
         CurrForm.Security = FormsCreatorServiceConnector.Globals.SecurityData
         CurrForm.FormID = MainFormID
@@ -500,7 +501,7 @@ Public Class SummaryProperties
                     Next
 
                     Dim CurrForm As New FormStructureClass
-                    CurrForm.Method = FormMethodForm.GetData
+                    CurrForm.Method = FormMethodForm.ViewData
                     CurrForm.ParentFormID = SubFormId
                     CurrForm.Security = FormsCreatorServiceConnector.Globals.SecurityData
                     CurrForm.FormID = TabId

@@ -19,6 +19,7 @@ Partial Public Class SummaryText
     Public Sub New(sp As RadListBox)
         MyProperties = New SummaryProperties()
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
         _sp = sp
 
         MyProperties.MyTypeImage.Source = New BitmapImage(New Uri(System.Windows.Forms.Application.StartupPath & "\Images\Creator\Summary\TextSummary.png"))

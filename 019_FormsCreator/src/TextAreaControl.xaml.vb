@@ -19,6 +19,7 @@ Partial Public Class TextAreaControl
     Public Sub New(sp As RadListBox)
         MyProperties = New SimpleLargeDefault()
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
 
         _sp = sp
 

@@ -18,6 +18,7 @@ Public Class TextBoxControl
 #Region "Addact"
     Public Sub New(sp As RadListBox)
         InitializeComponent()
+        Label.SetBinding(TextBlock.TextProperty, New Binding("MyLabel") With {.Source = MyProperties, .Mode = BindingMode.TwoWay, .TargetNullValue = Label.Text})
         _sp = sp
         ' Zero height hides a settings row and Auto shows it. Rows not set here keep the panel's
         ' own defaults.

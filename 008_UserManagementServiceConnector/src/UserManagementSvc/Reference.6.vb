@@ -311,24 +311,18 @@ Namespace UserManagementSvc
         GroupPermissions = 12
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        PasswordReset = 13
+        ChangePassword = 13
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        ForgotPassword = 14
+        ChangeUserPasswordByAdmin = 14
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        ChangePassword = 15
+        Delete = 15
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        ChangeUserPasswordByAdmin = 16
+        AddOrUpdate = 16
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        Delete = 17
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        AddOrUpdate = 18
-        
-        <System.Runtime.Serialization.EnumMemberAttribute()>  _
-        Recall = 19
+        Recall = 17
     End Enum
 End Namespace

@@ -92,9 +92,30 @@ Namespace Elements
             Me.Security = security
             Me.Required = required
             TxtContent.Text = Setting("default_value")
+            ' A field tied to a metadata item shows the instance's value for it, read-only, as the
+            ' date field (DatePicker) does.
+            If Setting("MetaDataItem") <> "" AndAlso formManager IsNot Nothing Then
+                MetaValue = MetaDataValue(formManager, Setting("MetaDataItem"))
+                TxtContent.Text = MetaValue
+                TxtContent.IsReadOnly = True
+            End If
             Body.Children.Add(TxtContent)
             AddHandler TxtContent.TextChanged, Sub() Changed(TxtContent.Text)
         End Sub
+
+        Private Shared Function MetaDataValue(formManager As FormsManagerServiceConnector.FormsManagerSvc.FormManagerClass, name As String) As String
+            Dim source As Object = Nothing
+            Select Case formManager.MetaDataType
+                Case FormsManagerServiceConnector.FormsManagerSvc.MetaDataTypes.Person : source = formManager.person
+                Case FormsManagerServiceConnector.FormsManagerSvc.MetaDataTypes.Building : source = formManager.Building
+                Case FormsManagerServiceConnector.FormsManagerSvc.MetaDataTypes.Company : source = formManager.Company
+                Case FormsManagerServiceConnector.FormsManagerSvc.MetaDataTypes.Item
+                    Dim item = If(formManager.Item, New ObjectModel.ObservableCollection(Of FormsManagerServiceConnector.FormsManagerSvc.MDItem)).FirstOrDefault(Function(i) i.Description = name)
+                    Return If(item Is Nothing, "", item.Value)
+            End Select
+            Dim prop = If(source Is Nothing, Nothing, source.GetType.GetProperty(name.Replace(" ", "")))
+            Return If(prop Is Nothing, "", CStr(prop.GetValue(source, Nothing)))
+        End Function
 
         Protected Overrides Function CurrentText() As String
             Return TxtContent.Text
@@ -181,7 +202,15 @@ Namespace Elements
     Public Class MultiSelectDropdown
         Inherits ElementBase
         Public ReadOnly ListBoxContent As New RadListBox
-        Public Property SelectedItem As String
+
+        ''' <summary>The captions of the ticked entries (MigradocCreate prints one row each).</summary>
+        Public ReadOnly Property SelectedItem As List(Of String)
+            Get
+                Return (From item As RadListBoxItem In ListBoxContent.Items
+                        Where CType(item.Content, CheckBox).IsChecked = True
+                        Select CStr(CType(item.Content, CheckBox).Content)).ToList
+            End Get
+        End Property
 
         Public Sub New(label As String, itemJson As String, id As Integer, required As Boolean, formTag As String)
             MyBase.New(label, id, itemJson, formTag)
@@ -195,9 +224,7 @@ Namespace Elements
         End Sub
 
         Protected Overrides Function CurrentText() As String
-            Return String.Join(", ", From item As RadListBoxItem In ListBoxContent.Items
-                                     Where CType(item.Content, CheckBox).IsChecked = True
-                                     Select CStr(CType(item.Content, CheckBox).Content))
+            Return String.Join(", ", SelectedItem)
         End Function
     End Class
 
@@ -230,6 +257,16 @@ Namespace Elements
                 AddHandler radio.Click, Sub() Changed(CurrentText())
                 StkPanel.Children.Add(radio)
             Next
+            ' A ticked option cannot be unticked by clicking it, so the options end with a Clear
+            ' button; the PDF gives the options all of StkPanel's children but this last one.
+            Dim clear As New Button With {.Content = "Clear", .HorizontalAlignment = HorizontalAlignment.Left, .Margin = New Thickness(0, 4, 0, 0)}
+            AddHandler clear.Click, Sub()
+                                        For Each radio In StkPanel.Children.OfType(Of RadioButton)
+                                            radio.IsChecked = False
+                                        Next
+                                        Changed(CurrentText())
+                                    End Sub
+            StkPanel.Children.Add(clear)
             Body.Children.Add(StkPanel)
         End Sub
 
@@ -245,7 +282,7 @@ Namespace Elements
         End Function
     End Class
 
-    ''' <summary>Shared by the date fields: a date shown for the first time takes the current date/time when the field's DefaultDateTime is set.</summary>
+    ''' <summary>Shared by the date-time and time fields: a value shown for the first time takes the current date/time when the field's DefaultDateTime is set.</summary>
     Public MustInherit Class DateElement
         Inherits ElementBase
         Private _shown As Boolean
@@ -261,26 +298,11 @@ Namespace Elements
         End Sub
 
         Protected MustOverride Sub SetToNow()
-    End Class
 
-    Public Class DateGroup
-        Inherits DateElement
-        Public ReadOnly DatePicker As New RadDatePicker
-
-        Public Sub New(label As String, required As Boolean, itemJson As String, id As Integer, formManager As FormsManagerServiceConnector.FormsManagerSvc.FormManagerClass, formTag As String)
-            MyBase.New(label, id, itemJson, formTag)
-            Me.Required = required
-            Body.Children.Add(DatePicker)
-            AddHandler DatePicker.SelectedDateChanged, Sub() Changed(CurrentText())
+        ''' <summary>Reports the shown value to the summaries (MainView.SetSummaries, late bound).</summary>
+        Public Sub SetEvent()
+            Summarise(CurrentText())
         End Sub
-
-        Protected Overrides Sub SetToNow()
-            If DatePicker.SelectedDate Is Nothing Then DatePicker.SelectedDate = Date.Today
-        End Sub
-
-        Protected Overrides Function CurrentText() As String
-            Return If(DatePicker.SelectedDate.HasValue, DatePicker.SelectedDate.Value.ToString("dd/MM/yyyy"), "")
-        End Function
     End Class
 
     Public Class DateTimeItem
@@ -325,26 +347,36 @@ Namespace Elements
         End Function
     End Class
 
-    ''' <summary>A date-only field drawn in reports and PDFs.</summary>
-    Public Class DateControl
-        Inherits DateTimeItem
-        Public Sub New(label As String, security As Boolean, required As Boolean, id As Integer, itemJson As String, formTag As String)
-            MyBase.New(label, security, required, id, itemJson, Nothing, formTag)
-            DatePicker.InputMode = InputMode.DatePicker
+    ''' <summary>
+    ''' The date field is DatePicker.xaml. ItemClass builds it as DateGroup; the PDF reads it as
+    ''' DateControl, FormClass as DateItem and ReportControls as DateItemClass, so each name is one
+    ''' step of the same class.
+    ''' </summary>
+    Public Class DateItemClass
+        Inherits FormsCreation.DatePicker
+        Public Sub New(label As String, required As Boolean, itemJson As String, id As Integer, formManager As FormsManagerServiceConnector.FormsManagerSvc.FormManagerClass, formTag As String)
+            MyBase.New(label, required, itemJson, id, formManager, formTag)
         End Sub
     End Class
 
     Public Class DateItem
-        Inherits DateControl
-        Public Sub New(label As String, security As Boolean, required As Boolean, id As Integer, itemJson As String, formTag As String)
-            MyBase.New(label, security, required, id, itemJson, formTag)
+        Inherits DateItemClass
+        Public Sub New(label As String, required As Boolean, itemJson As String, id As Integer, formManager As FormsManagerServiceConnector.FormsManagerSvc.FormManagerClass, formTag As String)
+            MyBase.New(label, required, itemJson, id, formManager, formTag)
         End Sub
     End Class
 
-    Public Class DateItemClass
+    Public Class DateControl
+        Inherits DateItem
+        Public Sub New(label As String, required As Boolean, itemJson As String, id As Integer, formManager As FormsManagerServiceConnector.FormsManagerSvc.FormManagerClass, formTag As String)
+            MyBase.New(label, required, itemJson, id, formManager, formTag)
+        End Sub
+    End Class
+
+    Public Class DateGroup
         Inherits DateControl
-        Public Sub New(label As String, security As Boolean, required As Boolean, id As Integer, itemJson As String, formTag As String)
-            MyBase.New(label, security, required, id, itemJson, formTag)
+        Public Sub New(label As String, required As Boolean, itemJson As String, id As Integer, formManager As FormsManagerServiceConnector.FormsManagerSvc.FormManagerClass, formTag As String)
+            MyBase.New(label, required, itemJson, id, formManager, formTag)
         End Sub
     End Class
 
@@ -393,6 +425,12 @@ Namespace Elements
             Me.Security = security
             Me.Required = required
             If Globals.Currencies IsNot Nothing Then CultureSelection.ItemsSource = Globals.Currencies
+            ' The designer's option names the field's currency (by code) and whether the user may change it.
+            Dim options = If(Settings Is Nothing, Nothing, Settings("option"))
+            If options IsNot Nothing AndAlso options.Type = JTokenType.Object Then
+                If Globals.Currencies IsNot Nothing Then CultureSelection.SelectedItem = Globals.Currencies.FirstOrDefault(Function(c) c.Code = CStr(options("currency")))
+                CultureSelection.IsEnabled = Not "false".Equals(CStr(options("changeCurr")), StringComparison.OrdinalIgnoreCase)
+            End If
             Body.Children.Add(TxtContent)
             Body.Children.Add(CultureSelection)
             AddHandler TxtContent.ValueChanged, Sub() UpdateCalc()
@@ -421,6 +459,12 @@ Namespace Elements
             Me.Security = security
             Me.Required = required
             If Globals.Currencies IsNot Nothing Then CultureSelection.ItemsSource = Globals.Currencies
+            ' With the designer's currency conversion on, the total is shown in the picked currency,
+            ' starting at the default currency (by code).
+            If Setting("currencyConversion").ToLower = "true" Then
+                CultureSelection.Visibility = Visibility.Visible
+                If Globals.Currencies IsNot Nothing Then CultureSelection.SelectedItem = Globals.Currencies.FirstOrDefault(Function(c) c.Code = Setting("defaultCurrency"))
+            End If
             Body.Children.Add(TxtContent)
             Body.Children.Add(CultureSelection)
             AddHandler CultureSelection.SelectionChanged, Sub() RaiseEvent SetSummaryFromCultureChange(FormID)
@@ -521,7 +565,9 @@ Public Class CalculatorItem
             TxtLabel1.Text = If(options("label1"), "").ToString
             TxtLabel2.Text = If(options("label2"), "").ToString
             TxtResultLabel.Text = If(options("result_label"), "").ToString
-            If options("operation") IsNot Nothing Then [Enum].TryParse(options("operation").ToString, True, operation)
+            ' The designer stores the operator sign, "+", "-", "*" or "/", in the order of CalculationType.
+            Dim sign = Array.IndexOf({"+", "-", "*", "/"}, CStr(options("operation")))
+            If sign >= 0 Then operation = CType(sign, CalculationType)
             If TypeOf options("rows") Is JArray Then rows = options("rows").Select(Function(r) r.ToString).ToList
         End If
         If rows.Count = 0 Then rows.Add("")
