@@ -141,10 +141,10 @@ Partial Public Class ConfigurableGrid : Inherits UserControl
                             flag = True
                         ElseIf TypeOf (item) Is RadDatePicker Then
                             Dim stringDate As String
-                            If Not DirectCast(item, RadDatePicker).SelectedDate.HasValue Then
+                            If Not DirectCast(DirectCast(item, RadDatePicker), RadDateTimePicker).SelectedDate.HasValue Then
                                 stringDate = ""
                             Else
-                                Dim mDate = DirectCast(item, RadDatePicker).SelectedDate.Value
+                                Dim mDate = DirectCast(DirectCast(item, RadDatePicker), RadDateTimePicker).SelectedDate.Value
                                 stringDate = mDate.Month & "/" & mDate.Day & "/" & mDate.Year
                             End If
                             input &= stringDate.Replace(",", "") & ","
