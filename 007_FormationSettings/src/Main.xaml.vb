@@ -1,5 +1,4 @@
 Imports System.ComponentModel
-Imports System.Windows.Controls
 Imports UserManagementServiceConnector.UserManagementSvc
 
 ''' <summary>

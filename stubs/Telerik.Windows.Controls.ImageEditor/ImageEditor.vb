@@ -10,8 +10,9 @@ Namespace Telerik.Windows.Media.Imaging
     ''' <summary>A decoded picture.</summary>
     Public Class RadBitmap
 
-        ''' <summary>Decodes the picture in the stream (read in full, so the stream may be closed afterwards).</summary>
+        ''' <summary>Decodes the picture in the stream (read in full from its start, so a stream just written is read whole; it may be closed afterwards).</summary>
         Public Sub New(stream As Stream)
+            If stream.CanSeek Then stream.Position = 0
             Dim image As New BitmapImage()
             image.BeginInit()
             image.CacheOption = BitmapCacheOption.OnLoad

@@ -1,5 +1,5 @@
 ' Stand-in for Telerik UI for WPF: RadTreeView and RadTreeViewItem on the WPF TreeView, with option (check box)
-' elements, a settable SelectedItem, SelectedItems and ExpandAll.
+' elements, a settable SelectedItem, SelectedItems, ExpandAll and dragging of items.
 Imports System.Windows.Automation
 Imports Telerik.Windows
 
@@ -24,7 +24,8 @@ Namespace Telerik.Windows.Controls
         Public Shared ReadOnly ItemsOptionListTypeProperty As DependencyProperty = Register("ItemsOptionListType", GetType(OptionListType), OptionListType.CheckList)
         Public Shared ReadOnly CheckBoxesVisibilityProperty As DependencyProperty = Register("CheckBoxesVisibility", GetType(Visibility), Visibility.Collapsed)
         Public Shared ReadOnly IsTriStateModeProperty As DependencyProperty = Register("IsTriStateMode", GetType(Boolean), False)
-        Public Shared ReadOnly IsDragDropEnabledProperty As DependencyProperty = Register("IsDragDropEnabled", GetType(Boolean), False)
+        Public Shared ReadOnly IsDragDropEnabledProperty As DependencyProperty =
+            DependencyProperty.Register("IsDragDropEnabled", GetType(Boolean), GetType(RadTreeView), New PropertyMetadata(False, AddressOf OnDragDropEnabledChanged))
         Public Shared ReadOnly AllowDragAndDropProperty As DependencyProperty = Register("AllowDragAndDrop", GetType(Boolean), False)
         Public Shared ReadOnly IsDragTooltipEnabledProperty As DependencyProperty = Register("IsDragTooltipEnabled", GetType(Boolean), True)
         Public Shared ReadOnly IsLineEnabledProperty As DependencyProperty = Register("IsLineEnabled", GetType(Boolean), False)
@@ -260,6 +261,29 @@ Namespace Telerik.Windows.Controls
             Return Nothing
         End Function
 
+        Private _dragStart As Point?
+
+        ''' <summary>A tree that drags its items also takes drops.</summary>
+        Private Shared Sub OnDragDropEnabledChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
+            DirectCast(d, UIElement).AllowDrop = CBool(e.NewValue)
+        End Sub
+
+        Protected Overrides Sub OnPreviewMouseLeftButtonDown(e As MouseButtonEventArgs)
+            MyBase.OnPreviewMouseLeftButtonDown(e)
+            _dragStart = If(IsDragDropEnabled, CType(e.GetPosition(Me), Point?), Nothing)
+        End Sub
+
+        ''' <summary>With IsDragDropEnabled, moving the pressed mouse beyond the drag distance drags the selected item.</summary>
+        Protected Overrides Sub OnPreviewMouseMove(e As MouseEventArgs)
+            MyBase.OnPreviewMouseMove(e)
+            If Not _dragStart.HasValue OrElse e.LeftButton <> MouseButtonState.Pressed OrElse SelectedItem Is Nothing Then Return
+            Dim delta = e.GetPosition(Me) - _dragStart.Value
+            If Math.Abs(delta.X) < SystemParameters.MinimumHorizontalDragDistance AndAlso
+               Math.Abs(delta.Y) < SystemParameters.MinimumVerticalDragDistance Then Return
+            _dragStart = Nothing
+            System.Windows.DragDrop.DoDragDrop(Me, New DataObject(SelectedItem), DragDropEffects.Move)
+        End Sub
+
         Protected Overrides Sub OnSelectedItemChanged(e As RoutedPropertyChangedEventArgs(Of Object))
             MyBase.OnSelectedItemChanged(e)
             Dim removed As New List(Of Object)(SelectedItems)
@@ -361,6 +385,13 @@ Namespace Telerik.Windows.Controls
             Set(value As Boolean)
                 SetValue(IsDropAllowedProperty, value)
             End Set
+        End Property
+
+        ''' <summary>The data item this container shows; an item added directly is its own item.</summary>
+        Public ReadOnly Property Item As Object
+            Get
+                Return ItemContainerGeneratorItem(Me)
+            End Get
         End Property
 
         ''' <summary>The item this one sits in, or Nothing at the root.</summary>

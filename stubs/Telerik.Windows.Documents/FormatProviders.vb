@@ -48,7 +48,7 @@ Namespace Telerik.Windows.Documents.FormatProviders.Xaml
                 If table IsNot Nothing Then
                     Dim border = table.Borders.All
                     result.Add(New XElement("Table", New XAttribute("BorderThickness", border.Thickness), New XAttribute("BorderStyle", border.Style),
-                                            New XAttribute("BorderColor", border.Color.ToString()),
+                                            New XAttribute("BorderColor", border.Color.ToString()), TagXml(table),
                                             table.Rows.Select(Function(row) New XElement("TableRow", row.Cells.Select(
                                                 Function(cell) New XElement("TableCell", New XAttribute("ColumnSpan", cell.ColumnSpan), New XAttribute("RowSpan", cell.RowSpan),
                                                                             New XAttribute("TextAlignment", cell.TextAlignment), New XAttribute("VerticalAlignment", cell.VerticalAlignment),
@@ -132,7 +132,7 @@ Namespace Telerik.Windows.Documents.FormatProviders.Xaml
                     Next
                     target.Add(paragraph)
                 ElseIf xb.Name = "Table" Then
-                    Dim table As New Table With {.Borders = New TableBorders(New Border(Number(xb, "BorderThickness"),
+                    Dim table As New Table With {.Tag = Text(xb, "Tag"), .Borders = New TableBorders(New Border(Number(xb, "BorderThickness"),
                         CType([Enum].Parse(GetType(BorderStyle), Text(xb, "BorderStyle")), BorderStyle), ParseColor(Text(xb, "BorderColor"), Colors.Black)))}
                     For Each xr In xb.Elements("TableRow")
                         Dim row As New TableRow()

@@ -241,7 +241,9 @@ Namespace Telerik.Windows.Documents.Model
         Public Sub New()
         End Sub
 
+        ''' <summary>Takes the whole picture in the stream, from its start when the stream can seek.</summary>
         Public Sub New(stream As Stream)
+            If stream.CanSeek Then stream.Position = 0
             Using copy As New MemoryStream()
                 stream.CopyTo(copy)
                 _data = copy.ToArray()

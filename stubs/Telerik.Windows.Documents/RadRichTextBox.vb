@@ -327,6 +327,7 @@ Namespace Telerik.Windows.Controls
                     Dim old = TryCast(flowTable.Tag, Model.Table)
                     Dim table As New Model.Table()
                     If old IsNot Nothing Then
+                        table.Tag = old.Tag
                         table.Borders = old.Borders
                         table.PreferredWidth = old.PreferredWidth
                     End If

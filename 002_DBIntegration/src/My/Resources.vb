@@ -1,5 +1,3 @@
-Imports System.Windows.Media
-
 Namespace My
 
     ''' <summary>
