@@ -56,6 +56,7 @@ Public Class MyCompany
         _companyCredentials = companyCredentials
         _userRole = userRole
         ThisCompany = company
+        Me.DataContext = Me
         ' Setting SelectedIndex raises ComboBox_SelectionChanged, which writes
         ' _thisCompany.Integrated back, so ThisCompany must already be set. The combo item order
         ' (No = 0, Yes = 1) must match the PackageIntegratedType values.

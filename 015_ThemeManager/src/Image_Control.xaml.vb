@@ -26,6 +26,8 @@ Public Class Image_Control
         _companyId = companyId
         _theme = theme
         _userName = myUserName
+        ImageTypeComboBox.ItemsSource = [Enum].GetValues(GetType(ThemeManagerSvc.ImageType))
+        ImageTypeComboBox.SelectedIndex = 0
     End Sub
 
     Private Sub SelectImageBorder_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles SelectImageBorder.MouseLeftButtonUp
@@ -54,7 +56,7 @@ Public Class Image_Control
                 .Username = _userName,
                 .Password = ""
             }
-        Dim request As New ThemeManagerSvc.UploadImageRequest With {.ImageName = ImageNameBox.Text, .ImageData = _imageData}
+        Dim request As New ThemeManagerSvc.UploadImageRequest With {.ImageName = ImageNameBox.Text, .ImageData = _imageData, .ImageType = CType(ImageTypeComboBox.SelectedItem, ThemeManagerSvc.ImageType)}
         newThemeService.UploadImageForThemeAsync(_svcsecurity, request)
     End Sub
 

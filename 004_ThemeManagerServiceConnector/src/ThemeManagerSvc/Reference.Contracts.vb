@@ -195,6 +195,9 @@ Namespace ThemeManagerSvc
         <System.Runtime.Serialization.OptionalFieldAttribute()>  _
         Private ImageNameField As String
         
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private ImageTypeField As ImageType
+        
         <Global.System.ComponentModel.BrowsableAttribute(false)>  _
         Public Property ExtensionData() As System.Runtime.Serialization.ExtensionDataObject Implements System.Runtime.Serialization.IExtensibleDataObject.ExtensionData
             Get
@@ -227,6 +230,19 @@ Namespace ThemeManagerSvc
                 If (Object.ReferenceEquals(Me.ImageNameField, value) <> true) Then
                     Me.ImageNameField = value
                     Me.RaisePropertyChanged("ImageName")
+                End If
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property ImageType() As ImageType
+            Get
+                Return Me.ImageTypeField
+            End Get
+            Set
+                If (Me.ImageTypeField.Equals(value) <> true) Then
+                    Me.ImageTypeField = value
+                    Me.RaisePropertyChanged("ImageType")
                 End If
             End Set
         End Property
