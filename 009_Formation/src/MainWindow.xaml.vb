@@ -744,6 +744,10 @@ Class MainWindow
         CmdCreatorDraftForms.Visibility = Visibility.Visible
         formcreator.GetDrafts()
     End Sub
+    Private Sub CmdCreatorDraftEdit_Click(sender As Object, e As RoutedEventArgs) Handles CmdCreatorDraftEdit.Click
+        Dim formcreator As FormsCreator.Main = CType(MainContentControl.Content, FormsCreator.Main)
+        formcreator.EditForm()
+    End Sub
     Private Sub CmdCreatorDraftDelete_Click(sender As Object, e As RoutedEventArgs) Handles CmdCreatorDraftDelete.Click
         Dim formcreator As FormsCreator.Main = CType(MainContentControl.Content, FormsCreator.Main)
         formcreator.DeleteDraft()

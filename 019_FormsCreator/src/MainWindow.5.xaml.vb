@@ -34,6 +34,7 @@ Partial Public Class MainWindow
             _mainfname = mainfname
             MainFid = mainfId
             _parentfId = parentfId
+            _formDetails = New ControlsClass.FormDetails With {.form_id = mainfId, .form_parent_id = parentfId, .label = mainfname}
             id = 0
             Me.MainParentID = MainParentID
             _areSubformControlsNeeded = getSubForms

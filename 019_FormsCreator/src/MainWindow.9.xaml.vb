@@ -259,7 +259,7 @@ Partial Public Class MainWindow
     End Function
 
     ''' <summary>
-    ''' Builds every field's show/hide and selection rules into _conditions and _myConditionGroups,
+    ''' Builds every field's show/hide, selection and counter rules into _conditions and _myConditionGroups,
     ''' then writes them into the serialized form: each rule under the form field of the control
     ''' that governs it ("Conditional"), and the groups under "conditionGroups". Fails with the
     ''' field's label when a rule is not specified completely.
@@ -300,8 +300,9 @@ Partial Public Class MainWindow
     End Function
 
     ''' <summary>
-    ''' One field's rules: its visibility group (action, default and conditions) and its selection
-    ''' logic, as the grid columns' rules are built in AddConfigConditionalLogic.
+    ''' One field's rules: its visibility group (action, default and conditions), its selection
+    ''' logic and its counter group (action "Counter" on the same conditions), as the grid columns'
+    ''' rules are built in AddConfigConditionalLogic.
     ''' </summary>
     Private Function AddFieldConditions(logic As ConditionalLogic, currId As Double) As Boolean
         If logic.HasVisibilityLogic.IsChecked = True Then
@@ -345,6 +346,14 @@ Partial Public Class MainWindow
                 currConditional.MyConditions.Add(currCondition)
                 rowIndex += 1
             Next
+        End If
+
+        If logic.HasCounterLogic.IsChecked = True Then
+            If logic.TopGroupCondition.OperatorComboBox.SelectedItem Is Nothing Then Return False
+            Dim group = New ConditionGroup With {.ControlId = currId, .ConditionGroupdId = _myConditionGroups.Count, .Action = "Counter", .MyConditions = New ConditionGroup.Conditions}
+            group.MyConditions.operator = CInt(logic.TopGroupCondition.OperatorComboBox.SelectedIndex)
+            If Not AddGroupConditions(logic.TopGroupCondition, _conditions, "Counter", "n/a", currId, group.MyConditions) Then Return False
+            _myConditionGroups.Add(group)
         End If
         Return True
     End Function
