@@ -33,7 +33,7 @@ Public Module FormItemTypes
         ItemTypeList.Add(New ItemTypes("radioGroup", "/Images/Creator/Selection/Radio.png", TagItemType.RadioGroup, False))
         ItemTypeList.Add(New ItemTypes("dateGroup", "/Images/Creator/Date/Date.png", TagItemType.DateGroup, True))
         ItemTypeList.Add(New ItemTypes("datetime", "/Images/Creator/Date/DateTime.png", TagItemType.DateTime, True))
-        ItemTypeList.Add(New ItemTypes("time", "/Images/Creator/Date/Time.png", TagItemType.Time, True))
+        ItemTypeList.Add(New ItemTypes("time", "/Images/Creator/Date/Clock.png", TagItemType.Time, True))
         ItemTypeList.Add(New ItemTypes("password", "/Images/Creator/Advanced/Password.png", TagItemType.Password, True))
         ItemTypeList.Add(New ItemTypes("image", "/Images/Creator/Media/Photo.png", TagItemType.Image, False))
         ItemTypeList.Add(New ItemTypes("editableImage", "/Images/Creator/Media/Photo.png", TagItemType.Image, False))

@@ -243,6 +243,9 @@ Public Class FormInputs
         
         <System.Runtime.Serialization.EnumMemberAttribute()>  _
         table = 12
+        
+        <System.Runtime.Serialization.EnumMemberAttribute()>  _
+        Number = 13
     End Enum
 End Class
 

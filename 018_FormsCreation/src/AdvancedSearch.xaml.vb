@@ -151,7 +151,7 @@ Public Class AdvancedSearch
                     Select Case row.SelectedSearchItem.MyType
                         Case FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Check,
                          FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Selection,
-                         FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Numeric,
+                         FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Number,
                          FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.YesNo
                             If row.ResultBox.SelectedItem Is Nothing Then
                                 AllChildrenHaveSearchItems = False
@@ -520,7 +520,7 @@ ExitDoNext:
                 Select Case row.SelectedSearchItem.MyType
                     Case FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Check,
                         FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Selection,
-                        FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Numeric,
+                        FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.Number,
                         FormsManagerServiceConnector.FormsManagerSvc.FormInputs.Type.YesNo
 
                         If row.ResultBox.SelectedItem Is Nothing Then

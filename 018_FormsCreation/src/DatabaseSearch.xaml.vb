@@ -249,7 +249,7 @@ Public Class DatabaseSearch
     Private Sub btnSelectItem_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles btnSelectItem.MouseDown, btnSelectItem.MouseUp
 
         If grdSelectedItem.SelectedItem IsNot Nothing Then
-            Dim myDataRow As DataRow = grdSelectedItem.SelectedItem
+            Dim myDataRow As DataRow = CType(grdSelectedItem.SelectedItem, DataRowView).Row
             SelectedId = myDataRow.Item("Stro_Row_ID")
             ' The chosen row is copied into a new one-row table with the full schema, so the
             ' caller gets a copy of the row rather than the grid's own row.

@@ -3,6 +3,11 @@
 ''' keeps it between sessions (XmlSerializer) and turns it into a filled form for the chosen user.
 ''' </summary>
 Public Class StreetWorks
+    Implements System.ComponentModel.INotifyPropertyChanged
+    Private _userId As Integer
+    Private _username As String
+    Private _processed As Boolean
+
     Public Property work_reference_number As String
     Public Property street_name As String
     Public Property area_name As String
@@ -70,6 +75,37 @@ Public Class StreetWorks
     Public Property town As String
     ''' <summary>The user the row is assigned to (0 = none yet).</summary>
     Public Property UserId As Integer
+        Get
+            Return _userId
+        End Get
+        Set(value As Integer)
+            _userId = value
+            RaisePropertyChanged("UserId")
+        End Set
+    End Property
+
     Public Property Username As String
+        Get
+            Return _username
+        End Get
+        Set(value As String)
+            _username = value
+            RaisePropertyChanged("Username")
+        End Set
+    End Property
+
     Public Property Processed As Boolean
+        Get
+            Return _processed
+        End Get
+        Set(value As Boolean)
+            _processed = value
+            RaisePropertyChanged("Processed")
+        End Set
+    End Property
+    Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+
+    Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+        RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+    End Sub
 End Class
