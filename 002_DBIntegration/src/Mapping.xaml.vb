@@ -596,6 +596,9 @@ Public Class Mapping
                 ' MappingsList is guaranteed non-null so that New Mapping can add to it.
                 If StructureMap.MappingsList Is Nothing Then StructureMap.MappingsList = New List(Of StructureMap.Mappings)
                 For Each thisItem In StructureMap.MappingsList
+                    ' Read first: UpdateSaveOrder pins the new control to index 0, which the Save
+                    ' Order binding writes back into SaveOrder.
+                    Dim saveOrder As Integer = thisItem.SaveOrder
                     Dim newControl As New MapControl(thisItem, Me)
                     AddHandler newControl.MappingUpdated, AddressOf UpdateCompleteMap
                     stkMapList.Children.Add(newControl)
@@ -603,7 +606,7 @@ Public Class Mapping
                     ' offers orders 1 to k. Each control's saved order is applied only after that
                     ' rebuild.
                     UpdateSaveOrder(-1)
-                    newControl.cboSaveOrder.SelectedIndex = thisItem.SaveOrder
+                    newControl.cboSaveOrder.SelectedIndex = saveOrder
                 Next
                 ' DataContext is set only after the map is replaced, so the reference box binds to
                 ' the loaded instance.

@@ -237,6 +237,8 @@ Public Class ExportDocumentSettings
         If e.Error Is Nothing Then
             If e.Result.Success Then
                 _uploadDetails = e.Result.UploadDetails
+                ' A form saved with "use default" takes the defaults now that they are here.
+                If FileDetails.UseDefault Then ChkUseDefault_Checked(Nothing, Nothing)
                 If Not _uploadDetails.UploadMethod.ValueName Is Nothing Then
                     ' For DocuWare uploads the form data type, media and DocuWare setup rows are
                     ' hidden and the document is always included. The upload trigger row stays
@@ -367,6 +369,8 @@ Public Class ExportDocumentSettings
     ''' first and put back on the copy.
     ''' </summary>
     Private Sub CopyDefaults()
+        ' Until GotMainDetails brings the defaults there is nothing to copy; it copies them then.
+        If _uploadDetails Is Nothing Then Exit Sub
         ' While this flag is set, a Checked event raised by the FileDetails replacement does not
         ' call CopyDefaults again.
         _changingFileDetails = True
