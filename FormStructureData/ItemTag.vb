@@ -53,7 +53,6 @@ End Enum
 Public Class ItemTag
     Public Property MyType As TagItemType
     Public Property MyTag As String
-    Public Property IsMeta As Boolean
     Public Property MyJson As Newtonsoft.Json.Linq.JProperty
     Public Property MyTagId As String
 End Class

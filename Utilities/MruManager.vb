@@ -9,12 +9,6 @@ Public Class MruManager
 
     Private ReadOnly _files As New List(Of String)
 
-    Public ReadOnly Property Files As IList(Of String)
-        Get
-            Return _files.AsReadOnly()
-        End Get
-    End Property
-
     ''' <summary>Puts fileName first, dropping an earlier entry of the same name.</summary>
     Public Sub Add(ByVal fileName As String)
         If String.IsNullOrEmpty(fileName) Then Return

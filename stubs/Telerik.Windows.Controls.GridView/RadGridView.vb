@@ -40,6 +40,7 @@ Namespace Telerik.Windows.Controls
         Private _syncing As Boolean
 
         Public Sub New()
+            CanUserAddRows = False
             SelectedItems = New ObservableCollection(Of Object)
             FilterDescriptors = New FilterDescriptorCollection()
             AddHandler _columns.CollectionChanged, AddressOf OwnColumnsChanged
@@ -357,7 +358,7 @@ Namespace Telerik.Windows.Controls
 
         ''' <summary>Asks the Deleting handlers first; a cancelled delete leaves the rows alone.</summary>
         Protected Overrides Sub OnExecutedDelete(e As ExecutedRoutedEventArgs)
-            Dim args As New GridViewDeletingEventArgs(SelectedItems.ToList())
+            Dim args As New GridViewDeletingEventArgs()
             RaiseEvent Deleting(Me, args)
             If args.Cancel Then
                 e.Handled = True
@@ -379,7 +380,7 @@ Namespace Telerik.Windows.Controls
         Protected Overrides Sub OnCellEditEnding(e As DataGridCellEditEndingEventArgs)
             MyBase.OnCellEditEnding(e)
             If e.Cancel OrElse e.EditAction <> DataGridEditAction.Commit Then Return
-            Dim args As New GridViewCellEditEndedEventArgs(e.Row.Item, e.Column, e.EditingElement)
+            Dim args As New GridViewCellEditEndedEventArgs()
             Dispatcher.BeginInvoke(DispatcherPriority.Background, New Action(Sub() RaiseEvent CellEditEnded(Me, args)))
         End Sub
 
@@ -396,26 +397,10 @@ Namespace Telerik.Windows.Controls
 
     Public Class GridViewDeletingEventArgs
         Inherits CancelEventArgs
-
-        Public Sub New(items As IEnumerable(Of Object))
-            Me.Items = items
-        End Sub
-
-        Public ReadOnly Property Items As IEnumerable(Of Object)
     End Class
 
     Public Class GridViewCellEditEndedEventArgs
         Inherits EventArgs
-
-        Public Sub New(item As Object, column As DataGridColumn, editingElement As FrameworkElement)
-            Me.Item = item
-            Me.Column = column
-            Me.EditingElement = editingElement
-        End Sub
-
-        Public ReadOnly Property Item As Object
-        Public ReadOnly Property Column As DataGridColumn
-        Public ReadOnly Property EditingElement As FrameworkElement
     End Class
 
 End Namespace

@@ -1,5 +1,6 @@
 ' Stand-in for Telerik UI for WPF: the image editor. It shows the bitmap it is given, offers its tool sections
-' (the Resize tool scales the picture), can open a picture file, and gives back the bitmap it holds.
+' (the Resize tool scales the picture; with none declared, a Draw tool draws freehand into it), can open a picture
+' file, and gives back the bitmap it holds.
 Imports System.IO
 Imports Telerik.Windows.Media.Imaging
 Imports Telerik.Windows.Media.Imaging.ImageEditorCommands.RoutedCommands
@@ -93,6 +94,16 @@ Namespace Telerik.Windows.Media.Imaging.Tools
         End Function
     End Class
 
+    ''' <summary>Draws freehand with the mouse; each stroke is merged into the picture.</summary>
+    Public Class DrawTool
+        Inherits ImageTool
+
+        Public Overrides Function CreateSettings(editor As Telerik.Windows.Controls.RadImageEditor) As FrameworkElement
+            editor.StartDrawing()
+            Return New TextBlock With {.Text = "Draw on the picture", .Margin = New Thickness(4)}
+        End Function
+    End Class
+
 End Namespace
 
 Namespace Telerik.Windows.Controls
@@ -147,12 +158,38 @@ Namespace Telerik.Windows.Controls
             Return CType(element.GetValue(SaveAsCommandVisibilityProperty), Visibility)
         End Function
 
-        Private ReadOnly _view As New Image With {.HorizontalAlignment = HorizontalAlignment.Center, .VerticalAlignment = VerticalAlignment.Center}
+        Private ReadOnly _view As New Image
+        Private ReadOnly _ink As New InkCanvas With {.Background = Brushes.Transparent, .EditingMode = InkCanvasEditingMode.None}
         Private ReadOnly _scroller As New ScrollViewer With {.HorizontalScrollBarVisibility = ScrollBarVisibility.Auto, .VerticalScrollBarVisibility = ScrollBarVisibility.Auto}
 
         Public Sub New()
-            _scroller.Content = _view
+            Dim layers As New Grid With {.HorizontalAlignment = HorizontalAlignment.Center, .VerticalAlignment = VerticalAlignment.Center}
+            layers.Children.Add(_view)
+            layers.Children.Add(_ink)
+            _scroller.Content = layers
             Content = _scroller
+            AddHandler _ink.StrokeCollected, AddressOf MergeStroke
+        End Sub
+
+        Friend Sub StartDrawing()
+            _ink.EditingMode = InkCanvasEditingMode.Ink
+        End Sub
+
+        ''' <summary>Draws the stroke, taken from the shown size to the picture's pixels, into a new Image.</summary>
+        Private Sub MergeStroke(sender As Object, e As InkCanvasStrokeCollectedEventArgs)
+            _ink.Strokes.Clear()
+            If Image Is Nothing OrElse _ink.ActualWidth <= 0 OrElse _ink.ActualHeight <= 0 Then Return
+            Dim source = Image.Bitmap
+            Dim visual As New DrawingVisual
+            Using context = visual.RenderOpen()
+                context.DrawImage(source, New Rect(0, 0, source.PixelWidth, source.PixelHeight))
+                context.PushTransform(New ScaleTransform(source.PixelWidth / _ink.ActualWidth, source.PixelHeight / _ink.ActualHeight))
+                e.Stroke.Draw(context)
+            End Using
+            Dim merged As New RenderTargetBitmap(source.PixelWidth, source.PixelHeight, 96, 96, PixelFormats.Pbgra32)
+            merged.Render(visual)
+            merged.Freeze()
+            Image = New RadBitmap(merged)
         End Sub
 
         Public Property Image As RadBitmap
@@ -221,6 +258,15 @@ Namespace Telerik.Windows.Controls
             AddHandler _openButton.Click, AddressOf OpenFile
             CommandBindings.Add(New CommandBinding(ImageEditorRoutedCommands.ExecuteTool, AddressOf ExecuteTool))
             AddHandler Loaded, Sub() RaiseEvent ImageEditorLoaded(Me, EventArgs.Empty)
+        End Sub
+
+        ''' <summary>With no tool sections declared, the editor offers the Draw tool.</summary>
+        Protected Overrides Sub OnInitialized(e As EventArgs)
+            MyBase.OnInitialized(e)
+            If ImageToolsSections.Count > 0 Then Return
+            Dim section As New ImageToolsSection With {.Header = "Tools"}
+            section.Items.Add(New ImageToolItem With {.Text = "Draw", .Command = ImageEditorRoutedCommands.ExecuteTool, .CommandParameter = New DrawTool()})
+            ImageToolsSections.Add(section)
         End Sub
 
         Public ReadOnly Property ImageEditor As RadImageEditor

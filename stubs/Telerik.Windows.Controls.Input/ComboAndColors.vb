@@ -5,12 +5,6 @@ Namespace Telerik.Windows.Controls.ColorEditor
 
     Public Class ColorChangeEventArgs
         Inherits EventArgs
-
-        Public Sub New(color As Color)
-            Me.Color = color
-        End Sub
-
-        Public ReadOnly Property Color As Color
     End Class
 
 End Namespace
@@ -75,7 +69,7 @@ Namespace Telerik.Windows.Controls
         Private Sub SliderChanged(sender As Object, e As RoutedPropertyChangedEventArgs(Of Double))
             If _updating Then Return
             Dim picked = Media.Color.FromRgb(CByte(_sliders(0).Value), CByte(_sliders(1).Value), CByte(_sliders(2).Value))
-            RaiseEvent SelectedColorChanging(Me, New ColorChangeEventArgs(picked))
+            RaiseEvent SelectedColorChanging(Me, New ColorChangeEventArgs())
             SelectedColor = picked
         End Sub
 
@@ -91,11 +85,11 @@ Namespace Telerik.Windows.Controls
         Private Shared Sub OnSelectedColorChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
             Dim editor = DirectCast(d, RadColorEditor)
             editor.ShowColor(CType(e.NewValue, Color))
-            editor.RaiseSelectedColorChanged(CType(e.NewValue, Color))
+            editor.RaiseSelectedColorChanged()
         End Sub
 
-        Private Sub RaiseSelectedColorChanged(color As Color)
-            RaiseEvent SelectedColorChanged(Me, New ColorChangeEventArgs(color))
+        Private Sub RaiseSelectedColorChanged()
+            RaiseEvent SelectedColorChanged(Me, New ColorChangeEventArgs())
         End Sub
     End Class
 

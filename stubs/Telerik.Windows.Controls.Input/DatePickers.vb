@@ -30,7 +30,6 @@ Namespace Telerik.Windows.Controls
 
         ''' <summary>Raised when the selected value changes.</summary>
         Public Event SelectionChanged As SelectionChangedEventHandler
-        Public Event SelectedDateChanged As EventHandler(Of SelectionChangedEventArgs)
         ''' <summary>Raised when the shown text changes.</summary>
         Public Event TextChanged As EventHandler
 
@@ -171,7 +170,6 @@ Namespace Telerik.Windows.Controls
 
         Private Sub RaiseChanged(e As SelectionChangedEventArgs)
             RaiseEvent SelectionChanged(Me, e)
-            RaiseEvent SelectedDateChanged(Me, e)
             RaiseEvent TextChanged(Me, EventArgs.Empty)
         End Sub
     End Class

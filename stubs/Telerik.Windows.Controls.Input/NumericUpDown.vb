@@ -1,5 +1,5 @@
 ' Stand-in for Telerik UI for WPF: RadRangeBase and RadNumericUpDown, a TextBox holding a number between Minimum and
-' Maximum that the arrow keys and the mouse wheel step by SmallChange.
+' Maximum.
 Imports System.Globalization
 
 Namespace Telerik.Windows.Controls
@@ -17,8 +17,6 @@ Namespace Telerik.Windows.Controls
             DependencyProperty.Register("Minimum", GetType(Double), GetType(RadRangeBase), New PropertyMetadata(0.0, AddressOf OnRangeChanged))
         Public Shared ReadOnly MaximumProperty As DependencyProperty =
             DependencyProperty.Register("Maximum", GetType(Double), GetType(RadRangeBase), New PropertyMetadata(100.0, AddressOf OnRangeChanged))
-        Public Shared ReadOnly SmallChangeProperty As DependencyProperty =
-            DependencyProperty.Register("SmallChange", GetType(Double), GetType(RadRangeBase), New PropertyMetadata(1.0))
 
         Private _writing As Boolean
 
@@ -60,15 +58,6 @@ Namespace Telerik.Windows.Controls
             End Set
         End Property
 
-        Public Property SmallChange As Double
-            Get
-                Return CDbl(GetValue(SmallChangeProperty))
-            End Get
-            Set(value As Double)
-                SetValue(SmallChangeProperty, value)
-            End Set
-        End Property
-
         Protected Overridable Function Round(value As Double) As Double
             Return value
         End Function
@@ -91,7 +80,7 @@ Namespace Telerik.Windows.Controls
         Private Shared Sub OnValueChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
             Dim range = DirectCast(d, RadRangeBase)
             If Not range.IsKeyboardFocusWithin Then range.WriteText()
-            range.RaiseEvent(New RadRangeBaseValueChangedEventArgs(ValueChangedEvent, CType(e.OldValue, Double?), CType(e.NewValue, Double?)))
+            range.RaiseEvent(New RadRangeBaseValueChangedEventArgs(ValueChangedEvent))
         End Sub
 
         Protected Sub WriteText()
@@ -114,28 +103,6 @@ Namespace Telerik.Windows.Controls
         Protected Overrides Sub OnLostKeyboardFocus(e As KeyboardFocusChangedEventArgs)
             MyBase.OnLostKeyboardFocus(e)
             WriteText()
-        End Sub
-
-        Protected Overrides Sub OnPreviewKeyDown(e As KeyEventArgs)
-            MyBase.OnPreviewKeyDown(e)
-            If IsReadOnly Then Return
-            If e.Key = Key.Up Then
-                Value = If(Value, 0) + SmallChange
-                WriteText()
-                e.Handled = True
-            ElseIf e.Key = Key.Down Then
-                Value = If(Value, 0) - SmallChange
-                WriteText()
-                e.Handled = True
-            End If
-        End Sub
-
-        Protected Overrides Sub OnMouseWheel(e As MouseWheelEventArgs)
-            MyBase.OnMouseWheel(e)
-            If IsReadOnly OrElse Not IsKeyboardFocusWithin Then Return
-            Value = If(Value, 0) + Math.Sign(e.Delta) * SmallChange
-            WriteText()
-            e.Handled = True
         End Sub
     End Class
 

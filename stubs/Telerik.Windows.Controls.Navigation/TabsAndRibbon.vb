@@ -150,10 +150,6 @@ Namespace Telerik.Windows.Controls
         Public Shared Sub SetContextMenu(element As DependencyObject, menu As ContextMenu)
             element.SetValue(FrameworkElement.ContextMenuProperty, menu)
         End Sub
-
-        Public Shared Function GetContextMenu(element As DependencyObject) As ContextMenu
-            Return CType(element.GetValue(FrameworkElement.ContextMenuProperty), ContextMenu)
-        End Function
     End Class
 
     ''' <summary>A MenuItem whose Click carries RadRoutedEventArgs.</summary>

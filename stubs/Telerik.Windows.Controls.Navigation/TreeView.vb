@@ -216,19 +216,13 @@ Namespace Telerik.Windows.Controls
         ''' <summary>True when the items carry check boxes.</summary>
         Friend ReadOnly Property ShowsCheckBoxes As Boolean
             Get
-                Return (IsOptionElementsEnabled AndAlso IsOptionElementsVisible) OrElse CheckBoxesVisibility = Visibility.Visible
+                Return ((IsOptionElementsEnabled OrElse ReadLocalValue(IsOptionElementsVisibleProperty) IsNot DependencyProperty.UnsetValue) AndAlso IsOptionElementsVisible) OrElse CheckBoxesVisibility = Visibility.Visible
             End Get
         End Property
 
         ''' <summary>Expands every item, generating the containers of data-bound items level by level.</summary>
         Public Sub ExpandAll()
             ExpandChildren(Me)
-        End Sub
-
-        Public Sub CollapseAll()
-            For Each container In Containers(Me)
-                container.IsExpanded = False
-            Next
         End Sub
 
         Private Shared Sub ExpandChildren(owner As ItemsControl)
@@ -440,7 +434,6 @@ Namespace Telerik.Windows.Controls
             End If
             If state = ToggleState.On Then item.RaiseEvent(New RadRoutedEventArgs(CheckedEvent, item))
             If state = ToggleState.Off Then item.RaiseEvent(New RadRoutedEventArgs(UncheckedEvent, item))
-            item.PropagateTriState(state)
         End Sub
 
         Private Shared Sub OnIsCheckedChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
@@ -450,30 +443,6 @@ Namespace Telerik.Windows.Controls
             item._syncing = True
             item.CheckState = If(Not value.HasValue, ToggleState.Indeterminate, If(value.Value, ToggleState.On, ToggleState.Off))
             item._syncing = False
-        End Sub
-
-        ''' <summary>In tri-state mode a checked or unchecked item passes its state down to its children and up as a summary to its parent.</summary>
-        Private Sub PropagateTriState(state As ToggleState)
-            Dim tree = ParentTreeView
-            If tree Is Nothing OrElse Not tree.IsTriStateMode Then Return
-            If state <> ToggleState.Indeterminate Then
-                For i = 0 To Items.Count - 1
-                    Dim child = TryCast(ItemContainerGenerator.ContainerFromIndex(i), RadTreeViewItem)
-                    If child Is Nothing Then child = TryCast(Items(i), RadTreeViewItem)
-                    If child IsNot Nothing AndAlso child.CheckState <> state Then child.CheckState = state
-                Next
-            End If
-            Dim parent = ParentItem
-            If parent Is Nothing Then Return
-            Dim states As New List(Of ToggleState)
-            For i = 0 To parent.Items.Count - 1
-                Dim sibling = TryCast(parent.ItemContainerGenerator.ContainerFromIndex(i), RadTreeViewItem)
-                If sibling Is Nothing Then sibling = TryCast(parent.Items(i), RadTreeViewItem)
-                If sibling IsNot Nothing Then states.Add(sibling.CheckState)
-            Next
-            Dim summary = If(states.All(Function(s) s = ToggleState.On), ToggleState.On,
-                             If(states.All(Function(s) s = ToggleState.Off), ToggleState.Off, ToggleState.Indeterminate))
-            If parent.CheckState <> summary Then parent.CheckState = summary
         End Sub
 
         Private Shared Sub OnLookChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)

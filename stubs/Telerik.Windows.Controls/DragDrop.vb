@@ -15,9 +15,6 @@ Namespace Telerik.Windows.DragDrop
         Public ReadOnly Property OriginalSource As Object
         Public Property AllowedEffects As DragDropEffects = DragDropEffects.All
         Public Property Data As Object
-        Public Property DragVisual As Object
-        Public Property Cancel As Boolean
-        Public Property Handled As Boolean
     End Class
 
     Public Class DragEventArgs
@@ -33,36 +30,6 @@ Namespace Telerik.Windows.DragDrop
             Get
                 Return _inner.Data
             End Get
-        End Property
-
-        Public ReadOnly Property OriginalSource As Object
-            Get
-                Return _inner.OriginalSource
-            End Get
-        End Property
-
-        Public ReadOnly Property AllowedEffects As DragDropEffects
-            Get
-                Return _inner.AllowedEffects
-            End Get
-        End Property
-
-        Public Property Effects As DragDropEffects
-            Get
-                Return _inner.Effects
-            End Get
-            Set(value As DragDropEffects)
-                _inner.Effects = value
-            End Set
-        End Property
-
-        Public Property Handled As Boolean
-            Get
-                Return _inner.Handled
-            End Get
-            Set(value As Boolean)
-                _inner.Handled = value
-            End Set
         End Property
 
         Public Function GetPosition(relativeTo As IInputElement) As Point
@@ -192,7 +159,7 @@ Namespace Telerik.Windows.DragDrop
             For Each handler In DirectCast(ui.GetValue(InitializeHandlersProperty), List(Of DragInitializeEventHandler)).ToList()
                 handler(ui, args)
             Next
-            If args.Cancel OrElse args.Data Is Nothing Then Return
+            If args.Data Is Nothing Then Return
             Dim payload = TryCast(args.Data, DragPayload)
             System.Windows.DragDrop.DoDragDrop(ui, If(payload Is Nothing, args.Data, payload.DataObject), args.AllowedEffects)
         End Sub

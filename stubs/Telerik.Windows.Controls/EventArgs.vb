@@ -6,9 +6,6 @@ Namespace Telerik.Windows
     Public Class RadRoutedEventArgs
         Inherits RoutedEventArgs
 
-        Public Sub New()
-        End Sub
-
         Public Sub New(routedEvent As RoutedEvent)
             MyBase.New(routedEvent)
         End Sub
@@ -58,14 +55,9 @@ Namespace Telerik.Windows.Controls
     Public Class RadRangeBaseValueChangedEventArgs
         Inherits Telerik.Windows.RadRoutedEventArgs
 
-        Public Sub New(routedEvent As RoutedEvent, oldValue As Double?, newValue As Double?)
+        Public Sub New(routedEvent As RoutedEvent)
             MyBase.New(routedEvent)
-            Me.OldValue = oldValue
-            Me.NewValue = newValue
         End Sub
-
-        Public ReadOnly Property OldValue As Double?
-        Public ReadOnly Property NewValue As Double?
 
         Protected Overrides Sub InvokeEventHandler(genericHandler As [Delegate], genericTarget As Object)
             Dim handler = TryCast(genericHandler, RadRangeBaseValueChangedEventHandler)

@@ -98,10 +98,6 @@ Namespace Telerik.Windows.Documents.Model
             Insert(IndexOf(existing) + 1, item)
         End Sub
 
-        Public Sub AddBefore(existing As T, item As T)
-            Insert(Math.Max(0, IndexOf(existing)), item)
-        End Sub
-
         Public ReadOnly Property First As T
             Get
                 Return If(Count = 0, Nothing, Me(0))

@@ -19,7 +19,7 @@ Namespace Telerik.Windows.Documents.Model
         Public Sub New()
             Sections = New DocumentElementCollection(Of Section)(Me)
             CaretPosition = New DocumentPosition(Me, True)
-            Selection = New DocumentSelection(Me)
+            Selection = New DocumentSelection()
         End Sub
 
         Public ReadOnly Property Sections As DocumentElementCollection(Of Section)
@@ -314,10 +314,6 @@ Namespace Telerik.Windows.Documents
             IsTracking = trackDocumentChanges
         End Sub
 
-        Public Sub New(position As DocumentPosition)
-            Me.New(position, False)
-        End Sub
-
         Public Sub New(position As DocumentPosition, trackDocumentChanges As Boolean)
             Me.New(position.Document, trackDocumentChanges)
             _offset = position.Offset
@@ -332,11 +328,8 @@ Namespace Telerik.Windows.Documents
             End Get
             Set(value As Integer)
                 _offset = Math.Max(0, value)
-                RaiseEvent PositionChanged(Me, EventArgs.Empty)
             End Set
         End Property
-
-        Public Event PositionChanged As EventHandler
 
         Public Sub MoveToPosition(position As DocumentPosition)
             If position IsNot Nothing Then Offset = position.Offset
@@ -344,14 +337,6 @@ Namespace Telerik.Windows.Documents
 
         Public Sub MoveToStartOfDocumentElement(element As Model.DocumentElement)
             Offset = Document.OffsetOf(element)
-        End Sub
-
-        Public Sub MoveToDocumentStart()
-            Offset = 0
-        End Sub
-
-        Public Sub MoveToDocumentEnd()
-            Offset = Math.Max(0, Document.Length - 1)
         End Sub
 
         ''' <summary>The box of the span at the position, or Nothing where there is no text.</summary>
@@ -372,12 +357,10 @@ Namespace Telerik.Windows.Documents.Selection
     ''' <summary>The selected stretch of a document, from a start to an end position.</summary>
     Public Class DocumentSelection
 
-        Private ReadOnly _document As Model.RadDocument
         Private _start As Integer = -1
         Private _end As Integer = -1
 
-        Friend Sub New(document As Model.RadDocument)
-            _document = document
+        Friend Sub New()
         End Sub
 
         Public ReadOnly Property IsEmpty As Boolean
@@ -421,11 +404,6 @@ Namespace Telerik.Windows.Documents.Selection
             _start = Math.Min(start, [end])
             _end = Math.Max(start, [end])
         End Sub
-
-        Public Function GetSelectedText() As String
-            If IsEmpty Then Return ""
-            Return _document.GetText().Substring(_start, _end - _start)
-        End Function
     End Class
 
 End Namespace

@@ -301,7 +301,10 @@ Namespace Telerik.Windows.Controls
             Next
             Dim loose = MyBase.Document.Blocks.Where(Function(b) Not TypeOf b Is Flow.Section).ToList()
             If loose.Count > 0 Then
-                If _document.Sections.Count = 0 Then _document.Sections.Add(If(kept.FirstOrDefault(), New Model.Section()))
+                If _document.Sections.Count = 0 Then
+                    _document.Sections.Add(If(kept.FirstOrDefault(), New Model.Section()))
+                    _document.Sections.Last.Blocks.Clear()
+                End If
                 ReadBlocks(loose, _document.Sections.Last.Blocks)
             End If
             _document.CaretPosition.Offset = OffsetOf(CaretPosition)
