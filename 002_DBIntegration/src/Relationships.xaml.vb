@@ -110,8 +110,8 @@ Public Class Relationships
                                  Where (myList.DependencyMappingRef = relationshipItem.MappingRef) And (myList.DependentMappingRef = mapItem.MappingRef)).FirstOrDefault
                 If dependency Is Nothing Then
                     Dim newDependency = New StructureMap.Dependencies
-                    newDependency.DependencyMappingRef = mapItem.MappingRef
-                    newDependency.DependentMappingRef = relationshipItem.MappingRef
+                    newDependency.DependencyMappingRef = relationshipItem.MappingRef
+                    newDependency.DependentMappingRef = mapItem.MappingRef
                     currentStructureMap.DependenciesList.Add(newDependency)
                 End If
             Next
@@ -509,13 +509,13 @@ Public Class Relationships
     End Sub
 
     Private Sub RemoveMapRelationships(ByVal dependencyRef As String, ByVal dependentRef As String)
-        'Remove all matching child relationships from a parent
-        Dim allRelationships = GetRelationshipsByMapRef(dependencyRef)
+        'Remove all of the dependent's relationships to the dependency (over a copy, as RemoveRelationship removes from the list)
+        Dim allRelationships = GetRelationshipsByMapRef(dependentRef).ToList
         For Each relationship In allRelationships
             With relationship
-                If .MappingRef = dependentRef Then
+                If .MappingRef = dependencyRef Then
                     'Remove the relationship as it matches
-                    RemoveRelationship(.MappingRef, .DBFieldName)
+                    RemoveRelationship(dependentRef, .DBFieldName)
                 End If
             End With
         Next
