@@ -161,7 +161,7 @@ Public Class Main
         Else
             ' Joins every ErrorText, each followed by a new line; errors "A" and "B" give "A",
             ' newline, "B", newline.
-            Dim errors As String = e.Result.Errors.Aggregate(Of String)("", Function(current, term) current & term.ErrorText + vbNewLine)
+            Dim errors As String = If(e.Result Is Nothing, "No result was returned.", e.Result.Errors.Aggregate(Of String)("", Function(current, term) current & term.ErrorText + vbNewLine))
             MessageBox.Show(errors, "Company Update", MessageBoxButton.OK, MessageBoxImage.Error)
         End If
     End Sub
