@@ -173,7 +173,7 @@ Public Class MyCompany
                     Dim encoder = New PngBitmapEncoder
                     encoder.Frames.Add(BitmapFrame.Create(CType(LogoImage.Source, BitmapSource)))
                     encoder.Save(streamImage)
-                    ThisCompany.Logo = streamImage.GetBuffer
+                    ThisCompany.Logo = streamImage.ToArray
                 End If
 
                 ' With no selection (-1) the package is left unchanged.
@@ -272,7 +272,7 @@ Public Class MyCompany
             MessageBox.Show(e.Error.ToString, "Company Update", MessageBoxButton.OK, MessageBoxImage.Error)
             _main.BusyIndicator.IsBusy = False
         Else
-            Dim errorString = e.Result.Errors.Aggregate("", Function(current, term) current & term.ErrorText & Environment.NewLine)
+            Dim errorString = If(e.Result Is Nothing, "No result was returned.", e.Result.Errors.Aggregate("", Function(current, term) current & term.ErrorText & Environment.NewLine))
             MessageBox.Show(errorString, "Company Update", MessageBoxButton.OK, MessageBoxImage.Error)
             _main.BusyIndicator.IsBusy = False
         End If
