@@ -158,7 +158,7 @@ Partial Public Class MyOwnCompany
                 png.Save(ms)
                 ' The PNG bytes replace ThisCompany.Logo before the update call, so the service
                 ' receives the shown image, not the bytes first loaded.
-                ThisCompany.Logo = ms.GetBuffer
+                ThisCompany.Logo = ms.ToArray
             End If
             newCompanyService.UpdateCompanyAsync(ThisCompany)
         End If
@@ -188,8 +188,8 @@ Partial Public Class MyOwnCompany
                             MessageBoxImage.Error)
             _main.BusyIndicator.IsBusy = False
         Else
-            Dim errors = e.Result.Errors.Aggregate(
-                "", Function(current, term) current & term.ErrorText & vbNewLine)
+            Dim errors = If(e.Result Is Nothing, "No result was returned.", e.Result.Errors.Aggregate(
+                "", Function(current, term) current & term.ErrorText & vbNewLine))
             MessageBox.Show(errors, "Company Update", MessageBoxButton.OK,
                             MessageBoxImage.Error)
             _main.BusyIndicator.IsBusy = False
