@@ -69,13 +69,13 @@ Public Class Datasets
         AddHandler btnDelDataset.MouseEnter, AddressOf Functions.RedButton_MouseEnter
         AddHandler btnDelDataset.MouseLeave, AddressOf Functions.RedButton_MouseLeave
 
-        Me.cboConnection.BeginInit()
         securityData = SecurityClass.GetSecurity()
         ' When the endpoint is this placeholder address, no service call is made and the whole
         ' grid stays disabled.
         If Globals.endpointURL <> "http://noAddress.com" Then
             Try
                 Dim list As DBIntegrationSvc.ReturnResult_ConnectionList = DBIntegrationService.GetConnectionStrings(securityData)
+                Me.cboConnection.BeginInit()
                 Me.cboConnection.ItemsSource = list.ResultConnectionList
                 Me.cboConnection.DisplayMemberPath = "ConnectionReference"
                 Me.cboConnection.SelectedValuePath = "ConnectionID"
@@ -173,7 +173,7 @@ Public Class Datasets
     ''' </summary>
     Private Sub lblAdd_Click(sender As Object, e As MouseButtonEventArgs) Handles lblAdd.MouseUp, lblAdd.MouseDown
         If isClicked(sender, e) Then
-            If grdTableFields.SelectedItems IsNot Nothing Then
+            If grdTableFields.SelectedItem IsNot Nothing Then
                 Dim selItem = CType(grdTableFields.SelectedItem, FieldMapping)
                 ' Already included fields are skipped, so this path never adds a name to DBFields
                 ' twice.
@@ -402,7 +402,7 @@ Public Class Datasets
 #End Region
 
     Private Sub DBIntegrationService_GetDataSetListCompleted(sender As Object, e As DBIntegrationSvc.GetDataSetListCompletedEventArgs) Handles DBIntegrationService.GetDataSetListCompleted
-        Dim resultDetails = e.Result
+        Dim resultDetails = If(e.Error Is Nothing AndAlso Not e.Cancelled, e.Result, Nothing)
         If resultDetails IsNot Nothing Then
             ' Replacing the list renumbers every DatasetID from 0.
             DatasetList = New List(Of datasetObj)
@@ -414,7 +414,7 @@ Public Class Datasets
     End Sub
 
     Private Sub DBIntegrationService_GetDataSetCompleted(sender As Object, e As DBIntegrationSvc.GetDataSetCompletedEventArgs) Handles DBIntegrationService.GetDataSetCompleted
-        Dim resultDetails = e.Result
+        Dim resultDetails = If(e.Error Is Nothing AndAlso Not e.Cancelled, e.Result, Nothing)
         If resultDetails IsNot Nothing Then
 
             currentDataset = resultDetails.ResultDataset
