@@ -411,6 +411,8 @@ Public Class MapControl
     Private Sub ValidateTypes(dbType As String, fieldJSON As JProperty, ByRef fieldMap As FieldMapping)
         'Checks the differnt types of mapping structure for errors and warnings
         'Warnings - Fields are likely to cause a save error but mey be ok Errors - mapped field types will cause the save to fail
+        fieldMap.rowStatus = Globals.rowStatus.isNormal
+        fieldMap.statusNotes = ""
         If fieldMap.formFieldMap = "Missing Field" Then
             fieldMap.rowStatus = Globals.rowStatus.isError
             fieldMap.statusNotes = "Field is missing from the form structure"
@@ -435,7 +437,7 @@ Public Class MapControl
                 fieldMap.rowStatus = Globals.rowStatus.isWarning
                 fieldMap.statusNotes = "Field allows decimal places for a non decimal database type."
             End If
-        ElseIf dbType.Equals("single") Or dbType.Equals("double") Or dbType.Equals("float") Or dbType.Equals("decimal") Or dbType.Equals("numeric") Or dbType.Equals("real") Then
+        ElseIf dbType.StartsWith("single (") Or dbType.StartsWith("double (") Or dbType.StartsWith("float (") Or dbType.StartsWith("decimal (") Or dbType.StartsWith("numeric (") Or dbType.StartsWith("real (") Then
             fieldMap.rowStatus = ValidateNumeric(CStr(jType.Value))
             If fieldMap.rowStatus = Globals.rowStatus.isWarning Then
                 fieldMap.statusNotes = "Non numeric field selected, cannot guarantee value will save."
@@ -443,7 +445,7 @@ Public Class MapControl
             If fieldMap.rowStatus = Globals.rowStatus.isError Then
                 fieldMap.statusNotes = "Invalid field type for mapping against a numeric type."
             End If
-        ElseIf dbType.Equals("currency") Or dbType.Equals("money") Then
+        ElseIf dbType.StartsWith("currency (") Or dbType.StartsWith("money (") Then
             fieldMap.rowStatus = ValidateNumeric(CStr(jType.Value))
             If fieldMap.rowStatus = Globals.rowStatus.isWarning Then
                 fieldMap.statusNotes = "Non numeric field selected, cannot guarantee value will save."
@@ -469,23 +471,24 @@ Public Class MapControl
             End If
         ElseIf dbType.Contains("datetime") Then
             Dim foundType As Boolean = False
-            If jType.Equals("datetime") Then
+            Dim jTypeText As String = CStr(jType.Value)
+            If jTypeText = "datetime" Then
                 foundType = True
             End If
-            If jType.Equals("date") Then
+            If jTypeText = "date" Then
                 foundType = True
             End If
-            If jType.Equals("time") Then
+            If jTypeText = "time" Then
                 foundType = True
             End If
             If Not foundType Then
-                If jType.Equals("currency") Then
+                If jTypeText = "currency" Then
                     foundType = True
                 End If
-                If jType.Equals("numeric") Then
+                If jTypeText = "numeric" Then
                     foundType = True
                 End If
-                If jType.Equals("summarynumeric") Then
+                If jTypeText = "summarynumeric" Then
                     foundType = True
                 End If
                 If foundType Then
@@ -496,7 +499,7 @@ Public Class MapControl
                     fieldMap.statusNotes = "Not a date or time data type."
                 End If
             End If
-        ElseIf dbType.Equals("bit") Then
+        ElseIf dbType.StartsWith("bit (") Then
             If jType = "numeric" Then
                 fieldMap.rowStatus = Globals.rowStatus.isWarning
                 fieldMap.statusNotes = "Field might not conform to bit type."
@@ -504,7 +507,7 @@ Public Class MapControl
                 fieldMap.rowStatus = Globals.rowStatus.isError
                 fieldMap.statusNotes = "Invalid field type for mapping against a bit type."
             End If
-        ElseIf dbType.Equals("char") Then
+        ElseIf dbType.StartsWith("char (") Then
             If Not jDecimals = 1 Then
                 fieldMap.rowStatus = Globals.rowStatus.isWarning
                 fieldMap.statusNotes = "Field is not limited to a single character."
