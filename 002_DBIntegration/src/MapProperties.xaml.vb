@@ -67,7 +67,9 @@ Public Class MapProperties
 
     Private Sub btnDependentAdd_Click(sender As Object, e As MouseButtonEventArgs) Handles btnDependentAdd.MouseUp, btnDependentAdd.MouseDown
         If Themes.Functions.isClicked(sender, e) Then
-            parentObj.CreateNewRelationship(currentMap.MappingRef, True)
+            If Not currentMap Is Nothing Then
+                parentObj.CreateNewRelationship(currentMap.MappingRef, True)
+            End If
         End If
     End Sub
 
@@ -121,8 +123,8 @@ Public Class MapProperties
                     Else
                         ' A dependent map with no relationships is dropped from allDependencies,
                         ' so it never shows as a dependent row. The match is on
-                        ' DependentMappingRef alone and takes the first hit.
-                        Dim structureDepToDelete As DBIntegrationSvc.StructureMap.Dependencies = allDependencies.Where(Function(myDependency) myDependency.DependentMappingRef = mappingRef).FirstOrDefault
+                        ' this dependency entry itself.
+                        Dim structureDepToDelete As DBIntegrationSvc.StructureMap.Dependencies = allDependencies.Where(Function(myDependency) myDependency Is structureDependency).FirstOrDefault
                         allDependencies.Remove(structureDepToDelete)
                     End If
                 Next
