@@ -18,12 +18,12 @@ Public Class MapSummary
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
+        parentObj = myParent
         If myMap Is Nothing Then Return
-        ' Reached only with a map. A Nothing map leaves CurrentMap and parentObj unset and the
+        ' Reached only with a map. A Nothing map leaves CurrentMap unset and the
         ' grid empty.
         CurrentMap = myMap
         DataContext = CurrentMap
-        parentObj = myParent
         UpdateGrid()
     End Sub
 
@@ -34,7 +34,7 @@ Public Class MapSummary
         ' of that point inside this card.
         parentObj.startPoint = e.GetPosition(parentObj.canMain)
         parentObj.startPointLocal = e.GetPosition(Me)
-        parentObj.HighlightMap(CurrentMap.MappingRef)
+        If CurrentMap IsNot Nothing Then parentObj.HighlightMap(CurrentMap.MappingRef)
     End Sub
     Private Sub MapSummary_MouseUp(sender As Object, e As MouseButtonEventArgs) Handles Me.MouseUp
         ' Only the dragging flag is cleared, and draggedObj keeps pointing at this card.
