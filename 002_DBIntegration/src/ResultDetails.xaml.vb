@@ -33,7 +33,7 @@ Partial Public Class ResultDetails
     End Sub
 
     Private Sub txtResultDetails_MouseRightButtonDown(sender As Object, e As System.Windows.Input.MouseButtonEventArgs) Handles txtResultDetails.MouseRightButtonDown, txtResultDetails.MouseRightButtonUp
-        If Themes.Functions.isClicked(sender, e) = True Then
+        If Themes.Functions.isClicked(sender, e) = True AndAlso Not String.IsNullOrEmpty(txtResultDetails.Text) Then
             My.Computer.Clipboard.SetText(txtResultDetails.Text)
         End If
     End Sub
