@@ -98,7 +98,7 @@ Public Class Settings
             End If
 
             Dim Ping As Pong = IntegrationService.Ping(Now())
-            Dim PongDownloadTime As Integer = (Now.TimeOfDay - Ping.ReturnTime.TimeOfDay).Milliseconds
+            Dim PongDownloadTime As Integer = CInt((Now.TimeOfDay - Ping.ReturnTime.TimeOfDay).TotalMilliseconds)
             lblServiceUrl_Status.Content = "Active (" & Math.Abs(Ping.UploadPing) & "ms Up | " & Math.Abs(PongDownloadTime) & "ms Down)"
             UniquePass_IsEnabled(True)
         Catch ex As Exception
@@ -363,18 +363,22 @@ Public Class Settings
         ' Active depends only on whether endpointURL is blank, not on the ping result.
         integrationCompanyLink.Active = Not String.IsNullOrWhiteSpace(endpointURL)
 
-        Dim updateResults = formsManagerService.UpdateIntegrationCompanyLink(integrationCompanyLink, FormsManagerServiceConnector.SecurityData)
+        Try
+            Dim updateResults = formsManagerService.UpdateIntegrationCompanyLink(integrationCompanyLink, FormsManagerServiceConnector.SecurityData)
 
-        ' Errors are joined one per line. With no errors, a toast confirms the save.
-        If updateResults.Errors IsNot Nothing AndAlso updateResults.Errors.Count > 0 Then
-            Dim errorMessage As String = ""
-            For Each item In updateResults.Errors
-                errorMessage &= "Error:" & item.errorCode & " - " & item.errorText & vbNewLine
-            Next
-            MessageBox.Show(errorMessage)
-        Else
-            ToastMessage.ShowToast("Save Result", "Settings Updated Successful")
-        End If
+            ' Errors are joined one per line. With no errors, a toast confirms the save.
+            If updateResults.Errors IsNot Nothing AndAlso updateResults.Errors.Count > 0 Then
+                Dim errorMessage As String = ""
+                For Each item In updateResults.Errors
+                    errorMessage &= "Error:" & item.errorCode & " - " & item.errorText & vbNewLine
+                Next
+                MessageBox.Show(errorMessage)
+            Else
+                ToastMessage.ShowToast("Save Result", "Settings Updated Successful")
+            End If
+        Catch ex As Exception
+            MessageBox.Show("Error: " & ex.Message)
+        End Try
     End Sub
 #End Region
 End Class
