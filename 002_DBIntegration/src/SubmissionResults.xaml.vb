@@ -227,7 +227,8 @@ Partial Public Class SubmissionResults
     End Sub
 
     Private Sub formsManagerService_GetCompanyIntegrationSubmissionsCompleted(sender As Object, e As GetCompanyIntegrationSubmissionsCompletedEventArgs) Handles formsManagerService.GetCompanyIntegrationSubmissionsCompleted
-        Dim results As DBIntegrationSubmissionsResults = e.Result
+        Dim results As DBIntegrationSubmissionsResults = Nothing
+        If e.Error Is Nothing AndAlso Not e.Cancelled Then results = e.Result
         submissionList.Clear()
         If results IsNot Nothing Then
             For Each Item In results.SubmissionList
