@@ -314,12 +314,12 @@ Partial Public Class DocuWareMapping
                                 Dim headerNode As New RadTreeViewItem
                                 Dim newTag As New ItemTag
                                 headerNode.Header = myHeader.ColumnHeader
-                                myNode.Cursor = System.Windows.Input.Cursors.Hand
-                                myNode.IsEnabled = typeItem.CanMap
+                                headerNode.Cursor = System.Windows.Input.Cursors.Hand
+                                headerNode.IsEnabled = typeItem.CanMap
                                 Dim typeHeader As ItemTypes = FindItemTypeByName("input")
-                                If Not typeItem Is Nothing Then
-                                    myNode.DefaultImageSrc = typeItem.TypeIcon
-                                    myItemTag.MyType = typeItem.TypeTag
+                                If Not typeHeader Is Nothing Then
+                                    headerNode.DefaultImageSrc = typeHeader.TypeIcon
+                                    newTag.MyType = typeHeader.TypeTag
                                 End If
                                 ' Column nodes are keyed "parentId|columnId" and shown as "parent
                                 ' > header". For example, column 7 under field "db1" gets the id
@@ -404,6 +404,7 @@ Partial Public Class DocuWareMapping
                     _connection = ServiceConnection.Create(uri, _docuWareClass.Username, Encryption.Str_Decrypt(_docuWareClass.Password, "ENCRYPTION_KEY_PREFIX" & _companyId.ToString), _docuWareClass.CompanyName)
 				End If
 			Catch ex As Exception
+				MessageBox.Show("Unable to connect to DocuWare." & vbCrLf & ex.Message, "DocuWare Field Mappings", MessageBoxButton.OK)
 			End Try
 		End If
 		If _connection Is Nothing Then Exit Sub
@@ -560,7 +561,7 @@ Partial Public Class DocuWareMapping
     End Sub
 
     Private Sub InstanceGridViews_DragEnter(sender As Object, e As System.Windows.DragEventArgs) Handles InstanceGridViews.DragEnter
-        If e.Data.GetData("Item") Is Nothing AndAlso e.Data.GetData("Meta") Then
+        If e.Data.GetData("Item") Is Nothing AndAlso e.Data.GetData("Meta") Is Nothing Then
             e.Effects = System.Windows.DragDropEffects.None
         End If
     End Sub
