@@ -229,6 +229,7 @@ Public Class ExportDocumentSettings
             AddHandler serviceInstance.GetDetailsCompleted, AddressOf GotMainDetails
             serviceInstance.GetDetailsAsync(DocumentUploadConnector.Globals.SecurityData)
         Else
+            Themes.ToastMessage.ShowErrorToast("Get Statuses", e.Error.Message)
             BusyIndicator.IsBusy = False
         End If
     End Sub
