@@ -119,7 +119,7 @@ Public Class UploadSelection
                     PopulateFormMediaElements(e.Result.Forms.FormData, "")
                 End If
             Else
-                If e.Result.Errors.Count > 0 Then
+                If e.Result IsNot Nothing AndAlso e.Result.Errors.Count > 0 Then
                     Themes.ToastMessage.ShowErrorToast("Save Form Details", e.Result.Errors(0).ErrorText)
                 Else
                     Themes.ToastMessage.ShowToast("Save Form Details", "Unknown Error Occured")
@@ -258,7 +258,7 @@ Public Class UploadSelection
                     ' This is a blocking call on the UI thread, made once per subform. The
                     ' recursion finishes before the busy indicator is cleared.
                     Dim res As FormsCreatorSvc.FormStructureReturnClass = formServiceClient.FormsFunctions(subFormStructure)
-                    PopulateFormMediaElements(res.Forms.FormData, mainName)
+                    If res IsNot Nothing AndAlso res.Success AndAlso res.Forms IsNot Nothing AndAlso Not String.IsNullOrEmpty(res.Forms.FormData) Then PopulateFormMediaElements(res.Forms.FormData, mainName)
             End Select
         Next
     End Sub
