@@ -60,7 +60,7 @@ Public Class AssignToDepartment
     ''' </summary>
     Private Sub UserService_CompanyDepartmentsListGetbyCompanyIdCompleted(sender As Object, e As CompanyDepartmentsListGetbyCompanyIdCompletedEventArgs) Handles UserService.CompanyDepartmentsListGetbyCompanyIdCompleted
         If e IsNot Nothing Then
-            If e.Result IsNot Nothing Then
+            If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
                 _departmentList = e.Result
                 If _departmentList.Count = 1 Then
                     If _departmentList(0).Errors.Count > 0 Then
@@ -194,7 +194,7 @@ Public Class AssignToDepartment
         ' The busy indicator set in the constructor is cleared here, because this reply is the
         ' last step of loading. A null result leaves everything unticked.
         myBusyIndicator.IsBusy = False
-        If e.Result IsNot Nothing Then
+        If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
             For Each departmentId In e.Result.DataTablesList
                 ToggleDepartmentInTree(departmentId, DepartmentTreeView, True)
             Next
@@ -223,7 +223,7 @@ Public Class AssignToDepartment
     ''' </summary>
     Private Sub FormsManagerService_AssignToDepartmentsCompleted(sender As Object, e As FormsManagerSvc.AssignToDepartmentsCompletedEventArgs) Handles FormsManagerService.AssignToDepartmentsCompleted
         myBusyIndicator.IsBusy = False
-        If e.Result IsNot Nothing Then
+        If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
             If e.Result.Success = True Then
                 Themes.ToastMessage.ShowToast("Updated", "Users Assigned Succesfully")
                 DialogResult = True
