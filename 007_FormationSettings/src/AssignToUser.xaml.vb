@@ -56,7 +56,10 @@ Public Class AssignToUser
     End Sub
 
     Private Sub UserService_ListUsersCompleted(sender As Object, e As ListUsersCompletedEventArgs) Handles UserService.ListUsersCompleted
-        If e IsNot Nothing AndAlso e.Result IsNot Nothing Then
+        If e IsNot Nothing AndAlso e.Error IsNot Nothing Then
+            myBusyIndicator.IsBusy = False
+        End If
+        If e IsNot Nothing AndAlso e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
             userList = e.Result
             ' A single result carrying errors means the call failed, so the dialog closes with
             ' False.
@@ -72,7 +75,10 @@ Public Class AssignToUser
     End Sub
 
     Private Sub UserService_CompanyDepartmentsListGetbyCompanyIdCompleted(sender As Object, e As CompanyDepartmentsListGetbyCompanyIdCompletedEventArgs) Handles UserService.CompanyDepartmentsListGetbyCompanyIdCompleted
-        If e IsNot Nothing AndAlso e.Result IsNot Nothing Then
+        If e IsNot Nothing AndAlso e.Error IsNot Nothing Then
+            myBusyIndicator.IsBusy = False
+        End If
+        If e IsNot Nothing AndAlso e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
             departmentList = e.Result
             If departmentList.Count = 1 Then
                 If departmentList(0).Errors.Count > 0 Then
@@ -266,7 +272,7 @@ Public Class AssignToUser
 
     Private Sub FormsManagerService_GetAssignedUsersCompleted(sender As Object, e As GetAssignedUsersCompletedEventArgs) Handles FormsManagerService.GetAssignedUsersCompleted
         myBusyIndicator.IsBusy = False
-        If e.Result IsNot Nothing Then
+        If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
             Dim dtRes = e.Result
 
             For Each userId In dtRes.DataTablesList
@@ -300,7 +306,7 @@ Public Class AssignToUser
 
     Private Sub FormsManagerService_AssignToUserCompleted(sender As Object, e As AssignToUserCompletedEventArgs) Handles FormsManagerService.AssignToUserCompleted
         myBusyIndicator.IsBusy = False
-        If e.Result IsNot Nothing Then
+        If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
             If e.Result.Success Then
                 ToastMessage.ShowToast("Updated", "Users Assigned Succesfully")
                 Me.DialogResult = True
