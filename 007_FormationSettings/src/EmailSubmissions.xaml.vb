@@ -143,6 +143,7 @@ Public Class EmailSubmissions
             ToastMessage.ShowToast("Email Submission", "Email Submission Sent Successfully")
             ' Reloads the list so it shows the status after the resend.
             Refresh()
+            Return
         ElseIf e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
             ToastMessage.ShowToast("Email Submission", e.Result.Errors.Aggregate("", Function(current, term) current & term.errorText & vbCrLf))
         Else
