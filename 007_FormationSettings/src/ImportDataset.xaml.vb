@@ -127,6 +127,7 @@ Public Class ImportDataset
     Private Sub MatchColumns()
         'This procedure is called once the file is opened and the columns are loaded into the filedata and columnNameList
 
+        ColumnStack.Children.Clear()
         For Each col As ColumnHeaderClass In currentDataTableDetails.DataTableHeaders
 
             'Ignore Updated Date and Deleted columns
