@@ -130,7 +130,7 @@ Public Class NotificationTemplateLine
         newform.Active = True
         newform.CompanyID = _companyId
 
-        newFormsService.FormsFunctionsAsync(newform)
+        newFormsService.FormsFunctionsAsync(newform, item.FormId)
 
     End Sub
 
@@ -145,6 +145,12 @@ Public Class NotificationTemplateLine
         Handles newFormsService.FormsFunctionsCompleted
         ' Cleared first so the indicator stops on every path, including errors and empty data.
         BusyIndicator.IsBusy = False
+        ' A result for a form that is no longer selected is ignored.
+        Dim selectedForm As NotificationTemplates.FormsDetails = TryCast(ComboFormDesigns.SelectedItem,
+                                                                         NotificationTemplates.FormsDetails)
+        If selectedForm Is Nothing OrElse Not selectedForm.FormId.Equals(e.UserState) Then
+            Return
+        End If
         If e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Success Then
 
             Dim htmlData As String = e.Result.Forms.FormData
@@ -169,7 +175,7 @@ Public Class NotificationTemplateLine
             ComboFormFields.ItemsSource = forms
             ComboFormFields.DisplayMemberPath = "Name"
             ComboFormFields.SelectedIndex = 0
-            ComboFormFields.IsEnabled = True
+            ComboFormFields.IsEnabled = ComboBoxUploadTrigger.SelectedIndex.Equals(3)
 
             ' If no item matches the saved field, the placeholder stays selected.
             If Not String.IsNullOrEmpty(_field) Then
