@@ -102,21 +102,29 @@ Public Class NotificationTemplates
 
         If Not _saving Then
 
-            If Not e.Result Is Nothing AndAlso e.Result.Success Then
+            If e.Error Is Nothing AndAlso Not e.Result Is Nothing AndAlso e.Result.Success Then
                 Dim list = e.Result.NotificationDetails.OrderBy(Function(b) b.NotificationTitle).ToList
 
                 For Each notification In list
                     Dim newLine = New NotificationTemplateLine(Me, _Forms, Me._companyId, notification)
                     LineStackPanel.Children.Add(newLine)
                 Next
+            ElseIf e.Error Is Nothing AndAlso Not e.Result Is Nothing Then
+                ToastMessage.ShowErrorToast("Notification Templates", "There was a problem retrieving the notification templates")
+            Else
+                ToastMessage.ShowErrorToast("Notification Templates", "The service is unavailable at this time, please try again shortly")
             End If
 
             ' This is set even when the list call fails, so every later completion is handled as a
             ' save result.
             _saving = True
         Else
-            If e.Result.Success Then
+            If e.Error Is Nothing AndAlso Not e.Result Is Nothing AndAlso e.Result.Success Then
                 ToastMessage.ShowToast("Notification Templates", "Saved Successfully")
+            ElseIf e.Error Is Nothing AndAlso Not e.Result Is Nothing Then
+                ToastMessage.ShowErrorToast("Notification Templates", "There was a problem saving the notification templates")
+            Else
+                ToastMessage.ShowErrorToast("Notification Templates", "The service is unavailable at this time, please try again shortly")
             End If
         End If
 
