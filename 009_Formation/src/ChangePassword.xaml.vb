@@ -65,7 +65,9 @@ UserManagementServiceConnector.UserManagementServiceInstance.GetNewInstance
 
     Private Sub ChangePassWordReturn(sender As Object, e As UserManagementServiceConnector.UserManagementSvc.UserFunctionsCompletedEventArgs) _
         Handles newUserService.UserFunctionsCompleted
-        If e.Result IsNot Nothing AndAlso e.Result.Success Then
+        If e.Error IsNot Nothing Then
+            MsgBox("Password could not be changed, please try again", MsgBoxStyle.Critical, "Change Password")
+        ElseIf e.Result IsNot Nothing AndAlso e.Result.Success Then
             Globals.UserCredentials.UserSecurity.ParentPassword = Encryption(PasswordBoxNew.Password)
 
             If My.Settings.SaveLoginDetails Then
