@@ -150,7 +150,7 @@ Optional numSpecial As Integer = 1) As PasswordRulesResult
 
         ' Only a non-null, successful result closes the dialog. Otherwise it stays open with no
         ' message.
-        If e.Result IsNot Nothing AndAlso e.Result.Success Then
+        If e.Error Is Nothing AndAlso Not e.Cancelled AndAlso e.Result IsNot Nothing AndAlso e.Result.Success Then
             UserCredentials.UserSecurity.ParentPassword = PasswordGeneration.Encrypt.Encryption(PasswordBoxNew.Password)
             System.Windows.Forms.MessageBox.Show("Password has been successfully changed.", " Change Password for user", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
             Me.DialogResult = True
