@@ -70,7 +70,7 @@ UserManagementServiceConnector.UserManagementServiceInstance.GetNewInstance
         BusyIndicator.IsBusy = False
         If e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Success Then
             If _request Then
-                System.Windows.MessageBox.Show("Please check your email for reset instructions", "Reset Password", MessageBoxButton.OK, MessageBoxImage.Error)
+                System.Windows.MessageBox.Show("Please check your email for reset instructions", "Reset Password", MessageBoxButton.OK, MessageBoxImage.Information)
             Else
                 System.Windows.MessageBox.Show("Password successfully updated", "Reset Password", MessageBoxButton.OK, MessageBoxImage.Information)
                 DialogResult = True
@@ -78,6 +78,8 @@ UserManagementServiceConnector.UserManagementServiceInstance.GetNewInstance
         ElseIf e.Error IsNot Nothing Then
             System.Windows.MessageBox.Show(e.Error.ToString, "Reset Password", MessageBoxButton.OK, MessageBoxImage.Error)
             BusyIndicator.IsBusy = False
+        ElseIf e.Result Is Nothing Then
+            System.Windows.MessageBox.Show("No response received from the server", "Reset Password", MessageBoxButton.OK, MessageBoxImage.Error)
         Else
             Dim response As String = e.Result.Errors.Aggregate("",
                                                                Function(current, term)
