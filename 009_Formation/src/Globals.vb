@@ -22,7 +22,7 @@ Module Globals
     Private Function MD5_Hash(ByVal SourceText As String) As String
         Try
 
-            Dim Md5 As New MD5CryptoServiceProvider()
+            Using Md5 As New MD5CryptoServiceProvider()
             Dim ByteSourceText As Byte() = Encoding.ASCII.GetBytes(SourceText)
             Dim ByteHash As Byte() = Md5.ComputeHash(ByteSourceText)
             Dim Size As Int32 = CInt(ByteHash.Length * 2 + (ByteHash.Length / 8))
@@ -33,9 +33,10 @@ Module Globals
             Next
 
             Return sb.ToString.TrimEnd(CChar(" ")).ToLower
+            End Using
 
         Catch ex As Exception
-            Return "0"
+            Throw
         End Try
     End Function
 End Module
