@@ -83,6 +83,7 @@ Class MainWindow
         TabFormManagement.Visibility = Visibility.Collapsed
         TabUserManagement.Visibility = Visibility.Collapsed
         TabThemeManager.Visibility = Visibility.Collapsed
+        _mainTreeContextMenu.Items.Clear()
         Dim remove As New RadMenuItem
         remove.Header = "Remove"
         ' The Remove item goes on the shared context menu that every tree entry uses.
@@ -143,6 +144,8 @@ Class MainWindow
         End If
         If Globals.UserCredentials.Permissions.CanImportCsv = False Then
             GrpImport.Visibility = Visibility.Collapsed
+        Else
+            GrpImport.Visibility = Visibility.Visible
         End If
         If Globals.UserCredentials.Permissions.CanViewuser() Then
             CmdUserNew.Visibility = Visibility.Visible
@@ -185,6 +188,9 @@ Class MainWindow
         If Globals.UserCredentials.Permissions.CanViewDataset = False Then
             CmdForDataset.Visibility = Visibility.Collapsed
             CmdForDataset.IsEnabled = False
+        Else
+            CmdForDataset.Visibility = Visibility.Visible
+            CmdForDataset.IsEnabled = True
         End If
         ' Database Table needs both the user permission and the company option. Or evaluates both
         ' sides.
@@ -329,8 +335,10 @@ Class MainWindow
                 ' matches what CmdCreatorDrafts_Click and CmdCreatorForms_Click set.
                 If CType(sender.Tag, FormsCreator.Main).GetShowingDrafts Then
                     CmdCreatorNewForms.Visibility = Visibility.Collapsed
+                    CmdCreatorDraftForms.Visibility = Visibility.Visible
                 Else
                     CmdCreatorNewForms.Visibility = Visibility.Visible
+                    CmdCreatorDraftForms.Visibility = Visibility.Collapsed
                 End If
             ElseIf TypeOf sender.Tag Is FormsCreation.Main Then
 
@@ -832,6 +840,7 @@ Class MainWindow
         Dim formcreation As FormsCreation.Main = CType(MainContentControl.Content, FormsCreation.Main)
         ' The handler is attached before CustomStatus runs, so a status chosen during this call
         ' reaches UpdateStatus.
+        RemoveHandler formcreation.UpdateStatus, AddressOf UpdateStatus
         AddHandler formcreation.UpdateStatus, AddressOf UpdateStatus
         formcreation.CustomStatus()
     End Sub
