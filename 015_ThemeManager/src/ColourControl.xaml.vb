@@ -28,7 +28,7 @@ Public Class ColourControl
         End Get
         Set(value As ThemeManagerSvc.ThemeColour)
             _currentColor = value
-            RaisePropertyChanged("Currentcolour")
+            RaisePropertyChanged("CurrentColor")
         End Set
     End Property
 
@@ -55,7 +55,7 @@ Public Class ColourControl
         If myColoursJson Is Nothing = False Then
 
             Dim Serialiser As New DataContractJsonSerializer(GetType(ObjectModel.ObservableCollection(Of ThemeManagerSvc.ThemeColour)))
-            Dim stream As New MemoryStream(Encoding.ASCII.GetBytes(myColoursJson))
+            Dim stream As New MemoryStream(Encoding.UTF8.GetBytes(myColoursJson))
             Me.MyColours = CType(Serialiser.ReadObject(stream), ObjectModel.ObservableCollection(Of ThemeManagerSvc.ThemeColour))
         End If
 
