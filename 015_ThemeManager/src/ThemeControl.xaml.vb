@@ -138,13 +138,14 @@ Public Class ThemeControl
         Dim mainWindow = DirectCast(_main, Main)
         mainWindow.BusyIndicator.IsBusy = False
 
-        If (e.Error Is Nothing) AndAlso (e.Result IsNot Nothing) AndAlso (e.Result.Success) Then
+        If (e.Error Is Nothing) AndAlso (e.Result IsNot Nothing) AndAlso (e.Result.Success) AndAlso
+                (Not String.IsNullOrEmpty(e.Result.ReturnObject)) Then
 
 
             Dim transJsonSerialiser As New DataContractJsonSerializer(GetType(List(Of ThemeManagerSvc.ThemeColour)))
 
             ' Read the JSON stream into a collection of ThemeColour objects.
-            Dim ms5 As New MemoryStream(Encoding.ASCII.GetBytes(e.Result.ReturnObject))
+            Dim ms5 As New MemoryStream(Encoding.UTF8.GetBytes(e.Result.ReturnObject))
 
             MyColours = DirectCast(transJsonSerialiser.ReadObject(ms5), List(Of ThemeManagerSvc.ThemeColour))
             _myColoursString = e.Result.ReturnObject
@@ -386,7 +387,7 @@ Public Class ThemeControl
 
     End Sub
     ''' <summary>
-    ''' Only an exception is reported to the user. A result with Success False shows nothing.
+    ''' An exception or a result with Success False is reported to the user.
     ''' </summary>
     Private Sub SavedTheme(sender As Object, e As CreateThemeCompletedEventArgs) Handles newThemeService.CreateThemeCompleted
 
@@ -395,7 +396,8 @@ Public Class ThemeControl
         Else
             If e.Error IsNot Nothing Then
                 MessageBox.Show(e.Error.Message, "Theme", MessageBoxButton.OK, MessageBoxImage.Information)
-
+            Else
+                MessageBox.Show("The theme could not be saved", "Theme", MessageBoxButton.OK, MessageBoxImage.Exclamation)
             End If
         End If
     End Sub
