@@ -201,8 +201,8 @@ Public Class GroupPermissions
             ' that was sent.
             ToastMessage.ShowToast("Group Permissions", "Group " & CType(DepartmenTreeView.SelectedItem.Tag, UserManagementSvc.CompanyDepartmentResult).DepartmentName & " permissions updated successfully")
             DirectCast(Parent, Window).DialogResult = True
-        ElseIf e.Result IsNot Nothing AndAlso e.Result.Errors.Count >= 1 Then
-            ToastMessage.ShowErrorToast("Group Permissions", "The service is unavailable at this time, please try again shortly" & vbCrLf & e.Result.Errors(0).ToString)
+        ElseIf e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Errors.Count >= 1 Then
+            ToastMessage.ShowErrorToast("Group Permissions", "The service is unavailable at this time, please try again shortly" & vbCrLf & e.Result.Errors(0).ErrorText)
         Else
             If e.Error IsNot Nothing Then
                 ToastMessage.ShowErrorToast("Group Permissions", "The service is unavailable at this time, please try again shortly" & vbCrLf & e.Error.ToString)
@@ -238,10 +238,10 @@ Public Class GroupPermissions
             End With
 
         Else
-            If e.Result IsNot Nothing And e.Error IsNot Nothing Then
+            If e.Error IsNot Nothing Then
                 ToastMessage.ShowErrorToast("Group Permissions", "There was a problem getting the group permissions" & ControlChars.NewLine & e.Error.Message)
             End If
-            If e.Result Is Nothing Then
+            If e.Error Is Nothing AndAlso e.Result Is Nothing Then
                 ToastMessage.ShowErrorToast("Group Permissions", "Current user permissions were unable to be obtained at this time")
             End If
         End If
@@ -255,7 +255,7 @@ Public Class GroupPermissions
             ' Matches by department ID, not by position. After a save, UserDepartmentGroup holds
             ' only the saved department.
             Dim uDepartment As UserManagementSvc.UserDepartment = (From n In ThisUser.UserDepartmentGroup Where n.DepartId = cDepartment.DepartmentID).FirstOrDefault
-            ThisUser.Permissions = uDepartment.DepartmentPermissions
+            If uDepartment IsNot Nothing Then ThisUser.Permissions = uDepartment.DepartmentPermissions Else ThisUser.Permissions = cDepartment.DepartmentPermissions
         End If
     End Sub
 
