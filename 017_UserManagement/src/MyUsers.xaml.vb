@@ -57,9 +57,9 @@ Public Class MyUsers
 
     Private Sub GetUsers(ByVal sender As Object, ByVal e As UserManagementSvc.ListUsersCompletedEventArgs) Handles newUserService.ListUsersCompleted
         Try
-            ' An empty or failed user list leaves the grid and tree as they were and requests no
+            ' A failed user list leaves the grid and tree as they were and requests no
             ' departments.
-            If e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Count > 0 Then
+            If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
                 UserListView.ItemsSource = e.Result
                 _users = e.Result
                 ' Departments are requested only after users arrive, because PopulateUserTree
@@ -67,6 +67,10 @@ Public Class MyUsers
                 ' when departments complete.
                 newUserService.CompanyDepartmentsListGetbyCompanyIdAsync(_userCredentials)
             Else
+                _main.BusyIndicator.IsBusy = False
+                If e.Error IsNot Nothing Then
+                    MessageBox.Show(e.Error.Message, "Users", MessageBoxButton.OK, MessageBoxImage.Information)
+                End If
             End If
         Catch ex As Exception
             _main.BusyIndicator.IsBusy = False
@@ -435,11 +439,13 @@ Public Class MyUsers
 
     Private Sub DeletedDepartmentComplete(ByVal sender As Object, ByVal e As DepartmentsCompletedEventArgs) Handles newUserService.DepartmentsCompleted
         Try
-            If e.Result IsNot Nothing AndAlso e.Result.Success = True Then
+            If e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Success = True Then
                 ToastMessage.ShowToast("User Management", "Department deleted successfully")
                 Refresh()
             ElseIf e.Error IsNot Nothing Then
-
+                MessageBox.Show(e.Error.Message, "Departments", MessageBoxButton.OK, MessageBoxImage.Information)
+            Else
+                MessageBox.Show("The department could not be deleted.", "Departments", MessageBoxButton.OK, MessageBoxImage.Information)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Departments", MessageBoxButton.OK, MessageBoxImage.Information)
