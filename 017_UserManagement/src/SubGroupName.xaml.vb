@@ -72,12 +72,20 @@ Partial Public Class SubGroupName
     ''' result leaves it open with no message, so the user can retry or cancel.
     ''' </summary>
     Private Sub AddedDepartmentComplete(ByVal sender As Object, ByVal e As UserManagementServiceConnector.UserManagementSvc.DepartmentsCompletedEventArgs) Handles newUserService.DepartmentsCompleted
-        If Not e.Result Is Nothing Then
+        If e.Error Is Nothing AndAlso Not e.Result Is Nothing Then
             If e.Result.Success Then
                 'Save successful
                 CType(Me.Parent, Window).DialogResult = True
             End If
         End If
+    End Sub
+
+    Private Sub SubGroupName_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
+        Try
+            newUserService.Close()
+        Catch
+            newUserService.Abort()
+        End Try
     End Sub
 
 End Class
