@@ -101,9 +101,7 @@ Partial Public Class User
             ThisUser.CompanyID = userCredentials.CompanyID
             ThisUser.ParentUserID = userCredentials.UserID
             ThisUser.UserSecurity = userCredentials.UserSecurity
-            ThisUser.AccessDetails = userCredentials.AccessDetails
-            ThisUser.AccessDetails.UserName = userCredentials.AccessDetails.UserName
-            ThisUser.AccessDetails.Password = userCredentials.AccessDetails.Password
+            ThisUser.AccessDetails.AccountType = userCredentials.AccessDetails.AccountType
 
 
             PopulateUserTree()
@@ -183,6 +181,7 @@ Partial Public Class User
         Try
             ' Loading a second file replaces the earlier rows.
             _importLine.Clear()
+            _userCount = 0
 
             Dim range As Excel.Range = Nothing
             Dim oExcel As New Excel.Application
@@ -202,7 +201,8 @@ Partial Public Class User
             Dim foundData As Boolean = False
             Dim row = 0
             Dim col = 1
-            While eof = False
+            Dim lastRow As Integer = oSheet.UsedRange.Row + oSheet.UsedRange.Rows.Count - 1
+            While eof = False AndAlso row < lastRow
                 row = row + 1
                 If foundData = False Then
                     If oSheet.Cells(row, col).value = "Title" Then foundData = True
@@ -252,6 +252,7 @@ Partial Public Class User
             MessageBox.Show(msg, "File loaded Successfully", MessageBoxButton.OK, MessageBoxImage.Information)
 
         Catch ex As Exception
+            _importLine.Clear()
             MessageBox.Show(ex.Message, "File load error", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
@@ -806,6 +807,8 @@ Partial Public Class User
     ''' set here.
     ''' </summary>
     Private Sub UserSaved(sender As Object, e As UserManagementServiceConnector.UserManagementSvc.UserFunctionsCompletedEventArgs) Handles _newUserService.UserFunctionsCompleted
+        ' Delete replies are handled by DeleteUserComplete.
+        If ThisUser.Method = MethodTypeProcedure.Delete Then Exit Sub
         If e.Error Is Nothing AndAlso Not e.Result Is Nothing AndAlso e.Result.Success Then
             _userSaveId = 0
 
@@ -818,6 +821,7 @@ Partial Public Class User
                 _userSaveId = _user.UserID
             End If
 
+            _newAssignedForms.Clear()
             LookForSelectedForms(FormsTreeView)
 
             Dim newList = New AssignFormList With {.CompanyID = _userCredentials.CompanyID, .UserID = _userSaveId, .FormID = _newAssignedForms, .Security = New FormsCreatorServiceConnector.FormsCreatorSvc.SecurityClass With {.Encryption = _userCredentials.UserSecurity.Encryption, .Transaction = _userCredentials.UserSecurity.Transaction, .UserName = _userCredentials.UserSecurity.ParentUserName, .Password = _userCredentials.UserSecurity.ParentPassword}}
@@ -829,6 +833,12 @@ Partial Public Class User
             If _bulk Then SaveBulkUser()
 
         Else
+            ' Saving again resends the same row, or the username as typed.
+            If _bulk Then
+                _userCount -= 1
+            ElseIf _newUser Then
+                ThisUser.AccessDetails.UserName = ThisUser.AccessDetails.UserName.Substring(Len(Globals.CompanyPrefix) + 1)
+            End If
             If e.Error IsNot Nothing Then
                 MessageBox.Show(e.Error.ToString(), "User Details", MessageBoxButton.OK, MessageBoxImage.Error)
                 _main.BusyIndicator.IsBusy = False
@@ -968,6 +978,10 @@ Partial Public Class User
                 Next
             End If
 
+            For Each alloc As MetaDataAllocation In Me._userAllocations
+                alloc.UserId = userId
+            Next
+
             Return Me._userAllocations
         Catch ex As Exception
             Return Nothing
@@ -1016,6 +1030,11 @@ Partial Public Class User
             PopulatePostcodes()
             _main.BusyIndicator.IsBusy = False
             GetForms()
+        Else
+            ' Without the loaded details there is nothing to save.
+            SaveUserButton.IsEnabled = False
+            _main.BusyIndicator.IsBusy = False
+            MessageBox.Show("There was a problem retrieving the user details", "User Manager", MessageBoxButton.OK)
         End If
         ' Runs whether or not the load succeeded. This is its only caller, so new-user and bulk
         ' screens keep the access checkboxes as the XAML sets them.
@@ -1107,12 +1126,13 @@ Partial Public Class User
     ''' <summary>
     ''' Both this handler and UserSaved handle UserFunctionsCompleted, so both run on every save
     ''' reply and every delete reply. Only this one looks at currentAction. DeleteUserCall is the
-    ''' only place that sets it, and it is never reset afterwards.
+    ''' only place that sets it, and it is reset when the delete reply arrives.
     ''' </summary>
     Private Sub newUserService_UserFunctionsCompleted(sender As Object, e As UserManagementServiceConnector.UserManagementSvc.UserFunctionsCompletedEventArgs) Handles _newUserService.UserFunctionsCompleted
 
         Select Case currentAction
             Case MethodTypeProcedure.Delete
+                currentAction = MethodTypeProcedure.Recall
                 Me.DeleteUserComplete(sender, e)
         End Select
     End Sub

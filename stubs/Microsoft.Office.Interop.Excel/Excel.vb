@@ -82,6 +82,15 @@ Namespace Microsoft.Office.Interop.Excel
                 Return New Range(Me, 0, 0)
             End Get
         End Property
+
+        ''' <summary>
+        ''' The rows that were read, from row 1.
+        ''' </summary>
+        Public ReadOnly Property UsedRange As Range
+            Get
+                Return New Range(Me, 1, 1)
+            End Get
+        End Property
     End Class
 
     Public Class Range
@@ -101,6 +110,21 @@ Namespace Microsoft.Office.Interop.Excel
         Default Public ReadOnly Property Item(RowIndex As Object, ColumnIndex As Object) As Range
             Get
                 Return New Range(_sheet, CInt(RowIndex), CInt(ColumnIndex))
+            End Get
+        End Property
+
+        Public ReadOnly Property Row As Integer
+            Get
+                Return _row
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The rows read from this cell's row down to the last one; only their Count is asked for.
+        ''' </summary>
+        Public ReadOnly Property Rows As ICollection
+            Get
+                Return _sheet.Rows.Skip(_row - 1).ToList
             End Get
         End Property
 
