@@ -21,7 +21,7 @@ Partial Public Class UserLogs
                 Themes.ToastMessage.ShowErrorToast("User Logs", e.Result.ErrorMessage)
             End If
         Else
-            Themes.ToastMessage.ShowErrorToast("User Logs", e.Error.Message)
+            Themes.ToastMessage.ShowErrorToast("User Logs", If(e.Error IsNot Nothing, e.Error.Message, "No data was returned."))
         End If
         MyBusyIndicator.IsBusy = False
     End Sub
