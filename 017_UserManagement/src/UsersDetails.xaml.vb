@@ -23,7 +23,7 @@ Partial Public Class UsersDetails
                 Themes.ToastMessage.ShowErrorToast("User Details", e.Result.ErrorMessage)
             End If
         Else
-            Themes.ToastMessage.ShowErrorToast("User Details", e.Error.Message)
+            Themes.ToastMessage.ShowErrorToast("User Details", If(e.Error IsNot Nothing, e.Error.Message, "No user details were returned."))
         End If
         MyBusyIndicator.IsBusy = False
     End Sub
