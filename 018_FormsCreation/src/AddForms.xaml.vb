@@ -62,6 +62,7 @@ Public Class AddForms
 
             PopulateTreeView()
         Else
+            BusyIndicator.IsBusy = False
             ' A result with Success false carries the service's own error texts. A missing result
             ' or a transport error gets the generic message instead.
             If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
@@ -242,8 +243,8 @@ Public Class AddForms
                     Dim uiCount = CType(CType(item.Header, StackPanel).Children(0), RadNumericUpDown)
                     ' Adds one entry per copy. A count of 3 gives three SelectedForm entries with
                     ' the same FilledFormId. The counter is Double because Value is a nullable
-                    ' Double.
-                    For i As Double = 1 To uiCount.Value Step 1
+                    ' Double. An empty box counts as one copy.
+                    For i As Double = 1 To uiCount.Value.GetValueOrDefault(1) Step 1
 
                         SelectedForms.Add(New SelectedForm() With {.FilledFormId = CType(item.Tag, FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass).FormID, _
                                                                    .FormName = CType(item.Tag, FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass).FormName, _
