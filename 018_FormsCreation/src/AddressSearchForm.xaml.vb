@@ -79,9 +79,9 @@ Public Class AddressSearchForm
             AddressesComboBox.ItemsSource = e.Result.Address
             AddressesComboBox.DisplayMemberPath = "AddressSummary"
         Else
-            ' No error means the service answered but reported no success, so its own message is
-            ' shown.
-            If e.Error Is Nothing Then
+            ' A result with no error means the service answered but reported no success, so its own
+            ' message is shown.
+            If e.Error Is Nothing AndAlso Not e.Result Is Nothing Then
                 MessageBox.Show(e.Result.Msg, "Address Search", MessageBoxButton.OK)
             Else
                 MessageBox.Show("The service is unavailable at this time, please try again shortly", "Address Search", MessageBoxButton.OK)
