@@ -438,6 +438,7 @@ Public Class AdvancedDrawingField
         drawingCanvas.RefreshClip()
         ' The busy indicator covers the canvas while the picture dialog is open.
         BusyIndicator.IsBusy = True
+        Try
         Dim ofdDialog As New Forms.OpenFileDialog
         With ofdDialog
             .Title = "Select a picture"
@@ -451,7 +452,9 @@ Public Class AdvancedDrawingField
             newImage.Source = New BitmapImage(New Uri(ofdDialog.FileName))
             drawingCanvas.Children.Add(newImage)
         End If
-        BusyIndicator.IsBusy = False
+        Finally
+            BusyIndicator.IsBusy = False
+        End Try
     End Sub
 
     Private Sub menuEditUndo_Click(sender As Object, e As RoutedEventArgs)
