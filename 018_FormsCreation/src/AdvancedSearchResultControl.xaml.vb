@@ -102,12 +102,12 @@ Public Class AdvancedSearchResultControl
             ListOfTabRecords.Remove(recordToBeRemoved)
         End If
         ' After a close, the first remaining tab becomes the selected one.
+        stkTabControl.Children.Remove(sender)
         If ListOfTabRecords.Count >= 1 Then
             Dim newTabToSelect As Integer = ListOfTabRecords(0).TabId
             SelectedTabNum = newTabToSelect
             DisplayTabRecordData(SelectedTabNum)
             ChangeSelectedTabUi(SelectedTabNum)
-            stkTabControl.Children.Remove(sender)
         End If
         '===============================================================================
 
@@ -183,7 +183,7 @@ Public Class AdvancedSearchResultControl
 
     Public Sub DisplayNextPageData(JsonData As String, pageNum As Integer, tabId As Integer)
         Dim sucess As Boolean = AddTabRecordToList(JsonData, pageNum, tabId)
-        If sucess Then DisplayTabRecordData(tabId)
+        If sucess AndAlso tabId = SelectedTabNum Then DisplayTabRecordData(tabId)
         ' Cleared even when the reply was dropped, so the panel does not stay busy.
         BusyIndicator.IsBusy = False
     End Sub
@@ -211,7 +211,7 @@ Public Class AdvancedSearchResultControl
             '//Check the number in the textbox is a numeric value if not display a msgbox.
             Dim regex As New Regex("^[0-9]+$")
             ' Digits only, so signs, spaces and empty text are rejected; "0" passes this check.
-            Dim match As Boolean = regex.IsMatch(txtNumRecords.Text)
+            Dim match As Boolean = regex.IsMatch(txtNumRecords.Text) AndAlso Integer.TryParse(txtNumRecords.Text, Nothing)
             If match Then
                 Dim newNumOfRecords As Integer = Convert.ToInt32(txtNumRecords.Text)
                 '//This should bubble up to the Advanced Class which will then call a function in this class. 
@@ -239,7 +239,7 @@ Public Class AdvancedSearchResultControl
             BusyIndicator.IsBusy = True
 
             Dim regex As New Regex("^[0-9]+$")
-            Dim match As Boolean = regex.IsMatch(txtNumRecords.Text)
+            Dim match As Boolean = regex.IsMatch(txtNumRecords.Text) AndAlso Integer.TryParse(txtNumRecords.Text, Nothing)
             If match Then
                 Dim newNumRecperPage As Integer = Convert.ToInt32(txtNumRecords.Text)
                 Dim tabRecordToLookAt As TabRecordData = (From ta In ListOfTabRecords Where ta.TabId = SelectedTabNum Select ta).FirstOrDefault
@@ -277,7 +277,7 @@ Public Class AdvancedSearchResultControl
         If Not (BusyIndicator.IsBusy) And SelectedTabNum >= 1 Then
             BusyIndicator.IsBusy = True
             Dim regex As New Regex("^[0-9]+$")
-            Dim match As Boolean = regex.IsMatch(txtNumRecords.Text)
+            Dim match As Boolean = regex.IsMatch(txtNumRecords.Text) AndAlso Integer.TryParse(txtNumRecords.Text, Nothing)
             If match Then
                 Dim newNumRecperPage As Integer = Convert.ToInt32(txtNumRecords.Text)
                 Dim tabRecordToLookAt As TabRecordData = (From ta In ListOfTabRecords Where ta.TabId = SelectedTabNum Select ta).FirstOrDefault
