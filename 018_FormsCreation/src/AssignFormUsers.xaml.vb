@@ -59,6 +59,7 @@ Public Class AssignFormUsers
     ''' after a failure resumes at the failed tile.
     ''' </summary>
     Private _currSave As Integer = 0
+    Private _saving As Boolean = False
 
     Public Sub New(instance As InstanceDetails, main As Main, listofFilledFormData As List(Of FilledFormData), myInstances As MyInstances)
 
@@ -164,7 +165,13 @@ Public Class AssignFormUsers
                         .UserSecurity = UserManagementServiceConnector.Globals.SecurityData
                         }
                     newUserService.CompanyDepartmentsListGetbyCompanyIdAsync(qry)
+                Else
+                    _main.BusyIndicator.IsBusy = False
+                    MessageBox.Show("No users were returned", "Users", Windows.MessageBoxButton.OK, MessageBoxImage.Information)
                 End If
+            Else
+                _main.BusyIndicator.IsBusy = False
+                MessageBox.Show(e.Error.Message, "Users", Windows.MessageBoxButton.OK, MessageBoxImage.Information)
             End If
         Catch ex As Exception
             _main.BusyIndicator.IsBusy = False
@@ -340,7 +347,7 @@ Public Class AssignFormUsers
 
     ''' <summary>
     ''' Collects the user IDs of ticked, enabled user nodes by walking down through department
-    ''' nodes. IDs are de-duplicated within each level.
+    ''' nodes. IDs are de-duplicated across all levels.
     ''' </summary>
     Private Function LookForSelectedForms(treeItem As Object) As ObjectModel.ObservableCollection(Of Integer)
         Dim ret As New ObjectModel.ObservableCollection(Of Integer)
@@ -361,7 +368,9 @@ Public Class AssignFormUsers
                 If checknode.Items.Count > 0 Then
                     Dim users = LookForSelectedForms(checknode)
                     For Each itm In users
-                        ret.Add(itm)
+                        If Not ret.Contains(itm) Then
+                            ret.Add(itm)
+                        End If
                     Next
                 End If
             End If
@@ -460,6 +469,9 @@ Public Class AssignFormUsers
     End Sub
 
     Private Sub SaveButton_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles SaveButton.MouseLeftButtonUp
+        If _saving Then
+            Exit Sub
+        End If
 
         ' With no tiles there is nothing to send, so the screen closes straight away.
         If FormsListBox.Items.Count = 0 Then
@@ -475,6 +487,7 @@ Public Class AssignFormUsers
             Dim ctag As FormsUsers = CType(CType(_selectedItem.Content, Grid).Tag, FormsUsers)
             ctag.Users = LookForSelectedForms(UserTreeView)
         End If
+        _saving = True
         SaveDetails()
     End Sub
     ''' <summary>
@@ -507,6 +520,7 @@ Public Class AssignFormUsers
         Else
             ' Any failure stops the chain and leaves the screen open. Tiles already saved are not
             ' sent again.
+            _saving = False
             If e.Error Is Nothing AndAlso Not e.Result Is Nothing Then
                 Dim message As String = e.Result.Errors.Aggregate("", Function(current, term) current & term.ErrorText & vbCrLf)
                 MessageBox.Show("There was a problem saving the details" & vbCrLf & message, "Form User Alllocation", MessageBoxButton.OK)
