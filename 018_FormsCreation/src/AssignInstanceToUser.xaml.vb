@@ -182,8 +182,11 @@ Class AssignInstanceToUser
                 Else
                     SaveItem()
                 End If
-
+            Else
+                ToastMessage.ShowErrorToast("Instance(s) Update", "The instance could not be assigned to the selected user.")
             End If
+        Else
+            ToastMessage.ShowErrorToast("Instance(s) Update", "The instance could not be assigned to the selected user.")
         End If
 
     End Sub
