@@ -42,8 +42,7 @@ Public Class CalculationGrid
             })
 
             ' Every property other than grid_rows is read as columns. Each value must hold items
-            ' with a title; otherwise the empty Catch ends construction and keeps whatever was
-            ' already added.
+            ' with a title; otherwise construction ends and the exception reaches the caller.
             For Each rowcol As JToken In json(id.ToString())("option")
                 If CType(rowcol, JProperty).Name.Equals("grid_rows") Then
 
@@ -192,6 +191,7 @@ Public Class CalculationGrid
                         })
             GrdContent.ShowGridLines = True
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
