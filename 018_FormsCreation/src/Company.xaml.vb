@@ -109,6 +109,7 @@ Public Class Company
 
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "Address Search", MessageBoxButton.OK, MessageBoxImage.Error)
 
         End Try
     End Sub
