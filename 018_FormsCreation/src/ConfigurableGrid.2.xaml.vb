@@ -40,9 +40,9 @@ Partial Public Class ConfigurableGrid
         ' First.First reads that property's value, so the flags read below and the options
         ' read by formId only agree when the first key is this form's id.
         Dim configurableGridDetails As JObject = JObject.Parse(itemJson)
-        ' Only the presence of the key is checked, so any value, even false, turns this on.
+        ' The key's value decides whether the grid is always included.
         If configurableGridDetails.First.First("includeIfHidden") IsNot Nothing Then
-            _alwaysinclude = True
+            _alwaysinclude = CBool(configurableGridDetails.First.First("includeIfHidden"))
         End If
         If configurableGridDetails.First.First("isReadOnly") IsNot Nothing Then
             _isReadOnly = CBool(configurableGridDetails.First.First("isReadOnly"))
@@ -55,8 +55,8 @@ Partial Public Class ConfigurableGrid
         End If
 
 
-        ' Any exception not caught per column or per cell ends the build here silently and
-        ' leaves a partly drawn grid.
+        ' Any exception not caught per column or per cell ends the build here, is shown to
+        ' the user and leaves a partly drawn grid.
         Try
             Dim img As New Image() With {.Width = 25, .Height = 25, .Margin = New Thickness(5), .HorizontalAlignment = HorizontalAlignment.Left}
             img.Source = New BitmapImage(New Uri(System.Windows.Forms.Application.StartupPath & "\Images\" & "Creator\Advanced\Configurable Grid.png"))
@@ -295,7 +295,7 @@ Partial Public Class ConfigurableGrid
                                     AddHandler CType(txt, TextBox).TextChanged, AddressOf RuleTextChanged
                                 End If
                                 txt.IsReadOnly = _isReadOnly
-                                txt.Height = 20
+                                txt.Height = Double.NaN
 
                             ElseIf _Columns.Values(columnIndex - 1) = "currency" Then
                                 txt = New Telerik.Windows.Controls.RadMaskedCurrencyInput() With {.HorizontalAlignment = HorizontalAlignment.Center}
@@ -493,6 +493,7 @@ Partial Public Class ConfigurableGrid
             GrdContent.Children.Add(lblTitle)
             GrdContent.Children.Add(img)
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
         ' Counts the header row and any totals row, e.g. 3 rows + header + totals = 5. It runs
         ' even if the build above stopped early.
