@@ -35,7 +35,7 @@ Partial Public Class ConfigurableGrid
         ' The key carries the 1-based row position, so the third row named "Petty cash" becomes
         ' "<Row_3>Petty_cash".
         Dim newRow As String = "<Row_" & (_rows.Count + 1) & ">" & rowName
-        If _rows.Contains(newRow) Then
+        If _rows.Any(Function(r) r.Substring(r.IndexOf(">") + 1).Replace(" ", "_") = rowName) Then
             MessageBox.Show("A row by this name already exists.")
             Exit Sub
         End If
@@ -115,7 +115,7 @@ Partial Public Class ConfigurableGrid
                     newCol = New TextBox With {.AcceptsReturn = True}
                     Dim ruleCol = _ruleColumns.Where(Function(c) c.Index = indCol - 1).SingleOrDefault()
                     If ruleCol IsNot Nothing Then AddHandler CType(newCol, TextBox).TextChanged, AddressOf RuleTextChanged
-                    newCol.Height = 20
+                    newCol.Height = Double.NaN
                 ElseIf _Columns.Values(indCol - 1) = "currency" Then
                     newCol = New RadMaskedCurrencyInput() With {.HorizontalAlignment = HorizontalAlignment.Center}
                     If _calculation Then AddHandler CType(newCol, RadMaskedCurrencyInput).ValueChanged, AddressOf DoCalculation
@@ -304,8 +304,10 @@ Partial Public Class ConfigurableGrid
         ' there. _currImage records which cell the download belongs to.
         If (gImage.MyImage.OnlineId > 0) AndAlso String.IsNullOrEmpty(gImage.MyImage.ImageUrl) Then
             BusyIndicator.IsBusy = True
-            _currImage = img
-            DownloadImage()
+            If Not _mediaPending Then
+                _currImage = img
+                DownloadImage()
+            End If
             Return
         End If
         If img.Source Is Nothing Then
@@ -349,7 +351,7 @@ Partial Public Class ConfigurableGrid
             Dim m_encoder As New PngBitmapEncoder
             m_encoder.Frames.Add(BitmapFrame.Create(CType(imgEditor.ImageEditorUi.ImageEditor.Image.Bitmap, System.Windows.Media.Imaging.BitmapSource)))
             m_encoder.Save(stream_)
-            File.WriteAllBytes(newImFname, stream_.GetBuffer())
+            File.WriteAllBytes(newImFname, stream_.ToArray())
             img.Source = New BitmapImage(New Uri(newImFname))
             If img.Tag Is Nothing Then
                 img.Tag = New GridImage()
