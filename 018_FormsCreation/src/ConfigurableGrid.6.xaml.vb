@@ -30,6 +30,8 @@ Imports System.Windows.Ink
 Partial Public Class ConfigurableGrid
     Inherits UserControl
 
+    Private _mediaPending As Boolean
+
     Private Sub SignClicked(sender As Object, e As MouseButtonEventArgs)
         Dim img As Image = DirectCast(sender, Image)
         Dim Mypic As GridImage = DirectCast(img.Tag, GridImage)
@@ -38,8 +40,10 @@ Partial Public Class ConfigurableGrid
         ' file.
         If Mypic.MyImage.OnlineId > 0 AndAlso String.IsNullOrEmpty(Mypic.MyImage.ImageUrl) Then
             BusyIndicator.IsBusy = True
-            _currImage = img
-            DownloadImage()
+            If Not _mediaPending Then
+                _currImage = img
+                DownloadImage()
+            End If
         Else
             If img.Source Is Nothing Then
             Else
@@ -58,6 +62,7 @@ Partial Public Class ConfigurableGrid
                     Dim encoder = New PngBitmapEncoder()
                     encoder.Frames.Add(BitmapFrame.Create(img.Source))
                     encoder.Save(saveStream)
+                    saveStream.Position = 0
                     EditorFrame.ImageEditorUi.Image = New RadBitmap(saveStream)
                 Else
                     Dim saveStream As New MemoryStream
@@ -67,6 +72,7 @@ Partial Public Class ConfigurableGrid
                     Dim encoder = New PngBitmapEncoder()
                     encoder.Frames.Add(BitmapFrame.Create(img.Source))
                     encoder.Save(saveStream)
+                    saveStream.Position = 0
                     EditorFrame.ImageEditorUi.Image = New RadBitmap(saveStream)
                 End If
                 ' ShowDialog returns a nullable Boolean. Only a True result saves, so closing the
@@ -84,7 +90,7 @@ Partial Public Class ConfigurableGrid
                     Dim encoder = New PngBitmapEncoder()
                     encoder.Frames.Add(BitmapFrame.Create(EditorFrame.ImageEditorUi.ImageEditor.Image.Bitmap))
                     encoder.Save(saveStream)
-                    File.WriteAllBytes(fnew, saveStream.GetBuffer)
+                    File.WriteAllBytes(fnew, saveStream.ToArray)
                     img.Source = New BitmapImage(New Uri(fnew))
                     Mypic.MyImage.ImageUrl = fnew
                 End If
@@ -100,11 +106,13 @@ Partial Public Class ConfigurableGrid
 		p.SecurityDetails = FormsManagerServiceConnector.Globals.SecurityData
 		p.UserID = Globals.UserId
 		p.CompanyID = Globals.CompanyId
+		_mediaPending = True
 		newFormsManagementService.DownloadMediaAsync(p)
 	End Sub
     Private Sub GotMedia(sender As Object, e As FormsManagerServiceConnector.FormsManagerSvc.DownloadMediaCompletedEventArgs) Handles newFormsManagementService.DownloadMediaCompleted
         ' Cleared before the result is checked, so the busy state also ends on a failed download.
         BusyIndicator.IsBusy = False
+        _mediaPending = False
         If e.Error Is Nothing AndAlso Not e.Result Is Nothing AndAlso e.Result.Success Then
             Dim folderPathString As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Formation\Images\"
             'gets the images path of the current user logged in 
@@ -121,7 +129,7 @@ Partial Public Class ConfigurableGrid
             End If
             ' Continue the chain with the next image still missing a local file. After a failure
             ' the chain stops, and the remaining images wait for a later click or call.
-            DownloadImages()
+            If e.Result.Media.Data.Length > 0 Then DownloadImages()
         Else
             If e.Error Is Nothing AndAlso Not e.Result Is Nothing Then
                 Dim errorList As ObservableCollection(Of Errors) = e.Result.Errors
@@ -150,6 +158,7 @@ Partial Public Class ConfigurableGrid
                     p.UserID = Globals.UserId
                     p.CompanyID = Globals.CompanyId
                     _currImage = DirectCast(GrdContent.Children.Item(i), Image)
+                    _mediaPending = True
                     newFormsManagementService.DownloadMediaAsync(p)
                     Exit For ' the rest we come in to complete function
                 End If
