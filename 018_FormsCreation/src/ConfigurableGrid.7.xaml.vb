@@ -15,7 +15,7 @@ Partial Public Class ConfigurableGrid
         For Each calc In _calculationColumns
             If calc.IsDateCalc Or calc.IsTimeCalc Then
 
-                Dim UpdateControl As New RadMaskedNumericInput
+                Dim UpdateControl As RadMaskedNumericInput = Nothing
                 For I = 0 To GrdContent.Children.Count - 1
                     If TypeOf (GrdContent.Children(I)) Is RadMaskedNumericInput Then
                         Dim Cont = CType(GrdContent.Children(I), RadMaskedNumericInput)
@@ -31,6 +31,7 @@ Partial Public Class ConfigurableGrid
 
                 Next
                 If UpdateControl IsNot Nothing Then
+                    RemoveHandler UpdateControl.ValueChanged, AddressOf DoCalculation
                     AddHandler UpdateControl.ValueChanged, AddressOf DoCalculation
 
                     Dim Calcstring As String = calc.MyCalculation
@@ -126,7 +127,7 @@ Partial Public Class ConfigurableGrid
                     For Each c In Calcstring
                         ' Only characters A to Z count as parameters, so lowercase text and digits
                         ' in the formula are left as they are.
-                        If Asc(c) >= 65 AndAlso Asc(c) <= 90 Then 'make sure c in calc A-Z
+                        If Asc(c) >= 65 AndAlso Asc(c) <= 90 AndAlso Not plist.Contains(c.ToString) Then 'make sure c in calc A-Z
                             plist.Add(c)
                         End If
                     Next
