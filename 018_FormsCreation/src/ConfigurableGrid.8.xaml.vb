@@ -217,7 +217,9 @@ Partial Public Class ConfigurableGrid : Inherits UserControl
         Dim val As String = ""
         If TypeOf (parent.Parent) Is LookupDrownGridItem Then
             Dim lookUpDDL As LookupDrownGridItem = parent.Parent
-            val = lookUpDDL.DdlContent.SelectedItem.Key & "/" & lookUpDDL.DdlContent.SelectedItem.Value(0) & "/" & lookUpDDL.DdlContent.SelectedItem.Value(1) & "/" & lookUpDDL.DdlContent.SelectedItem.Value(2)
+            If lookUpDDL.DdlContent.SelectedItem IsNot Nothing Then
+                val = lookUpDDL.DdlContent.SelectedItem.Key & "/" & lookUpDDL.DdlContent.SelectedItem.Value(0) & "/" & lookUpDDL.DdlContent.SelectedItem.Value(1) & "/" & lookUpDDL.DdlContent.SelectedItem.Value(2)
+            End If
         Else
             If TypeOf (sender) Is RadMaskedNumericInput Then
                 ' An empty numeric or currency input is reported as "0" so that summaries
