@@ -136,7 +136,7 @@ Public Class CopyInstance
 
     Private Sub GotFormList(sender As Object, e As ListFilledFormsByInstanceIDCompletedEventArgs) Handles formsManagerService.ListFilledFormsByInstanceIDCompleted
         ' Cleared first so the indicator also goes away on failure. On any failure no lines are
-        ' listed and no message is shown.
+        ' listed and an error message is shown.
         BusyIndicator.IsBusy = False
         Dim listOf As List(Of FilledFormData)
         If e.Error Is Nothing AndAlso Not IsNothing(e.Result) Then
@@ -155,7 +155,11 @@ Public Class CopyInstance
                         FormsStackPanel.Children.Add(newCopy)
                     Next
                 End If
+            Else
+                ToastMessage.ShowErrorToast("Form List", "There was a problem loading the forms for this instance")
             End If
+        Else
+            ToastMessage.ShowErrorToast("Form List", "The service is unavailable at this time, please try again shortly")
         End If
     End Sub
     Private Sub LogonButton_MouseEnter(sender As Object, e As MouseEventArgs) Handles SaveButton.MouseEnter
@@ -175,7 +179,7 @@ Public Class CopyInstance
     End Sub
 
     Private Sub CancelButton_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles CancelButton.MouseLeftButtonUp
-        CType(Me.Parent, Windows.Window).DialogResult = True
+        CType(Me.Parent, Windows.Window).DialogResult = False
     End Sub
 
     Private Sub SaveButton_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles SaveButton.MouseLeftButtonUp
