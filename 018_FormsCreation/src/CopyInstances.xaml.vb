@@ -75,6 +75,7 @@ Public Class CopyInstances
     Private Sub SaveButton_MouseLeftButtonUp(sender As Object, e As Input.MouseButtonEventArgs) Handles SaveButton.MouseLeftButtonUp
         ' Counts the checked rows from index _currInstanceCount onward. The total is only used for
         ' the "N of M" progress text.
+        _totalBeingProcessed = _currInstanceCount
         For x As Integer = _currInstanceCount To PnlInstances.Children.Count - 1
             _currInstance = PnlInstances.Children(x)
             If _currInstance.CbkInclude.IsChecked Then
@@ -215,11 +216,18 @@ Public Class CopyInstances
         Else
             ' A successful reply with no FormData means the instance has no filled forms, so it is
             ' saved without any.
-            If e.Result IsNot Nothing AndAlso e.Result.Success AndAlso e.Result.FormData Is Nothing Then
+            If e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Success AndAlso e.Result.FormData Is Nothing Then
                 SaveInstance()
             End If
             If e.Error Is Nothing AndAlso e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
+                If Not e.Result.Success Then
+                    BusyIndicator.IsBusy = False
+                    Dim ErrorText As String = e.Result.Errors.Aggregate("", Function(current As String, term As FormsManagerServiceConnector.FormsManagerSvc.Errors) current + term.errorText + vbCrLf)
+                    Global.Themes.ToastMessage.ShowErrorToast("Service Error", "There was a problem retrieving the forms" & vbCrLf & ErrorText)
+                End If
             Else
+                BusyIndicator.IsBusy = False
+                Global.Themes.ToastMessage.ShowErrorToast("Service Error", "The service is unavailable at this time, please try again shortly")
             End If
         End If
     End Sub
