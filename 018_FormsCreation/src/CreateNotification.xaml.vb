@@ -62,23 +62,24 @@ Public Class CreateNotification
     Private Sub GetNotificaitonTemplatesComplete(sender As Object, e As NotificationService.NotificationTemplatesMethodsCompletedEventArgs) Handles newNotificationService.NotificationTemplatesMethodsCompleted
         BusyIndicator.IsBusy = False
         If Not _saving Then
-            If e.Result IsNot Nothing AndAlso e.Result.Success Then
+            If e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Success Then
                 Dim ordered = (From t In e.Result.NotificationDetails Order By t.NotificationTitle Select t).ToList
                 ' The placeholder has ID 0 and sits at index 0. Selecting it hides the target and
                 ' forms rows, and Save rejects any index below 1.
                 ordered.Insert(0, New NotificationService.ListNotificationTemplateRequest With {.NotificationTitle = "Please Select...", .NotificationTempaletID = 0})
                 If _filledForm IsNot Nothing Then
                     ' Each template ID on the filled form is looked up in the sorted list and that
-                    ' entry is appended to the end. IDs with no match are skipped.
+                    ' entry is collected into a separate list. IDs with no match are skipped.
+                    Dim matchedTemplates = New List(Of NotificationService.ListNotificationTemplateRequest)
                     For Each tempId In _filledForm.NotificationTemplates
                         Dim local = tempId
                         Dim add = (From t In ordered Where t.NotificationTempaletID.Equals(local) Select t).FirstOrDefault
                         If add IsNot Nothing Then
-                            ordered.Add(add)
+                            matchedTemplates.Add(add)
                         End If
                     Next
-                    ordered.Insert(0, New NotificationService.ListNotificationTemplateRequest With {.NotificationTitle = "Please Select...", .NotificationTempaletID = 0})
-                    ComboTemplates.ItemsSource = ordered
+                    matchedTemplates.Insert(0, New NotificationService.ListNotificationTemplateRequest With {.NotificationTitle = "Please Select...", .NotificationTempaletID = 0})
+                    ComboTemplates.ItemsSource = matchedTemplates
                     ComboTemplates.DisplayMemberPath = "NotificationTitle"
                     ComboTemplates.SelectedIndex = 1
                 Else
@@ -233,7 +234,7 @@ Public Class CreateNotification
     End Sub
 
     Private Sub SearchGroups()
-        If TxtGroupSearch.Text = "" Then
+        If TxtGroupSearch.Text = "" OrElse UserGroups Is Nothing Then
             LstGroups.ItemsSource = UserGroups
         Else
             Dim matched = (From grp In UserGroups Where grp.DepartmentName.ToLower.Contains(TxtGroupSearch.Text.ToLower) Select grp).ToList
@@ -325,12 +326,12 @@ Public Class CreateNotification
                 End If
 
             Catch ex As Exception
-
+                MessageBox.Show("There was an error in getting the Instances" & vbCrLf & ex.Message, "Filled Forms", MessageBoxButton.OK)
             End Try
         ElseIf e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Count = 0 Then
             LstInstances.ItemsSource = Nothing
             LstForms.ItemsSource = Nothing
-        ElseIf e.Error IsNot Nothing AndAlso e.Result Is Nothing Then
+        ElseIf e.Error IsNot Nothing Then
             MessageBox.Show("There was an error in getting the Instances" & vbCrLf & e.Error.Message, "Filled Forms", MessageBoxButton.OK)
         End If
     End Sub
@@ -366,6 +367,8 @@ Public Class CreateNotification
         ElseIf e.Error Is Nothing AndAlso e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
             Dim errors = e.Result.Errors
             Dim result = errors.Aggregate("", Function(current, term) current & (term.errorText & vbCrLf))
+            LstForms.ItemsSource = Nothing
+            MessageBox.Show(result, "Meta Data", MessageBoxButton.OK)
         End If
     End Sub
 
@@ -394,6 +397,7 @@ Public Class CreateNotification
         ElseIf e.Error Is Nothing AndAlso e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
             Dim errors = e.Result.Errors
             Dim result = errors.Aggregate("", Function(current, term) current & (term.errorText & vbCrLf))
+            MessageBox.Show(result, "Filled Forms", MessageBoxButton.OK)
         End If
     End Sub
 
@@ -454,7 +458,7 @@ Public Class CreateNotification
     End Sub
 
     Private Sub AddedNotification(sender As Object, e As NotificationService.AssignNotificationsCompletedEventArgs)
-        If e.Result IsNot Nothing AndAlso e.Error Is Nothing AndAlso e.Result.Success Then
+        If e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Success Then
             Themes.ToastMessage.ShowToast("New Notification", "Notification created successfully")
             ' The control must be the direct Content of a Window, or the cast fails. Setting
             ' DialogResult closes a window shown with ShowDialog.
