@@ -24,6 +24,7 @@ Public Class CsvImport
     Private _file As String
     Private _toProcess As Object = 0
     Private _noProcessing As Object = 0
+    Private _currentJob As StreetWorks
     Private _userCredentials As UserClass
     Private WithEvents newUserService As UserClient = UserManagementServiceInstance.GetNewInstance
     Private _departments As ObservableCollection(Of UserManagementSvc.CompanyDepartmentResult)
@@ -237,13 +238,14 @@ Public Class CsvImport
             Dim xlWorkBooks As Microsoft.Office.Interop.Excel.Workbooks = xlApp.Workbooks
             Dim xlBook As Microsoft.Office.Interop.Excel.Workbook = xlWorkBooks.Open(_file)
             ' The workbook must have a sheet named "Sheet 1". Any exception in this method is
-            ' swallowed, and the grid then shows whatever rows were read.
+            ' reported, and the grid then shows whatever rows were read.
             Dim xlWorkSheet As Microsoft.Office.Interop.Excel.Worksheet = xlBook.Worksheets("Sheet 1")
 
             Dim cont As Boolean = False
             Dim containsHeaders As Boolean = False
             Dim h As Integer = 0
             Dim y As Integer = 1
+            Dim lastRow As Integer = xlWorkSheet.UsedRange.Row + xlWorkSheet.UsedRange.Rows.Count - 1
 
             ' Walks column 1 down from row 1. Rows up to and including the "work_reference_number"
             ' header are skipped. Every later row is one job, until the first empty cell in column
@@ -254,6 +256,8 @@ Public Class CsvImport
                 If containsHeaders = False Then
                     If xlWorkSheet.Cells(h, y).value = "work_reference_number" Then
                         containsHeaders = True
+                    ElseIf h >= lastRow Then
+                        cont = True
                     End If
                 Else
 
@@ -347,6 +351,7 @@ Public Class CsvImport
             ReleaseObject(xlWorkBooks)
             ReleaseObject(xlApp)
         Catch ee As Exception
+            MessageBox.Show("There was a problem reading the spreadsheet" & vbNewLine & ee.Message, "Import", MessageBoxButton.OK)
         End Try
     End Sub
 
@@ -356,6 +361,7 @@ Public Class CsvImport
     ''' the original cell text, not the partly replaced result. The region test ignores case.
     ''' </summary>
     Private Function GenerateContractRegionLine(originalline As String) As String
+        If originalline Is Nothing Then Return originalline
         Dim contractorList As ContractorResult = _newCompanyService.ListContractors
         Dim regionList As RegionResult = _newCompanyService.ListRegions
 
@@ -504,6 +510,7 @@ Public Class CsvImport
                 ' Marked before the save completes so the next call moves on to the following job.
                 ' Clear Selected or Clear All resets the flag and makes a job eligible again.
                 fh.Processed = True
+                _currentJob = fh
                 _newFormsManagerService.SaveAsync(objFilledForm)
                 Exit Sub
             End If
@@ -530,17 +537,19 @@ Public Class CsvImport
 
             ' The Boolean is turned into "true" or "false" and converted back by If, so this line
             ' behaves like the ones below it.
-            If item.Value.ToLower.Contains("northumberland").ToString.ToLower Then item.Value = "Northumberland & County Durham"
-            If item.Value.ToLower.Contains("tyne") Then item.Value = "Tyne & Wear"
-            If item.Value.ToLower.Contains("teeside") Then item.Value = "Teeside"
-            ' Both spellings map to the single list entry "Teeside".
-            If item.Value.ToLower.Contains("teesside") Then item.Value = "Teeside"
-            If item.Value.ToLower.Contains("dales") Then item.Value = "Yorkshire Dales"
-            If item.Value.ToLower.Contains("wolds") Then item.Value = "Yorkshire Moors & Wolds"
-            If item.Value.ToLower.Contains("west") Then item.Value = "West Yorkshire"
-            If item.Value.ToLower.Contains("humber") Then item.Value = "Humber Estuary"
-            If item.Value.ToLower.Contains("south") Then item.Value = "South Yorkshire"
-            If item.Value.ToLower.Contains("lincolnshire") Then item.Value = "North Lincolnshire"
+            If item.Value IsNot Nothing Then
+                If item.Value.ToLower.Contains("northumberland").ToString.ToLower Then item.Value = "Northumberland & County Durham"
+                If item.Value.ToLower.Contains("tyne") Then item.Value = "Tyne & Wear"
+                If item.Value.ToLower.Contains("teeside") Then item.Value = "Teeside"
+                ' Both spellings map to the single list entry "Teeside".
+                If item.Value.ToLower.Contains("teesside") Then item.Value = "Teeside"
+                If item.Value.ToLower.Contains("dales") Then item.Value = "Yorkshire Dales"
+                If item.Value.ToLower.Contains("wolds") Then item.Value = "Yorkshire Moors & Wolds"
+                If item.Value.ToLower.Contains("west") Then item.Value = "West Yorkshire"
+                If item.Value.ToLower.Contains("humber") Then item.Value = "Humber Estuary"
+                If item.Value.ToLower.Contains("south") Then item.Value = "South Yorkshire"
+                If item.Value.ToLower.Contains("lincolnshire") Then item.Value = "North Lincolnshire"
+            End If
         End If
         Return item
     End Function
@@ -568,6 +577,7 @@ Public Class CsvImport
         If e.Error Is Nothing AndAlso Not e.Result Is Nothing AndAlso e.Result.Success Then
             ProcessStreetWorks()
         Else
+            If _currentJob IsNot Nothing Then _currentJob.Processed = False
             If e.Error Is Nothing AndAlso Not e.Result Is Nothing Then
 
                 ' One line per returned error, e.g. two errors give "a" & newline & "b" & newline.
