@@ -88,11 +88,11 @@ Public Class CustomStatus
     End Sub
 
     ''' <summary>
-    ''' The cache is replaced only when the server returns a list. On a null result the old cache
-    ''' stays and the list is rebuilt from it.
+    ''' The cache is replaced only when the server returns a list. On a failed call or a null result
+    ''' the old cache stays and the list is rebuilt from it.
     ''' </summary>
     Private Sub GetFormStatusList(sender As Object, e As FilledFormStatusSelectCompletedEventArgs) Handles _formsManagerService.FilledFormStatusSelectCompleted
-        If e.Result IsNot Nothing Then
+        If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
             Globals.FormStatuses.Clear()
             For i = 0 To e.Result.Count - 1
                 Globals.FormStatuses.Add(e.Result(i).FilledFormStatusDetails)
@@ -266,17 +266,27 @@ Public Class CustomStatus
         If MessageBox.Show("Are you sure you would like to delete this status?" & vbCrLf & "If this status has been used by any existing forms, they will no longer have a valid status. If this status has been used as the default status for any form structures, these form structures will no longer have a default status.", "Remove status?", MessageBoxButton.OKCancel) = MessageBoxResult.OK Then
             Dim statusObj As FormsManagerSvc.FilledFormStatus = currRow.FormStatusDetails
             statusObj.Active = False
-            FormStack.Items.Remove(FormStack.SelectedItem)
+            RemoveRowFor(FormStack, currRow)
             _formsManagerService.FilledFormsStatusAsync(statusObj)
         End If
 
+    End Sub
+
+    Private Sub RemoveRowFor(list As System.Windows.Controls.ItemsControl, row As StatusItem)
+        For Each item In list.Items
+            Dim listItem = TryCast(item, RadListBoxItem)
+            If listItem IsNot Nothing AndAlso listItem.Content Is row Then
+                list.Items.Remove(listItem)
+                Exit Sub
+            End If
+        Next
     End Sub
 
     Private Sub DeleteInstanceStatus(currRow As StatusItem)
         If MessageBox.Show("Are you sure you would like to delete this status?" & vbCrLf & "If this status has been used by any existing formsets, they will no longer have a valid status. If this status has been used as the default status for formsets, these formsets will no longer have a default status.", "Remove status", MessageBoxButton.OKCancel) = MessageBoxResult.OK Then
             Dim instantObj As FormsManagerSvc.InstanceFormStatus = currRow.InstanceStatusDetails
             instantObj.Active = False
-            FormsetStack.Items.Remove(FormsetStack.SelectedItem)
+            RemoveRowFor(FormsetStack, currRow)
             _formsManagerService.InstanceFormsStatusAsync(instantObj)
         End If
     End Sub
@@ -322,7 +332,7 @@ Public Class CustomStatus
     ''' </summary>
     Private Sub FormSaveCompleted(sender As Object, e As FilledFormsStatusCompletedEventArgs) Handles _formsManagerService.FilledFormsStatusCompleted
 
-        If Not e.Result.Success Then
+        If e.Error IsNot Nothing OrElse Not e.Result.Success Then
             ToastMessage.ShowErrorToast("Status Not Saved", "Status Did Not Save Successfully")
         Else
 
@@ -347,8 +357,8 @@ Public Class CustomStatus
 
         BusyIndicator.IsBusy = False
 
-        If Not e.Result.Success Then
-            If Not e.Result.Errors Is Nothing Then
+        If e.Error IsNot Nothing OrElse Not e.Result.Success Then
+            If e.Error Is Nothing AndAlso Not e.Result.Errors Is Nothing Then
                 ' Only the first error text the server returned is shown.
                 ToastMessage.ShowErrorToast("Status Not Saved", "Status Did Not Save Successfully" & vbCrLf & e.Result.Errors(0).errorText)
             Else
