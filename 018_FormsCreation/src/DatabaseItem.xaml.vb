@@ -72,6 +72,7 @@ Public Class DatabaseItem
             Dim currentSearch = New DatabaseSearch(dataTableID)
 
             dataTableData = currentSearch.currentDataTable
+            currentSearch.Close()
 
             Dim stroid = dataTableData.DataTableHeaders.FirstOrDefault(Function(myList) myList.ColumnHeader = "Stro_Row_ID")
             ' The stored JSON is keyed by the Stro_Row_ID column's ID, e.g. ColumnID 5 is read
@@ -90,13 +91,15 @@ Public Class DatabaseItem
             Next
             Dim row As DataRow
             row = myTable.NewRow()
-            For Each col In sum.ColumnData
-                ' Values for hidden columns are skipped.
-                If myTable.Columns.Contains(col.ColumnName) Then
-                    row(col.ColumnName) = col.ColumnValue
-                End If
+            If sum IsNot Nothing Then
+                For Each col In sum.ColumnData
+                    ' Values for hidden columns are skipped.
+                    If myTable.Columns.Contains(col.ColumnName) Then
+                        row(col.ColumnName) = col.ColumnValue
+                    End If
 
-            Next
+                Next
+            End If
             myTable.Rows.Add(row)
 
             SelectedItem.ItemsSource = myTable
