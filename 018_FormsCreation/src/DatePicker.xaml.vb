@@ -35,8 +35,8 @@ Partial Public Class DatePicker
         End If
         'Always Include
         If json.First.First("includeIfHidden") IsNot Nothing Then
-            ' Only the key's presence is checked, not its value.
-            _alwaysinclude = True
+            ' The key's value decides whether the field is always included.
+            _alwaysinclude = CBool(json.First.First("includeIfHidden"))
         End If
 
         'Is read only
