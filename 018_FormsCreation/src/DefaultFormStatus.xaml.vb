@@ -185,7 +185,7 @@ Public Class DefaultFormStatus
 
         If _forms IsNot Nothing Then
             For Each theForm In _forms
-                If _statusId = theForm.Forms.DefaultStatus Then
+                If theForm.Forms IsNot Nothing AndAlso _statusId = theForm.Forms.DefaultStatus Then
                     ' Only the first tree item found for the form is ticked.
                     Dim item = FindFormInTree(theForm.Forms.FormID, FormTree)
                     If item IsNot Nothing Then
