@@ -115,7 +115,7 @@ Public Class DocumentUpload
         Try
             If ofd.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 MyImageSelected.ImageUrl = ofd.FileName
-                Dim extension = ofd.SafeFileName.Split("."c).Last
+                Dim extension = Path.GetExtension(ofd.SafeFileName).TrimStart("."c)
                 MyImageSelected.Ext = extension
                 UrlTextBlock.Text = ofd.SafeFileName
             End If
@@ -130,7 +130,7 @@ Public Class DocumentUpload
                 Process.Start(MyImageSelected.ImageUrl)
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "Formation Document", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
 
