@@ -95,7 +95,7 @@ Public Class Docusign
             encoder.Frames.Add(BitmapFrame.Create(newSignature.ImageEditorUi.ImageEditor.Image.Bitmap))
             encoder.Save(stream)
 
-            IO.File.WriteAllBytes(filenamex, stream.GetBuffer())
+            IO.File.WriteAllBytes(filenamex, stream.ToArray())
 
 
             ImgImage.Source = New BitmapImage(New Uri(filenamex))
