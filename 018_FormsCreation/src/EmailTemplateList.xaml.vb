@@ -86,6 +86,9 @@ Public Class EmailTemplateList
         Dim design As DesignOutput = item.Tag
         ' Inactive entries match too, so re-ticking a template reactivates its entry instead of
         ' adding a second one.
+        If _emailStatuses.FormsList Is Nothing Then
+            _emailStatuses.FormsList = New ObservableCollection(Of EmailFormsAndTemplates)
+        End If
         Dim check As EmailFormsAndTemplates = _emailStatuses.FormsList.Where(Function(x) x.FormID = _form.FormID AndAlso x.TemplateID = design.FormDocId).FirstOrDefault()
         If check Is Nothing Then
             Dim addForm As New EmailFormsAndTemplates
