@@ -483,18 +483,23 @@ Public Class EmailTemplateStatusAssign
     ''' On success, the server's StatusFormEmails replaces the local one. Any listed status the
     ''' server did not return is then appended from allStatuses with an empty FormsList. For
     ''' example, 4 listed statuses and 2 returned gives 2 placeholder entries, so every status can
-    ''' be looked up. The form tree is only requested on success.
+    ''' be looked up. The form tree is requested on success and when no templates exist yet.
     ''' </summary>
     Private Sub newCreatorNewService_ViewEmailTemplatesAndStatusAssociationCompleted(sender As Object, e As FormsCreatorServiceConnector.FormsCreatorSvc.ViewEmailTemplatesAndStatusAssociationCompletedEventArgs) Handles newCreatorNewService.ViewEmailTemplatesAndStatusAssociationCompleted
 
         'Then we need to fill in the statuses
 
+        If e.Error IsNot Nothing OrElse e.Result Is Nothing Then
+            MessageBox.Show("The service is unavailable at this time, please try again shortly", "Email Template Status", MessageBoxButton.OK)
+            Exit Sub
+        End If
+
         Dim formstatii As FormsCreatorServiceConnector.FormsCreatorSvc.StatusFormEmailsResult = e.Result
 
         If formstatii.Success Then
             Me.formEmailStatus = formstatii.SFE
-            ' The gap fill runs only when the server returned fewer statuses than the list holds.
-            If allStatuses.Statuses.Count > formEmailStatus.Statuses.Count Then
+            ' The gap fill adds every listed status the server did not return.
+            If allStatuses.Statuses.Count > 0 Then
                 For Each x In allStatuses.Statuses
                     Dim xx = (From frms In formEmailStatus.Statuses Where frms.StatusID = x.StatusID).FirstOrDefault
                     If xx Is Nothing Then
@@ -507,10 +512,14 @@ Public Class EmailTemplateStatusAssign
             GetForms()
         ElseIf Not formstatii.Success AndAlso formstatii.Errors Is Nothing Then
             ' No email templates yet
-
+            For Each x In allStatuses.Statuses
+                formEmailStatus.Statuses.Add(x)
+            Next
+            GetForms()
         ElseIf Not formstatii.Success Then
             'There was an error retrieving the current associations
-
+            Dim someErrors = formstatii.Errors.Aggregate("", Function(current, errs) current & errs.ErrorText & vbNewLine)
+            MessageBox.Show("There was a problem retrieving the current associations" & vbNewLine & someErrors, "Email Template Status", MessageBoxButton.OK)
         End If
 
     End Sub
