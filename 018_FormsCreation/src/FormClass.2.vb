@@ -25,22 +25,15 @@ Partial Public Class FormClass
                 If MyObject.ItemType = ItemClass.Type.SummaryText Then
 
                     If MyObject.Summary.Contains("[" & MyObject.Ref & "]") Then
-                        Exit Sub
+                        Continue For
                     End If
 
 
                 Else
-                    If MyObject.Summary.Contains(MyObject.Ref) Then
-                        Dim IndexStart As Integer = MyObject.Summary.IndexOf(MyObject.Ref)
-                        ' Avoid having another reference with postfix string
-                        If IndexStart > 0 Then
-                            If Not MyObject.Summary(IndexStart - 1) = "_" Then
-                                Exit Sub
-                            End If
-                        Else
-                            Exit Sub
-                        End If
-
+                    ' An operand names a field by its part before the first "_", so "AB+2" or
+                    ' "X_A" does not refer to the summary "A", while "A" or "A_1" does.
+                    If MyObject.Summary.Split(New Char() {"+"c, "-"c, "/"c, "*"c, "^"c, "("c, ")"c}).Any(Function(x) x.Split("_"c)(0).Trim() = MyObject.Ref) Then
+                        Continue For
                     End If
 
                 End If
@@ -74,9 +67,8 @@ Partial Public Class FormClass
                                 MySubId = FromLastBracket.Split("]")(0)
                             Else
                                 ' With a single bracket, as in "{5[7]}", the tag itself becomes
-                                ' MySubId (5). Because the value is assigned to an Integer, the
-                                ' tag must be numeric.
-                                MySubId = MyFormTag
+                                ' MySubId (5). A tag that is not numeric leaves MySubId at 0.
+                                Integer.TryParse(MyFormTag, MySubId)
                             End If
 
 
@@ -116,6 +108,9 @@ Partial Public Class FormClass
                         MySummary = MySummary.Replace(MyRef.Ref, "")
                     ElseIf MyRef.SubformItem Then
                         MySummary = MySummary.Replace("{" & MyRef.FormTag & "[" & MyRef.id & "]" & "}", "")
+                        If MyRef.FormTag = "" Then
+                            MySummary = MySummary.Replace("{" & MyRef.id & "}", "")
+                        End If
                     End If
 
                 Next
@@ -219,7 +214,7 @@ Partial Public Class FormClass
                     If Not references.Ref Is Nothing Then
                         If references.Ref.Contains("_") Then
 
-                            If Not MyTags.Contains(references.Ref.First) Then
+                            If Not MyTags.Contains(references.Ref.Split("_").First) Then
 
                                 Dim refs As String() = references.Ref.Split("_")
 
