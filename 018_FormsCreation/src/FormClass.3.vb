@@ -116,7 +116,7 @@ Partial Public Class FormClass
                     If RefDbObj.Ref IsNot Nothing Then
                         ' A database reference has the form "<database item Ref>_<column header>",
                         ' so "Db1_Price" reads column Price; references without "_" are skipped.
-                        Dim RefRowSplit As String() = RefDbObj.Ref.Split("_")
+                        Dim RefRowSplit As String() = RefDbObj.Ref.Split(New Char() {"_"c}, 2)
                         If RefRowSplit(0).Equals(DbControl.Ref) Then
                             If RefRowSplit.Length > 1 Then
                                 Dim DbColObj = DirectCast(DirectCast(DbControl, ItemClass).ItemOption, DatabaseItem).dataTableData.DataTableHeaders.Where(Function(ColHeader) ColHeader.ColumnHeader = RefRowSplit(1)).SingleOrDefault
@@ -150,10 +150,10 @@ Partial Public Class FormClass
                         If currControl.ItemType = ItemClass.Type.LookUpDropDown AndAlso RefObj.Ref.Contains("_") Then
                             Dim recExtRefString As List(Of String) = value.Split("/").ToList
                             Dim RefRowSplit As String() = RefObj.Ref.Split("_")
-                            ' Only the part before the first "_" of the reference is compared with
+                            ' Only the part before the last "_" of the reference is compared with
                             ' the control Ref plus any subform and row suffixes.
-                            If RefRowSplit(0).Equals(currControl.Ref & If(Not String.IsNullOrEmpty(subId), "_" & subId, "") & If(Not String.IsNullOrEmpty(cellRow), "_" & cellRow, "")) Then
-                                If recExtRefString.Count > 1 Then
+                            If RefObj.Ref.Substring(0, RefObj.Ref.LastIndexOf("_")).Equals(currControl.Ref & If(Not String.IsNullOrEmpty(subId), "_" & subId, "") & If(Not String.IsNullOrEmpty(cellRow), "_" & cellRow, "")) Then
+                                If recExtRefString.Count > 1 AndAlso Convert.ToInt16(RefRowSplit.Last) < recExtRefString.Count Then
                                     ' The last "_" part of the reference is an index into the
                                     ' "/"-separated lookup value; for example reference "L1_2"
                                     ' with value "a/b/c" gives "c". That last part must parse as a
@@ -191,7 +191,7 @@ Partial Public Class FormClass
 
                         If currCtrlObj IsNot Nothing Then
                             Dim currCtrl2 As ItemClass = currCtrlObj
-                            If currCtrl2.FormTag() Is Nothing Then currControl.FormTag = ""
+                            If currCtrl2.FormTag() Is Nothing Then currCtrl2.FormTag = ""
                             If FormTag.Equals(RefObj.FormTag) AndAlso RefObj.Id = currCtrl2.ID Then
                                 If currCtrl2 IsNot Nothing AndAlso currCtrl2.Output IsNot Nothing Then
                                     If currCtrl2.Output.value IsNot Nothing Then
