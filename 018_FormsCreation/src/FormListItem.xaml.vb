@@ -305,6 +305,9 @@ Public Class FormListItem
     ''' is discarded.
     ''' </summary>
     Private Sub Updated(sender As Object, e As FilledFormsFunctionsCompletedEventArgs) Handles _formsManagerClient.FilledFormsFunctionsCompleted
+        If e.Error IsNot Nothing OrElse e.Result Is Nothing OrElse Not e.Result.Success Then
+            Themes.ToastMessage.ShowErrorToast("Delete Form", "There was an error deleting the filled form")
+        End If
         DirectCast(_main.MainContentControl.Content, MyInstances).FormsStackPanel.Children.Clear()
         Dim myInstanceService As FormsManagerServiceClient = (DirectCast(_main.MainContentControl.Content, MyInstances)).formsManagerService
         Dim InstanceDetails As New FormsManagerServiceConnector.FormsManagerSvc.FormManagerClass() With {
