@@ -58,8 +58,13 @@ Module Globals
     Public Property CurrentAssessorId As String
 
 
+    Private lastTransactionTime As Date
+
     Sub GetTransactionAndEncryption(userName As String, password As String)
-        TransactionId = Date.Now.Year.ToString + Date.Now.Month.ToString + Date.Now.Day.ToString + Date.Now.Hour.ToString + Date.Now.Minute.ToString + Date.Now.Second.ToString + Date.Now.Millisecond.ToString
+        Dim transactionTime As Date = Date.Now
+        If transactionTime < lastTransactionTime.AddMilliseconds(1) Then transactionTime = lastTransactionTime.AddMilliseconds(1)
+        lastTransactionTime = transactionTime
+        TransactionId = transactionTime.ToString("yyyyMMddHHmmssfff", CultureInfo.InvariantCulture)
         Encrypt = Encrip(String.Format("{0}{1}{2}", userName, password, TransactionId))
     End Sub
     Public Function Encrip(strData As String) As String
