@@ -79,8 +79,7 @@ Public Class Item
                             dropDownBox.MyItem.Values = New ObservableCollection(Of String)
                         End If
                         ' Lookup lists carry one "< Edit .. >" entry while on screen. Saving a
-                        ' template removes it with Single, which throws unless exactly one such
-                        ' entry is present.
+                        ' template removes the first such entry, if one is present.
                         dropDownBox.MyItem.Values.Add("< Edit .. >")
 
                         ItemStackPanel.Children.Add(dropDownBox)
@@ -497,7 +496,7 @@ Public Class Item
                 wcfDetail.TextName = CType(obj, FormsCreation.DropDown).MyItem.Description
                 ' This removes the edit entry from the control's own list, not from a copy, so the
                 ' saved values exclude it.
-                CType(obj, FormsCreation.DropDown).MyItem.Values.Remove(CType(obj, FormsCreation.DropDown).MyItem.Values.Single(Function(x) x.Equals("< Edit .. >")))
+                CType(obj, FormsCreation.DropDown).MyItem.Values.Remove("< Edit .. >")
                 If wcfDetail.Values Is Nothing Then
                     wcfDetail.Values = New ObservableCollection(Of String)
                 End If
@@ -544,7 +543,7 @@ Public Class Item
         If e.Error Is Nothing AndAlso Not e.Result Is Nothing AndAlso e.Result.Success Then
             ' Reloads the combo so the new template can be selected.
             RefreshTemplates()
-            ShowToast("Template Saved Successfully", "Template Saving")
+            ShowToast("Template Saving", "Template Saved Successfully")
 
         Else
             BusyIndicator.IsBusy = False
