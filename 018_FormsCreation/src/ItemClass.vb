@@ -386,7 +386,7 @@ Public Class ItemClass
 
                     Dim myText As TextInput = DirectCast(Me._ItemOption, TextInput)
                     If myText.Required Then
-                        If myText.TxtContent.Text Is Nothing Then
+                        If String.IsNullOrEmpty(myText.TxtContent.Text) Then
                             MissingField = True
 
                         End If
@@ -468,7 +468,7 @@ Public Class ItemClass
                     Return MyJProperty
                 Case Type.TextArea
                     If CType(Me._ItemOption, TextArea).Required Then
-                        If CType(Me._ItemOption, TextArea).TxtContent.Text Is Nothing Then
+                        If String.IsNullOrEmpty(CType(Me._ItemOption, TextArea).TxtContent.Text) Then
                             MissingField = True
                         End If
                     End If
@@ -480,7 +480,7 @@ Public Class ItemClass
                     Return MyJProperty
                 Case Type.Password
                     If CType(Me._ItemOption, PasswordItem).Required Then
-                        If CType(Me._ItemOption, PasswordItem).TxtContent.Password Is Nothing Then
+                        If String.IsNullOrEmpty(CType(Me._ItemOption, PasswordItem).TxtContent.Password) Then
                             MissingField = True
                         End If
                     End If
@@ -546,7 +546,7 @@ Public Class ItemClass
                     Return MyJProperty
                 Case Type.RadioGroup
                     If CType(Me._ItemOption, RadioGroup).Required Then
-                        If CType(Me._ItemOption, RadioGroup).StkPanel.Children Is Nothing Then
+                        If Not CType(Me._ItemOption, RadioGroup).StkPanel.Children.OfType(Of RadioButton)().Any(Function(r) r.IsChecked.GetValueOrDefault()) Then
                             MissingField = True
                         End If
                     End If
@@ -859,7 +859,7 @@ Public Class ItemClass
                             For Each myheader In filteredheaders
                                 Dim foundcolumn = foundrow.ColumnData.Where(Function(myList) myList.ColumnName.Equals(myheader.ColumnHeader)).FirstOrDefault()
 
-                                result = result & """" & myheader.ColumnID & """" & ":" & """" & foundcolumn.ColumnValue & """"
+                                result = result & """" & myheader.ColumnID & """" & ":" & JsonConvert.ToString(If(foundcolumn Is Nothing, "", Convert.ToString(foundcolumn.ColumnValue)))
 
                                 If Not myheader.Equals(filteredheaders.Last) Then result = result & ", "
 
@@ -1387,19 +1387,19 @@ Public Class ItemClass
                     CType(Me._ItemOption, Docusign).CheckBorder.Background = New SolidColorBrush(myColour)
                 Case Type.Sketch
 
-                    CType(Me._ItemOption, NewImageControl).CheckBorder.Background = New SolidColorBrush(myColour)
+                    CType(Me._ItemOption, Docusign).CheckBorder.Background = New SolidColorBrush(myColour)
                 Case Type.Video
 
                     CType(Me._ItemOption, NewVideoItem).CheckBorder.Background = New SolidColorBrush(myColour)
                 Case Type.Grid
 
-                    CType(Me._ItemOption, FormLabel).CheckBorder.Background = New SolidColorBrush(myColour)
+                    CType(Me._ItemOption, GridItem).CheckBorder.Background = New SolidColorBrush(myColour)
                 Case Type.Calculator
 
                     CType(Me._ItemOption, CalculatorItem).CheckBorder.Background = New SolidColorBrush(myColour)
                 Case Type.AdvancedDrawing
 
-                    CType(Me._ItemOption, NewImageControl).CheckBorder.Background = New SolidColorBrush(myColour)
+                    CType(Me._ItemOption, AdvancedDrawingField).CheckBorder.Background = New SolidColorBrush(myColour)
                 Case Type.Subform
 
                     CType(Me._ItemOption, SubFormItem).CheckBorder.Background = New SolidColorBrush(myColour)
@@ -2363,6 +2363,7 @@ Public Class ItemClass
                             Dim myNumber = TryCast(Me._ItemOption, SummaryNumber)
 
                             If myNumber IsNot Nothing Then
+                                myNumber.TxtContent.Value = Val(myvals.First)
                                 For Each item As FormsCreatorSvc.CurrencyListDetails In myNumber.CultureSelection.Items
                                     If item.Code.Equals(myvals.Last) Then
                                         myNumber.CultureSelection.SelectedItem = item
