@@ -32,7 +32,7 @@ Public Class LanguageClass
                 Dim setting As New Newtonsoft.Json.Linq.JObject()
                 ' A setting with no Text is left out entirely, including its type.
                 If Not String.IsNullOrEmpty(item.Text) Then
-                    setting.Add("type", item.MyType.ToString())
+                    setting.Add("type", item.MyType)
                     setting.Add("label", item.Text)
                     If Not String.IsNullOrEmpty(item.MyType) Then
                         ' Matching is by exact, case-sensitive string. A type not listed here
@@ -126,9 +126,9 @@ Public Class LanguageClass
                                         col.Add(New Newtonsoft.Json.Linq.JProperty("child", sels))
                                     End If
 
-                                    ' A column with both selections and lookups throws here,
-                                    ' because "child" was already added above and a JObject
-                                    ' name may appear only once.
+                                    ' A column with both selections and lookups gets the lookup
+                                    ' labels as its child, in place of the selections above,
+                                    ' because a JObject name may appear only once.
                                     If ch.Lookups.Count > 0 Then
                                         'lookups
 
@@ -149,7 +149,7 @@ Public Class LanguageClass
                                             lookupChild.Add(mc)
                                             num += 1
                                         Next
-                                        col.Add("child", lookupChild)
+                                        col("child") = lookupChild
                                         col.Add(New Newtonsoft.Json.Linq.JProperty("option", opt))
 
                                     End If
