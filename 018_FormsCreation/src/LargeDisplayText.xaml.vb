@@ -35,11 +35,11 @@ Public Class LargeDisplayText
         Dim defaultvalue As JToken = _ItemDetail.Item("default_value")
         Dim myoption As JToken = _ItemDetail.Item("option")
 
-        Dim acceptOption As JToken = myoption.Item("accept")
+        Dim acceptOption As JToken = If(TypeOf myoption Is JObject, myoption.Item("accept"), Nothing)
 
         TxtContent.Text = defaultvalue.ToString
 
-        If acceptOption.ToString.ToLower = "true" Then
+        If acceptOption IsNot Nothing AndAlso acceptOption.ToString.ToLower = "true" Then
             Me.Accept = True
             ChkAccept.Visibility = Visibility.Visible
         Else
