@@ -35,7 +35,7 @@ Public Class LookUpDropDown
 
         If _JsonObj.First.First.Item("includeIfHidden") IsNot Nothing Then
             'Always include
-            _alwaysinclude = True
+            _alwaysinclude = CBool(_JsonObj.First.First.Item("includeIfHidden"))
         End If
 
         If _JsonObj.First.First.Item("tooltip") IsNot Nothing Then
@@ -45,14 +45,16 @@ Public Class LookUpDropDown
         End If
 
         Dim _ItemDetail As JToken = _JsonObj.Item(formid.ToString)
-        Dim child As JToken = _ItemDetail.Item("child")
+        Dim child As JToken = If(_ItemDetail IsNot Nothing, _ItemDetail.Item("child"), Nothing)
 
         Dim menulist As New List(Of String)
-        For Each myitem As JObject In child
-            menulist.Add(myitem.Item("label").ToString)
-        Next
+        If child IsNot Nothing Then
+            For Each myitem As JObject In child
+                menulist.Add(myitem.Item("label").ToString)
+            Next
+        End If
 
-        Dim myoption As JObject = _ItemDetail.Item("option")
+        Dim myoption As JObject = If(_ItemDetail IsNot Nothing, _ItemDetail.Item("option"), Nothing)
         Dim t = 0
         If myoption IsNot Nothing Then
 
