@@ -115,7 +115,7 @@ Public Class Main
                 Next
             End If
         Catch ex As Exception
-
+            MessageBox.Show(If(e.Error IsNot Nothing, e.Error.Message, ex.Message), "Form Statuses", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
     '*******************************************************************************************
