@@ -188,7 +188,7 @@ Public Class MainView
 
     ''' <summary>
     ''' Opens a form from advanced search. Saving uses _instanceId here, because _instanceDetails is
-    ''' never set on this path. Errors are swallowed, and FormLoaded becomes True even after a
+    ''' never set on this path. Errors are reported, and FormLoaded stays False after a
     ''' failure.
     ''' </summary>
     Public Sub New(ByVal main As Main, myInstances As MyInstances, formsReturn As FormsReturn, advancedSearch As AdvancedSearch, instanceId As Integer)
@@ -227,7 +227,8 @@ Public Class MainView
                 FormDetails.Input = formsReturn.FilledForm.FormData.First.FormFilledData
             End If
         Catch ex As Exception
-
+            ToastMessage.ShowErrorToast("Loading Error", ex.Message)
+            Exit Sub
         End Try
 
         FormLoaded = True
@@ -417,7 +418,7 @@ Public Class MainView
 
         Try
             ' SingleOrDefault throws if two structures share the id. If none match, reading
-            ' FormStructure from Nothing throws. Either is swallowed below.
+            ' FormStructure from Nothing throws. Either is reported below.
             Dim formStruct = formsReturn.FormStructure.FormStructure.Where(Function(b) b.FormStrucId.Equals(subFormId)).SingleOrDefault.FormStructure
             FormJson = JObject.Parse(formStruct)
             TxtTitle.Text = FormJson("label")
@@ -438,7 +439,7 @@ Public Class MainView
             End If
 
         Catch ex As Exception
-
+            ToastMessage.ShowErrorToast("Loading Error", ex.Message)
         End Try
 
     End Sub
@@ -888,6 +889,8 @@ Public Class MainView
             Dim jsonObject = JObject.Parse(jSon1)
 
             _mediaElements.Clear()
+            _count = 0
+            _total = 0
             'Find all the media elements
             For Each item As JProperty In jsonObject.Properties
                 If item.Value.ToString.Contains("image/png;base64") Then
@@ -1332,9 +1335,9 @@ Public Class MainView
                 Dim headerContent As String = ""
                 For Each myD As MyDictionary In csvRows
                     If myD.Key.Contains("<Row") Then
-                        ' Matches a row tag with a single digit, such as "<Row_3>". Only the first
+                        ' Matches a row tag with one or more digits, such as "<Row_3>". Only the first
                         ' match in the key is replaced.
-                        Dim rowPattern As New Regex("(<)(R)(o)(w)(_)(\d)(>)")
+                        Dim rowPattern As New Regex("(<)(R)(o)(w)(_)(\d+)(>)")
                         Dim rowMatch As Match = rowPattern.Match(myD.Key)
                         ' The row tag and each "<Col>" become cell separators and brackets are
                         ' dropped. Empty cells are skipped, and the value goes in the last cell.
@@ -1482,6 +1485,7 @@ Public Class MainView
 
     Private Sub CmdJson_OnClick(sender As Object, e As RoutedEventArgs)
         ' The Tag holds the filled JSON as loaded, not the current edits.
+        If String.IsNullOrEmpty(CStr(CmdJson.Tag)) Then Exit Sub
         My.Computer.Clipboard.SetText(CmdJson.Tag)
     End Sub
 
