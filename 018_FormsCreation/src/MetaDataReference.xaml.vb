@@ -140,11 +140,11 @@ Public Class MetaDataReference
                 ' then take only the outer ones.
                 Dim tmpDS As String = tmpStr.Split(":").First
                 Dim tmpCm As String = tmpStr.Split(":").Last
-                ' Only the row of the matching dataset is applied. A missing column name, or a
-                ' DBNull cell passed to CStr, throws.
+                ' Only the row of the matching dataset is applied. A missing column name throws;
+                ' a DBNull cell gives an empty value.
                 If item.Description = tmpDS
-                    MyItem.Value = CStr(row.Item(tmpCm))
-                    TxtValue.Text = CStr(row.Item(tmpCm))
+                    MyItem.Value = If(IsDBNull(row.Item(tmpCm)), "", CStr(row.Item(tmpCm)))
+                    TxtValue.Text = If(IsDBNull(row.Item(tmpCm)), "", CStr(row.Item(tmpCm)))
                 End If
             End If
         End If
