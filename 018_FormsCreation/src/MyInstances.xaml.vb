@@ -470,8 +470,9 @@ Public Class MyInstances
             If e.Error Is Nothing AndAlso e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
                 Dim errors = String.Concat(From term In e.Result.Errors
                               Select term.errorText & vbNewLine)
+                FormsStackPanel.Children.Add(New TextBlock With {.Text = "Forms are unavailable at this time " & errors, .HorizontalAlignment = HorizontalAlignment.Center})
             Else
-
+                FormsStackPanel.Children.Add(New TextBlock With {.Text = "The service is unavailable at this time, please try again shortly", .HorizontalAlignment = HorizontalAlignment.Center})
             End If
 
         End If
@@ -698,7 +699,7 @@ Public Class MyInstances
             If e.Error IsNot Nothing Then
                 ShowErrorToast("Delete Instance", "Error Deleting Instance" & vbNewLine & e.Error.ToString)
             ElseIf e.Result IsNot Nothing AndAlso e.Result.Errors IsNot Nothing AndAlso e.Result.Errors.Count > 0 Then
-                ShowErrorToast("Delete Instance", "Error Deleting Instance" & vbNewLine & e.Result.Errors(0).ToString)
+                ShowErrorToast("Delete Instance", "Error Deleting Instance" & vbNewLine & e.Result.Errors(0).ErrorText)
             Else
                 ShowErrorToast("Delete Instance", "Service is unavailable at this time")
             End If
