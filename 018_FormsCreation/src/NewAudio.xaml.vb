@@ -30,6 +30,7 @@ Public Class NewAudio
         End If
 
         Me.TxtTitle.Text = label
+        Me.Required = required
 
         ' The icon is loaded from the Images folder beside the executable.
         Me.IconImage.Source = New BitmapImage(New Uri(System.Windows.Forms.Application.StartupPath & "\Images\Creator\Media\Audio.png"))
@@ -37,6 +38,7 @@ Public Class NewAudio
 
     Public Sub LoadSound(fileName As String)
         _waveOutDevice = New WaveOut()
+        _wasPaused = False
         ' Swaps the last three characters for "wav", e.g. "song.mp3" becomes "song.wav", so the
         ' converted file sits next to the source.
         Dim fileOutName As String = fileName.Substring(0, fileName.Length - 3) & "wav"
@@ -59,17 +61,19 @@ Public Class NewAudio
         dialog.Filter = "WAV (*.wav)|*.wav| MP3 (*.mp3)|*.mp3"
         If dialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             Dim fileName As String = dialog.FileName
-            If dialog.SafeFileName.EndsWith(".mp3") Then
-                Dim fileOutName As String = dialog.FileName.Substring(0, dialog.FileName.Length - 3) & "wav"
-                ConvertMp3toWav(dialog.FileName, fileOutName)
-                fileName = fileOutName
-            End If
             Try
+                If dialog.SafeFileName.EndsWith(".mp3") Then
+                    Dim fileOutName As String = dialog.FileName.Substring(0, dialog.FileName.Length - 3) & "wav"
+                    ConvertMp3toWav(dialog.FileName, fileOutName)
+                    fileName = fileOutName
+                End If
                 DrawWaveForm(fileName)
                 LoadSound(fileName)
                 MyAudio.ImageUrl = fileName
             Catch ex As OutOfMemoryException
                 MessageBox.Show("Out of memory: File too large?", "Error")
+            Catch ex As Exception
+                MessageBox.Show("Could not load audio because " + ex.Message, "Error")
             End Try
         End If
         Me.BusyIndicator.IsBusy = False
@@ -86,10 +90,12 @@ Public Class NewAudio
     End Sub
 
     Private Sub DrawWaveForm(filename As String)
-        Dim fileStream As FileStream = File.Open(filename, FileMode.Open)
-        Dim source(CInt(fileStream.Length)) As Byte
-        fileStream.Read(source, 0, CInt(fileStream.Length))
-        fileStream.Close()
+        Dim source As Byte()
+        Using fileStream As FileStream = File.Open(filename, FileMode.Open)
+            ReDim source(CInt(fileStream.Length))
+            fileStream.Read(source, 0, CInt(fileStream.Length))
+            fileStream.Close()
+        End Using
         DrawWaveForm(source)
     End Sub
 
@@ -258,6 +264,8 @@ Public Class NewAudio
             mediaDetails.UserID = FormsCreation.Globals.UserId
             mediaDetails.CompanyID = FormsCreation.Globals.CompanyId
             newFormsManagementService.DownloadMediaAsync(mediaDetails)
+        Else
+            Me.BusyIndicator.IsBusy = False
         End If
 
     End Sub
