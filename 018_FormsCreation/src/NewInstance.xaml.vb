@@ -76,6 +76,9 @@ Public Class NewInstance
             MessageBox.Show("The service is unavailable at this time, please try again shortly", "Form Creator", MessageBoxButton.OK)
 
         End If
+        If Not (e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Success) Then
+            _main.BusyIndicator.IsBusy = False
+        End If
 
     End Sub
 
@@ -148,7 +151,7 @@ Public Class NewInstance
                         For Each fgroup In searchFormGroups
                             Dim formItem = New RadTreeViewItem With {
                                 .Tag = form.Forms,
-                                .Header = headerStack,
+                                .Header = NewFormHeader(form.Forms.FormName),
                                 .DefaultImageSrc = New Uri("/Formation;component/Images/Creator/EditForm.png", UriKind.Relative),
                                 .Cursor = Cursors.Hand,
                                 .AllowDrop = False
@@ -165,9 +168,19 @@ Public Class NewInstance
             Next
         End If
 
-        ' The busy indicator is cleared only once the tree has been built.
+        ' On success, the busy indicator is cleared once the tree has been built.
         _main.BusyIndicator.IsBusy = False
     End Sub
+
+    Private Function NewFormHeader(formName As String) As StackPanel
+        Dim header As New StackPanel With {
+            .Orientation = Orientation.Horizontal
+        }
+        header.Children.Add(New RadNumericUpDown With {.Value = 1, .Minimum = 1, .Maximum = 100, .Width = 40, .Cursor = Cursors.Hand, .Name = "NumberSelector", .IsInteger = True})
+        StyleManager.SetTheme(header.Children(0), New Windows8Theme)
+        header.Children.Add(New TextBlock With {.Text = formName, .VerticalAlignment = VerticalAlignment.Center, .Margin = New Thickness(5, 0, 0, 0)})
+        Return header
+    End Function
 
     Private Function FindTreeItem(parentId As Integer, treeItem As Object) As RadTreeViewItem
         ' This is a depth-first search through group items only, and it returns the first group
