@@ -67,7 +67,7 @@ Public Class NewVideoItem
             Dim openFileDialog1 As New System.Windows.Forms.OpenFileDialog
 
             openFileDialog1.Title = "Select a video"
-            openFileDialog1.Filter = "AVI (*.avi)|*.avi|WMI (*.wmi)|*.wmi|MOV (*.mov)|*.mov|MP4 (*.mp4)|*.mp4|All files (*.*)|*.*"
+            openFileDialog1.Filter = "AVI (*.avi)|*.avi|WMV (*.wmv)|*.wmv|MOV (*.mov)|*.mov|MP4 (*.mp4)|*.mp4|All files (*.*)|*.*"
             If openFileDialog1.ShowDialog = Forms.DialogResult.OK Then
 
 
@@ -85,7 +85,9 @@ Public Class NewVideoItem
                 ' With LoadedBehavior Manual, Pause opens the new source without starting
                 ' playback.
                 Me.MediaElement.Pause()
+                Timer.Stop()
                 Timer = New System.Windows.Threading.DispatcherTimer
+                count = 0
                 'reset image details
                 MyVideo.ImageUrl = openFileDialog1.FileName
             End If
@@ -136,11 +138,11 @@ Public Class NewVideoItem
     End Sub
 
     Private Sub DownloadVideo()
-        Me.BusyIndicator.IsBusy = True
 
         ' The stored video is requested only when no local path is set. The reply is handled in
         ' GotMedia.
         If String.IsNullOrEmpty(MyVideo.ImageUrl) Then
+            Me.BusyIndicator.IsBusy = True
 
             Dim MediaDetails As MediaDetails = New MediaDetails
             MediaDetails.LocationID = MyVideo.OnlineId
