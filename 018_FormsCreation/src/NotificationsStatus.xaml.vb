@@ -27,7 +27,7 @@ Public Class NotificationsStatus
         ' Cleared before the result is checked, so a failed or empty reply still unblocks the
         ' panel. In that case the previous list stays shown.
         BusyIndicator.IsBusy = False
-        If e.Result IsNot Nothing Then
+        If e.Error Is Nothing AndAlso Not e.Cancelled AndAlso e.Result IsNot Nothing Then
             If e.Result.Success Then
                 Notifications = e.Result.list
             End If
@@ -62,7 +62,7 @@ Public Class NotificationsStatus
         ' Built separately and assigned once, so the grid gets one Users change instead of one per
         ' recipient.
         Dim tempList As New ObjectModel.ObservableCollection(Of DisplayNotificationUsers)
-        If e.Result IsNot Nothing Then
+        If e.Error Is Nothing AndAlso Not e.Cancelled AndAlso e.Result IsNot Nothing Then
             If e.Result.Success Then
                 For Each item As NotificationService.NotificationUsers In e.Result.list
                     Dim tempUser As New DisplayNotificationUsers
