@@ -90,9 +90,10 @@ Public Class MigradocCreate
             Next
             renderer.PdfDocument.Save(para)
         Catch ex As Exception
-            ' On any failure the error is shown in a message box and the path is still returned.
-            ' The file may therefore not exist when the caller receives the path.
+            ' On any failure the error is shown in a message box and Nothing is returned.
+            ' The caller therefore never receives a path to a file that was not saved.
             System.Windows.Forms.MessageBox.Show("An error occured creating the PDF Report.  This error occurred because: " & ex.Message & " Trying to save to " & para & " Stack trace: " & ex.StackTrace)
+            Return Nothing
         End Try
         Return para
 
@@ -927,9 +928,8 @@ Public Class MigradocCreate
         row.Cells(0).Format.Font.Bold = True
         row.Cells(0).VerticalAlignment = Tables.VerticalAlignment.Center
         If datePicker.DatePicker.SelectedDate.HasValue Then
-            ' hh is the 12-hour hour and the pattern has no AM/PM marker, so 14:30 prints as
-            ' 02:30. The month comes before the day.
-            row.Cells(1).AddParagraph(Format(datePicker.DatePicker.SelectedValue, "MM/dd/yyyy hh:mm"))
+            ' HH is the 24-hour hour, so 14:30 prints as 14:30. The month comes before the day.
+            row.Cells(1).AddParagraph(Format(datePicker.DatePicker.SelectedValue, "MM/dd/yyyy HH:mm"))
             row.Cells(1).Format.Alignment = ParagraphAlignment.Left
             row.Cells(1).VerticalAlignment = Tables.VerticalAlignment.Center
         End If
@@ -1047,6 +1047,7 @@ Public Class MigradocCreate
                         image.Width = ImageSized.Width
                         image.LockAspectRatio = True
                     End If
+                    ImageSized.Dispose()
                 End If
 
                 imageCount += 1
