@@ -216,7 +216,7 @@ Public Class PreLoadedEditableImage
                 Dim encoder = New PngBitmapEncoder()
                 encoder.Frames.Add(BitmapFrame.Create(myPage.ImageEditorUi.ImageEditor.Image.Bitmap))
                 encoder.Save(stream)
-                File.WriteAllBytes(fileName, stream.GetBuffer())
+                File.WriteAllBytes(fileName, stream.ToArray())
 
                 MyImageSelected.ImageUrl = fileName
                 MyImage.Source = New BitmapImage(New Uri(MyImageSelected.ImageUrl))
@@ -224,6 +224,7 @@ Public Class PreLoadedEditableImage
             End If
 
         Catch ex As Exception
+            MessageBox.Show("Unfortunately, there was a problem editing the image " & vbCrLf & ex.Message, "Image Editor", MessageBoxButton.OK)
 
         End Try
 
