@@ -134,7 +134,7 @@ Public Class PropertyM
 
     Private Sub Button_Click(sender As Object, e As MouseButtonEventArgs) Handles BtnSearch.MouseLeftButtonUp
 
-        ' Any exception from the dialog or from the copy is caught and ignored. Address fields
+        ' Any exception from the dialog or from the copy is caught and shown to the user. Address fields
         ' copied before the failure stay set.
         Try
             Dim addSearchWindow As New System.Windows.Window
@@ -161,7 +161,7 @@ Public Class PropertyM
 
             End If
         Catch ex As Exception
-
+            MessageBox.Show("The address could not be copied: " & ex.Message, "Address Search", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
 
