@@ -160,13 +160,15 @@ Public Class ReportControls
 
     End Sub
 
+    Private Shared ReadOnly SharedRandom As New Random()
+
     Function GetRandomName() As String
         Dim builder = "ABCDEFGHIJKLMNOPQRSTUVWXYZ"
-        Dim random As New Random()
+        Dim random As Random = SharedRandom
         Dim stringValue As New List(Of Char)
         ' 0 To 8 runs nine times, so the suffix has nine characters.
         For i As Integer = 0 To 8
-            stringValue.Add(random.Next(builder.Length).ToString)
+            stringValue.Add(builder(random.Next(builder.Length)))
         Next
         Return New String(stringValue.ToArray())
     End Function
