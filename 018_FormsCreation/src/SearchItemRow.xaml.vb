@@ -218,7 +218,9 @@ Public Class SearchItemRow
                         End If
                         i += 1
                     Next
-                    ResultBox.SelectedItem = SelectedSearchItem.SearchIt
+                    If ResultBox.SelectedIndex = -1 Then
+                        ResultBox.SelectedItem = SelectedSearchItem.SearchIt
+                    End If
                 Case FormInputs.Type.text
                     ContainsItem.Visibility = Windows.Visibility.Visible
                     ResultTextBox.Visibility = Windows.Visibility.Visible
@@ -235,13 +237,21 @@ Public Class SearchItemRow
                     If SelectedSearchItem.MyType = FormInputs.Type.numeric Or SelectedSearchItem.MyType = FormInputs.Type.float Then
                         ResultNumericBox.Visibility = Windows.Visibility.Visible
 
-                        ResultNumericBox.Value = Convert.ToDouble(SelectedSearchItem.SearchIt)
+                        If String.IsNullOrEmpty(SelectedSearchItem.SearchIt) Then
+                            ResultNumericBox.Value = Nothing
+                        Else
+                            ResultNumericBox.Value = Convert.ToDouble(SelectedSearchItem.SearchIt)
+                        End If
                         ' Stores the box's own rendering of the value, e.g. "12.5".
                         SelectedSearchItem.SearchIt = ResultNumericBox.Value.ToString
                     Else
                         ResultCurrencyBox.Visibility = Windows.Visibility.Visible
 
-                        ResultCurrencyBox.Value = Convert.ToDouble(SelectedSearchItem.SearchIt)
+                        If String.IsNullOrEmpty(SelectedSearchItem.SearchIt) Then
+                            ResultCurrencyBox.Value = Nothing
+                        Else
+                            ResultCurrencyBox.Value = Convert.ToDouble(SelectedSearchItem.SearchIt)
+                        End If
                         SelectedSearchItem.SearchIt = ResultCurrencyBox.Value.ToString
                     End If
 
@@ -299,6 +309,7 @@ Public Class SearchItemRow
                     ContainsItem.Visibility = Windows.Visibility.Visible
                     ResultTextBox.Visibility = Windows.Visibility.Visible
                     ' Metadata property types expect MetaDataItem to be set.
+                    MetaNameTextBox.Visibility = Windows.Visibility.Visible
                     MetaNameTextBox.Text = selectedProperty.MetaDataItem.Name
                     ResultTextBox.Text = selectedProperty.MetaDataItem.Value
                 Case FormProperties.PropertyType.MetadataPerson
