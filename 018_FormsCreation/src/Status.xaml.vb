@@ -116,6 +116,10 @@ Public Class Status
             Exit Sub 'leave subroutine if no apply to option selected
         End If
 
+        If CurrentColor Is Nothing Then
+            CurrentColor = New FormationColor With {.Red = ColourEditor.SelectedColor.R, .Green = ColourEditor.SelectedColor.G, .Blue = ColourEditor.SelectedColor.B}
+        End If
+
         ' Setting DialogResult closes a window shown with ShowDialog, but this method still runs
         ' on and raises the events below.
         Me.DialogResult = True
