@@ -227,7 +227,7 @@ Public Class StatusCombo
                 })
     End Sub
     Private Sub GetFormStatusList(ByVal sender As Object, ByVal e As FormsManagerServiceConnector.FormsManagerSvc.FilledFormStatusSelectCompletedEventArgs) Handles _formsManagerService.FilledFormStatusSelectCompleted
-        If Not e.Result Is Nothing Then
+        If e.Error Is Nothing AndAlso Not e.Result Is Nothing Then
             Globals.FormStatuses.Clear()
             For idx = 0 To e.Result.Count - 1
                 Globals.FormStatuses.Add(e.Result(idx).FilledFormStatusDetails)
