@@ -40,6 +40,6 @@ Public Class SubFormItem
     ''' After any caught constructor error NewForm is Nothing.
     ''' </summary>
     Public Sub SetLanguage(myLanguage As String)
-        NewForm.SetLanguage(myLanguage)
+        If NewForm IsNot Nothing Then NewForm.SetLanguage(myLanguage)
     End Sub
 End Class
