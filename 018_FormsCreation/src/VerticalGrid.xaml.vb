@@ -1009,7 +1009,9 @@ Public Class VerticalGrid
                             End If
                         Next
                     Next
-                    DoSumForColumnNo(n)
+                Next
+                For Each index In _summedColumns
+                    DoSumForColumnNo(index)
                 Next
             End If
 
@@ -1268,7 +1270,7 @@ Public Class VerticalGrid
                     enc.Frames.Add(BitmapFrame.Create(myEditor.ImageEditorUi.ImageEditor.Image.Bitmap))
                     enc.Save(memStream)
 
-                    File.WriteAllBytes(filePath, memStream.GetBuffer())
+                    File.WriteAllBytes(filePath, memStream.ToArray())
 
                     clickedImage.Source = New BitmapImage(New Uri(filePath))
                     If clickedImage.Tag Is Nothing Then
@@ -1336,7 +1338,7 @@ Public Class VerticalGrid
                     enc.Frames.Add(BitmapFrame.Create(mySignature.ImageEditorUi.ImageEditor.Image.Bitmap))
                     enc.Save(memStream)
 
-                    File.WriteAllBytes(filePath, memStream.GetBuffer())
+                    File.WriteAllBytes(filePath, memStream.ToArray())
 
                     clickedImage.Source = New BitmapImage(New Uri(filePath))
 
