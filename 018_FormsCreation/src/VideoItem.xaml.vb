@@ -12,7 +12,7 @@ Public Class VideoItem
         Me.BusyIndicator.IsBusy = True
         Dim dlg = New System.Windows.Forms.OpenFileDialog()
         dlg.Title = "Select a video"
-        dlg.Filter = "AVI (*.avi)|*.avi|WMI (*.wmi)|*.wmi|MOV (*.mov)|*.mov|MP4 (*.mp4)|*.mp4|All files (*.*)|*.*"
+        dlg.Filter = "AVI (*.avi)|*.avi|WMV (*.wmv)|*.wmv|MOV (*.mov)|*.mov|MP4 (*.mp4)|*.mp4|All files (*.*)|*.*"
         If dlg.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             Dim fileInfo As New System.IO.FileInfo(dlg.FileName)
             ' The limit is 18,000,000 bytes (about 17.2 MiB); a file of exactly that size is
