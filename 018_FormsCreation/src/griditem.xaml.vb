@@ -150,7 +150,7 @@ Public Class GridItem
                                         .Foreground = Brushes.White})
 
             Catch ex As Exception
-
+                MessageBox.Show("Error parsing " & label & " part of form.")
             End Try
         End If
     End Sub
