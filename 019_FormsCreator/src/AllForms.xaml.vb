@@ -106,6 +106,7 @@ Partial Public Class AllForms
         Else
             ToastMessage.ShowErrorToast("Form Creator", "The service is unavailable at this time, please try again shortly")
         End If
+        _parentForm.BusyIndicator.IsBusy = False
     End Sub
 
     Private Sub GotAllSQLFormIDs(ByVal sender As Object, ByVal e As FormsCreatorSvc.DisplayFlatTableFormsCompletedEventArgs) Handles newCreatorNewService.DisplayFlatTableFormsCompleted
@@ -159,6 +160,7 @@ Partial Public Class AllForms
             ToastMessage.ShowErrorToast("Form Creator", "The service is unavailable at this time, please try again shortly")
 
         End If
+        _parentForm.BusyIndicator.IsBusy = False
 
     End Sub
 
@@ -529,6 +531,7 @@ Partial Public Class AllForms
                 If _sqlFormIDs IsNot Nothing Then
                     currentFormId = _sqlFormIDs.Where(Function(b) b = DirectCast(currentSelectedItem.tag, FormStructureClass).FormID).FirstOrDefault
                 End If
+                SQLSaveButton.Visibility = Visibility.Visible
 
 
             End If
