@@ -150,6 +150,7 @@ Public Class ConditionalLogic
         If Not DontChange Then
             SelectedSelectionItem = BasedOnComboBox.SelectedItem
             ChangeValueStackPanel.Children.Clear()
+            If SelectedSelectionItem Is Nothing Then Exit Sub
             Select Case SelectedSelectionItem.MyType
                 ' Choice types get one value row per option; text, numeric and counter types get a
                 ' single row.
