@@ -171,10 +171,9 @@ Partial Public Class ConfigurableGridProperties
                     ' removal.
                     If Asc(calcButton.Tag.ToString()) - 65 > index Then
                         'I need to change the tag
-                        calcButton.Tag = Chr(Asc(calcButton.Tag.ToString) - 1)
+                        calcButton.Tag = Chr(Asc(calcButton.Tag.ToString) - 1).ToString()
                         CType(CType(calcButton.Content, StackPanel).Children(0), TextBlock).Text = "(" & calcButton.Tag & ")"
                         Console.Write(colItem.CalculationItem.Index)
-                        colItem.CalculationItem.Index -= 1
                     End If
                 Next
             Next
@@ -190,7 +189,7 @@ Partial Public Class ConfigurableGridProperties
     ''' </summary>
     Public Sub ReassignIDs(deletedID As Integer)
         Dim start As Integer = deletedID
-        Dim fullCount As Integer = start
+        Dim fullCount As Integer = start + (start - 1) \ 9
         While start <= ColumnsStackPanel.Children.Count
             ' A suffix that is a multiple of ten is skipped because "3.10" converts to the same
             ' Double as "3.1". With ID 3 and deletedID 9, column 9 becomes 3.9 and column 10
@@ -198,7 +197,7 @@ Partial Public Class ConfigurableGridProperties
             If (fullCount Mod 10 = 0) Then
                 fullCount += 1
             End If
-            CType(ColumnsStackPanel.Children(start - 1), ConfigGridSimple).ID = Convert.ToDouble(ID & "." & fullCount)
+            CType(ColumnsStackPanel.Children(start - 1), ConfigGridSimple).ID = Convert.ToDouble(ID & "." & fullCount, System.Globalization.CultureInfo.InvariantCulture)
             start += 1
             fullCount += 1
         End While
@@ -365,13 +364,15 @@ Partial Public Class ConfigurableGridProperties
 
     ''' <summary>
     ''' Every column is renumbered as ID.1, ID.2, ... in panel order whenever a column raises
-    ''' ItemRemoved. Unlike ReassignIDs, multiples of ten are not skipped here.
+    ''' ItemRemoved. As in ReassignIDs, multiples of ten are skipped here.
     ''' </summary>
     Private Sub ReAssignAllColumnIDs()
         Dim baseID As Integer = 1
         For Each item As ConfigGridSimple In ColumnsStackPanel.Children
-
-            item.ID = Double.Parse($"{ID}.{baseID}")
+            If (baseID Mod 10 = 0) Then
+                baseID += 1
+            End If
+            item.ID = Double.Parse($"{ID}.{baseID}", System.Globalization.CultureInfo.InvariantCulture)
             baseID += 1
         Next
     End Sub
@@ -379,11 +380,11 @@ Partial Public Class ConfigurableGridProperties
     ''' <summary>
     ''' This must be evaluated before the new column is added to the panel, which the click handlers
     ''' do by passing it as a constructor argument. With ID 3 and two columns it returns 3.3. The
-    ''' interpolated string is converted implicitly to Double.
+    ''' interpolated string is parsed with the invariant culture, whose decimal separator is the dot.
     ''' </summary>
     Private Function GetNewColumnID() As Double
-        Dim newID As Integer = ColumnsStackPanel.Children.Count + 1
-        Return $"{ID}.{newID}"
+        Dim newID As Integer = ColumnsStackPanel.Children.Count + 1 + ColumnsStackPanel.Children.Count \ 9
+        Return Double.Parse($"{ID}.{newID}", System.Globalization.CultureInfo.InvariantCulture)
     End Function
 
     Sub VerticalCheckBox_Checked(sender As Object, e As RoutedEventArgs) Handles VerticalCheckBox.Checked
