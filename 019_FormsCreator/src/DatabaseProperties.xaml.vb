@@ -148,7 +148,7 @@ Public Class DatabaseProperties
                 MessageBox.Show("Error Loading DataTable " & vbCrLf & e.Result.Errors(0).errorText)
             End If
         Else
-            MessageBox.Show("Error Loading DataTable " & vbCrLf & e.Error.Message)
+            MessageBox.Show("Error Loading DataTable " & If(e.Error IsNot Nothing, vbCrLf & e.Error.Message, ""))
         End If
     End Sub
 
