@@ -64,6 +64,7 @@ Public Class DatasetColumns
 
         If Globals.isDropdownDatatable = True Then
 
+            ListDataColumns.Items.Clear()
             For Each column As DataColumn In Datatable.Columns
 
                 ' Tag keeps the column name, and the checkbox starts ticked when that name is
