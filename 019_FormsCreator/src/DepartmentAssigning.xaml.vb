@@ -37,7 +37,7 @@ Public Class DepartmentAssigning
     End Sub
     Private Sub GotDepartments(sender As Object, e As UserManagementServiceConnector.UserManagementSvc.CompanyDepartmentsListGetbyCompanyIdCompletedEventArgs) Handles newUserService.CompanyDepartmentsListGetbyCompanyIdCompleted
         Try
-            ' A service error or empty result only clears the busy indicator and shows no message.
+            ' A service error or empty result clears the busy indicator and shows a message.
             ' The second request is never sent, so the tree stays empty.
             If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
                 _departments = e.Result
@@ -50,6 +50,7 @@ Public Class DepartmentAssigning
                 newFormsCreationService.ListDepartmentsAssignedByFormIDAsync(assignedDepartments)
             Else
                 BusyIndicator.IsBusy = False
+                MessageBox.Show(If(e.Error IsNot Nothing, e.Error.Message, "The departments could not be loaded."), "Users", MessageBoxButton.OK, MessageBoxImage.Information)
             End If
         Catch ex As Exception
             BusyIndicator.IsBusy = False
@@ -62,6 +63,8 @@ Public Class DepartmentAssigning
             If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
                 _assignedDepartments = e.Result
                 PopulateDepartmentTree()
+            Else
+                MessageBox.Show(If(e.Error IsNot Nothing, e.Error.Message, "The assigned departments could not be loaded."), "Users", MessageBoxButton.OK, MessageBoxImage.Information)
             End If
             BusyIndicator.IsBusy = False
         Catch ex As Exception
@@ -174,6 +177,8 @@ Public Class DepartmentAssigning
 
     Private Sub SaveButton_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles SaveButton.MouseLeftButtonUp
 
+        If _assignedDepartments Is Nothing Then Return
+        _newFormAssignedDepartments = New ObservableCollection(Of Integer)
         LookForSelectedDepartments(DepartmentTreeView)
 
         Dim newAssignList As New AssignDepartmentFormList
@@ -216,6 +221,8 @@ Public Class DepartmentAssigning
                 ' Setting DialogResult closes the host window. The window closes only after a
                 ' successful save, and on failure the dialog stays open.
                 CType(Parent, Window).DialogResult = True
+            Else
+                MessageBox.Show(If(e.Error IsNot Nothing, e.Error.Message, "The assignment was not saved."), "Users", MessageBoxButton.OK, MessageBoxImage.Information)
             End If
             BusyIndicator.IsBusy = False
         Catch ex As Exception
