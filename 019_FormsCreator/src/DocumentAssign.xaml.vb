@@ -360,7 +360,7 @@ Public Class DocumentAssign
                 Dim equalTitle As New TableCell()
                 Dim equalTitle_pharagraph As New Paragraph()
                 Dim equalTitle_txt As New Span(" ")
-                operatorTitle_pharagraph.Children.Add(equalTitle_txt)
+                equalTitle_pharagraph.Children.Add(equalTitle_txt)
                 equalTitle.Children.Add(equalTitle_pharagraph)
                 equalTitle.PreferredWidth = New TableWidthUnit(1)
                 mainTitle.Children.Add(equalTitle)
