@@ -395,7 +395,21 @@ Public Class DocumentDesign
         If MsgBox("Are you sure you want to exit without saving?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Exit") = MsgBoxResult.Yes Then
             _mainContentControl.Content = _documentDesigns
             Globals.RemoveBreadCrumb(_breadCrumbStackPanel)
+            CloseClients()
         End If
+    End Sub
+
+    Private Sub CloseClients()
+        Try
+            formsManagerClient.Close()
+        Catch ex As Exception
+            formsManagerClient.Abort()
+        End Try
+        Try
+            newFormsService.Close()
+        Catch ex As Exception
+            newFormsService.Abort()
+        End Try
     End Sub
 
     Private Sub BtnNext_MouseLeftButtonUp(sender As Object, e As Input.MouseButtonEventArgs) Handles BtnNext.MouseLeftButtonUp
@@ -419,6 +433,7 @@ Public Class DocumentDesign
             _design.DocumentOutput = xamlProvider.Export(DocAssign.RadRichTextBox.Document)
             _mainContentControl.Content = _documentDesigns
             Globals.RemoveBreadCrumb(_breadCrumbStackPanel)
+            CloseClients()
         End If
 
     End Sub
