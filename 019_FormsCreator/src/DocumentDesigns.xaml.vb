@@ -128,13 +128,11 @@ Public Class DocumentDesigns
         If e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Success Then
             If e.Result.Forms.Documents IsNot Nothing AndAlso e.Result.Forms.Documents.Count > 0 Then
                 _documentDesigns = e.Result.Forms.Documents
-                serviceAction = FormMethodForm.GetEmailDesign
-                Dim form As New FormStructureClass With {.Method = FormMethodForm.GetEmailDesign, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData,
-                        .FormID = _mainfId, .Active = True, .CompanyID = Globals.CompanyId}
-                newFormsService.FormsFunctionsAsync(form)
-            Else
-                _busy.IsBusy = False
             End If
+            serviceAction = FormMethodForm.GetEmailDesign
+            Dim form As New FormStructureClass With {.Method = FormMethodForm.GetEmailDesign, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData,
+                    .FormID = _mainfId, .Active = True, .CompanyID = Globals.CompanyId}
+            newFormsService.FormsFunctionsAsync(form)
         Else
             _busy.IsBusy = False
             If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
@@ -148,6 +146,7 @@ Public Class DocumentDesigns
     Private Sub PopulateDesigns()
         ' Clears first so a repeat call does not add a second set of lines.
         LineStackPanel.Children.Clear()
+        If _documentDesigns Is Nothing Then Return
         For Each design In _documentDesigns
             ' Every line shares the same e-mail design collection and file details object.
             Dim newLine As New DocumentDesignsLine(_emailDesigns, _fileDetails) With {.Design = design}
