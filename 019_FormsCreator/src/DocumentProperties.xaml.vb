@@ -82,7 +82,7 @@ Public Class DocumentProperties
             If openFileDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 Dim Bytes = File.ReadAllBytes(openFileDialog.FileName)
                 ' The extension is the text after the last dot, so "report.v2.pdf" gives "pdf".
-                Dim split = openFileDialog.FileName.Split("."c).ToList()
+                Dim split = Path.GetExtension(openFileDialog.FileName).Split("."c).ToList()
 
                 Dim Media = New MediaDetails With {.Active = True,
                     .CompanyID = Globals.CompanyId,
