@@ -121,6 +121,12 @@ Public Class EditFormProperties
         ' The busy indicator is cleared whether the call succeeded or failed.
         BusyIndicator.IsBusy = False
 
+        Try
+            newFormsManagerService.Close()
+        Catch ex As Exception
+            newFormsManagerService.Abort()
+        End Try
+
         If e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Success Then
 
             ' Inserting at index 0 in reverse order leaves Person (1), Company (2) and Property
@@ -162,7 +168,7 @@ Public Class EditFormProperties
                 ' own line.
                 Dim myMessage As String = e.Result.Errors.Aggregate("", Function(current, term) current & term.errorText & vbCrLf)
                 MessageBox.Show(String.Format("Unfortunately, there was a problem retrieving the template details {0}", vbCrLf & myMessage), "Template Details", MessageBoxButton.OK)
-            Else
+            ElseIf e.Error IsNot Nothing Then
                 MessageBox.Show(String.Format("{0}", e.Error.Message), "Media Upload", MessageBoxButton.OK)
             End If
         End If
