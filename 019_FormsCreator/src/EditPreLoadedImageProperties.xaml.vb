@@ -97,6 +97,7 @@ Public Class EditPreLoadedImageProperties
                 BtnDownload.Visibility = Visibility.Hidden
             End If
         Catch ex As Exception
+            MessageBox.Show("The image could not be edited" & vbCrLf & ex.Message, "Image Editor", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
     End Sub
 
@@ -108,7 +109,7 @@ Public Class EditPreLoadedImageProperties
         ' is accepted.
         encoder.Frames.Add(BitmapFrame.Create(EditImage.Source))
         encoder.Save(ms)
-        Dim bt = ms.GetBuffer
+        Dim bt = ms.ToArray
         ' The data is always PNG because of the encoder above, whatever format the image first
         ' had.
         Dim MyNewsocialMediaDetail = New MediaDetails() With {
