@@ -61,6 +61,16 @@ Partial Public Class EmailAlerts
         ' Setting DialogResult closes the window. The parent must be a Window opened with
         ' ShowDialog.
         CType(Me.Parent, Window).DialogResult = False
+        CloseService()
+    End Sub
+
+    Private Sub CloseService()
+        ' Clearing the WithEvents field detaches the Handles clauses before the channel is released.
+        If newCompanyService IsNot Nothing Then
+            Dim lService = newCompanyService
+            newCompanyService = Nothing
+            lService.Abort()
+        End If
     End Sub
 
     Private Sub CancelButton_MouseEnter(sender As Object, e As Input.MouseEventArgs) Handles CancelButton.MouseEnter
@@ -130,6 +140,7 @@ Partial Public Class EmailAlerts
         If e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Success Then
             ' The dialog closes only on success, otherwise it stays open for a retry.
             CType(Me.Parent, Window).DialogResult = True
+            CloseService()
         Else
             If e.Error Is Nothing Then
                 MessageBox.Show("Unavailable to save Email Alert Details", "Email Alert Details", MessageBoxButton.OK, MessageBoxImage.Exclamation)
