@@ -280,7 +280,15 @@ Partial Public Class EmailDesign
             ' _design is left as it was.
             _mainContentControl.Content = _documentDesigns
             Globals.RemoveBreadCrumb(_breadCrumbStackPanel)
+            CloseFormsService()
         End If
+    End Sub
+    Private Sub CloseFormsService()
+        Try
+            newFormsService.Close()
+        Catch
+            newFormsService.Abort()
+        End Try
     End Sub
     Private Sub BtnNext_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles BtnNext.MouseLeftButtonUp
         ' The current step is known only by which control is shown. Any other content is
@@ -310,6 +318,7 @@ Partial Public Class EmailDesign
             _design.DocumentOutput = formatProvider.Export(DocAssign.RadRichTextBox.Document)
             _mainContentControl.Content = _documentDesigns
             Globals.RemoveBreadCrumb(_breadCrumbStackPanel)
+            CloseFormsService()
         End If
     End Sub
     Private Sub BtnPrevious_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles BtnPrevious.MouseLeftButtonUp
