@@ -134,10 +134,11 @@ Partial Public Class FormDesignReadJSON
                                     MyConditionalLogic.DefaultBox.SelectedIndex = 1
                                 End If
 
-                                ' Only the first entry per target control and condition group is
-                                ' kept. A second Show or Hide for control 12 in group 3 is
-                                ' dropped, while one for control 12 in group 4 is kept.
-                                If Not ConditionList.Any(Function(c) c.controlId = ConditionItem.controlId AndAlso c.conditionGroupId = ConditionItem.conditionGroupId) Then
+                                ' Only the first entry per target control, condition group and
+                                ' condition is kept. A comparison, saved under both compared
+                                ' fields with one conditionId, gives one entry, while every other
+                                ' condition of group 3 for control 12 is kept.
+                                If Not ConditionList.Any(Function(c) c.controlId = ConditionItem.controlId AndAlso c.conditionGroupId = ConditionItem.conditionGroupId AndAlso c.conditionId = ConditionItem.conditionId) Then
                                     ConditionList.Add(ConditionItem)
                                 End If
 
@@ -207,7 +208,7 @@ Partial Public Class FormDesignReadJSON
                                 MyConditionalLogic.HasConditionalLogic.IsChecked = True
                                 MyConditionalLogic.HasCounterLogic.IsChecked = True
                                 ConditionItem.goveningControlId = element_Id
-                                If Not ConditionList.Any(Function(c) c.controlId = ConditionItem.controlId AndAlso c.conditionGroupId = ConditionItem.conditionGroupId) Then
+                                If Not ConditionList.Any(Function(c) c.controlId = ConditionItem.controlId AndAlso c.conditionGroupId = ConditionItem.conditionGroupId AndAlso c.conditionId = ConditionItem.conditionId) Then
                                     ConditionList.Add(ConditionItem)
                                 End If
                         End Select
