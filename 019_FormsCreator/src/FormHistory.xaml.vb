@@ -100,8 +100,8 @@ Public Class FormHistory
                 historyObject.Add(New HistoryDetails With {.FormStrucure = item.Forms})
             Next
             ' The busy indicator stays on across this second call and is cleared in GetUsers. The
-            ' grids are bound only there, so the versions added above appear only after the user
-            ' list returns without error.
+            ' grids are bound only there, so the versions added above appear once the user list
+            ' request returns.
             newUserService.ListUsersAsync(_userCredentials)
         Else
             _main.BusyIndicator.IsBusy = False
@@ -122,9 +122,13 @@ Public Class FormHistory
         _main.BusyIndicator.IsBusy = False
 
         Try
-            ' Any error or missing user list skips binding entirely.
+            ' An error or missing user list is reported, and the versions are still bound.
             If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
                 Me._users = e.Result
+            Else
+                If Me._users Is Nothing Then Me._users = New ObservableCollection(Of UserManagementServiceConnector.UserManagementSvc.UserResult)
+                MessageBox.Show("There has been a problem with retrieving the users", "Users", MessageBoxButton.OK, MessageBoxImage.Information)
+            End If
                 Dim historyObject As ObservableCollection(Of HistoryDetails)
                 ' Same routing as in GotHistory; CurrentHistoryLocation must not have changed
                 ' between the two chained calls.
@@ -171,7 +175,6 @@ Public Class FormHistory
                         FormHistoryGridViewRight.ItemsSource = History
                 End Select
 
-            End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Users", MessageBoxButton.OK, MessageBoxImage.Information)
         End Try
@@ -234,7 +237,8 @@ Public Class FormHistory
                 _readJSON.FillFormCreator(objForm, leftSubForms(0).ControlStackPanel, True, Nothing, False, False, 0, Nothing, False)
                 Globals.formIsLoading = False
             Catch ex As Exception
-
+                Globals.formIsLoading = False
+                MessageBox.Show("There has been a problem with displaying this version" & vbNewLine & ex.Message, "Form History", MessageBoxButton.OK, MessageBoxImage.Information)
             End Try
             ContentControlLeft.Content = leftSubForms(0)
             ' Clicking a control in the preview calls LeftSubForm, which loads that sub form's
@@ -270,7 +274,8 @@ Public Class FormHistory
                 _readJSON.FillFormCreator(objForm, rightSubForms(0).ControlStackPanel, True, Nothing, False, False, 0, Nothing, False)
                 Globals.formIsLoading = False
             Catch ex As Exception
-
+                Globals.formIsLoading = False
+                MessageBox.Show("There has been a problem with displaying this version" & vbNewLine & ex.Message, "Form History", MessageBoxButton.OK, MessageBoxImage.Information)
             End Try
             ContentControlRight.Content = rightSubForms(0)
             ' Clicking a control in the preview calls RightSubForm, which loads that sub form's
@@ -376,7 +381,8 @@ Public Class FormHistory
                 _readJSON.FillFormCreator(objForm, leftSubForms(listCount).ControlStackPanel, True, Nothing, False, False, 0, Nothing, False)
                 Globals.formIsLoading = False
             Catch ex As Exception
-
+                Globals.formIsLoading = False
+                MessageBox.Show("There has been a problem with displaying this version" & vbNewLine & ex.Message, "Form History", MessageBoxButton.OK, MessageBoxImage.Information)
             End Try
             ContentControlLeft.Content = leftSubForms(listCount)
             AddHandler leftSubForms(listCount).controlItemChanged, AddressOf LeftSubForm
@@ -416,7 +422,8 @@ Public Class FormHistory
                 _readJSON.FillFormCreator(objForm, rightSubForms(listCount).ControlStackPanel, True, Nothing, False, False, 0, Nothing, False)
                 Globals.formIsLoading = False
             Catch ex As Exception
-
+                Globals.formIsLoading = False
+                MessageBox.Show("There has been a problem with displaying this version" & vbNewLine & ex.Message, "Form History", MessageBoxButton.OK, MessageBoxImage.Information)
             End Try
             ContentControlRight.Content = rightSubForms(listCount)
             AddHandler rightSubForms(listCount).controlItemChanged, AddressOf RightSubForm
@@ -460,7 +467,7 @@ Public Class FormHistory
                 ' The request is built from the selected version itself, so its form data and ID
                 ' are what the service restores; credentials, method, author, time and company are
                 ' then set for this user.
-                Dim newForm As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass = historyItem.FormStrucure
+                Dim newForm As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass = CopyForm(historyItem.FormStrucure)
                 newForm.Security = New FormsCreatorServiceConnector.FormsCreatorSvc.SecurityClass
                 newForm.Security.UserName = _userCredentials.AccessDetails.UserName
                 newForm.Security.Password = _userCredentials.AccessDetails.Password
@@ -491,7 +498,7 @@ Public Class FormHistory
             If result = vbNo Then
                 _main.BusyIndicator.IsBusy = False
             Else
-                Dim newForm As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass = historyItem.FormStrucure
+                Dim newForm As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass = CopyForm(historyItem.FormStrucure)
                 newForm.Security = New FormsCreatorServiceConnector.FormsCreatorSvc.SecurityClass
                 newForm.Security.UserName = _userCredentials.AccessDetails.UserName
                 newForm.Security.Password = _userCredentials.AccessDetails.Password
@@ -520,7 +527,7 @@ Public Class FormHistory
             If result = vbNo Then
                 _main.BusyIndicator.IsBusy = False
             Else
-                Dim newForm As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass = historyItem.FormStrucure
+                Dim newForm As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass = CopyForm(historyItem.FormStrucure)
                 newForm.Security = New FormsCreatorServiceConnector.FormsCreatorSvc.SecurityClass
                 newForm.Security.UserName = _userCredentials.AccessDetails.UserName
                 newForm.Security.Password = _userCredentials.AccessDetails.Password
@@ -549,7 +556,7 @@ Public Class FormHistory
             If result = vbNo Then
                 _main.BusyIndicator.IsBusy = False
             Else
-                Dim newForm As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass = historyItem.FormStrucure
+                Dim newForm As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass = CopyForm(historyItem.FormStrucure)
                 newForm.Security = New FormsCreatorServiceConnector.FormsCreatorSvc.SecurityClass
                 newForm.Security.UserName = _userCredentials.AccessDetails.UserName
                 newForm.Security.Password = _userCredentials.AccessDetails.Password
@@ -571,9 +578,9 @@ Public Class FormHistory
     Private Sub SavedForm(ByVal sender As Object, ByVal e As FormsCreatorServiceConnector.FormsCreatorSvc.FormsFunctionsCompletedEventArgs) Handles newFormCreatorService.FormsFunctionsCompleted
         ' Clears the busy state raised by any of the four restore handlers, whatever the outcome.
         _main.BusyIndicator.IsBusy = False
-        ' A reply with no error and a result counts as a successful restore; anything else is
-        ' reported as the service being unavailable.
-        If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
+        ' A reply with no error, a result and no error entries counts as a successful restore;
+        ' error entries are listed, and anything else is reported as the service being unavailable.
+        If e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso (e.Result.Errors Is Nothing OrElse Not e.Result.Errors.Any()) Then
             Themes.ToastMessage.ShowToast("Form History", "Form was restored successfully.")
         Else
             If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
@@ -585,6 +592,11 @@ Public Class FormHistory
         End If
 
     End Sub
+
+    Private Function CopyForm(form As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass) As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass
+        ' A separate instance, so the version row shown in the grid keeps its own values.
+        Return JObject.FromObject(form).ToObject(Of FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass)()
+    End Function
 
 
 End Class
