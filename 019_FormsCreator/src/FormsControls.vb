@@ -34,6 +34,7 @@ Public Class FormsControls
     Public fObj As New ControlsClass.FormDetails
     Public ParentID As Integer
     Public index As Integer
+    Private reassignOwner As Object = Nothing
 
     Public Sub ResetOpacity()
         If (setOpacityObj IsNot Nothing) Then
@@ -1838,8 +1839,9 @@ Public Class FormsControls
             currConditionalLogic.DontChange = True
             currConditionalLogic.MyConditionalSelectionItems.Clear()
             For Each listItem In ControlStackPanel.Items
-                ' The item currently selected in the layout is left out of the sources.
-                If listItem Is ControlStackPanel.SelectedItem Then
+                ' The field whose logic is being rebuilt is left out of the sources. Outside
+                ' ReassignLogic that is the item currently selected in the layout.
+                If listItem Is If(reassignOwner, ControlStackPanel.SelectedItem) Then
                 Else
 
                     If (TypeOf listItem.Content Is CheckBoxGroupControl) Then
@@ -2069,7 +2071,9 @@ Public Class FormsControls
                 ' LoadAllPreviousItemsIntoConditionalItems catches its own errors. The Catch here
                 ' covers only the cast and property access above.
                 If (currConditionalLogic IsNot Nothing) Then
+                    reassignOwner = listItem
                     LoadAllPreviousItemsIntoConditionalItems(currConditionalLogic)
+                    reassignOwner = Nothing
                 End If
             Catch ex As Exception
             End Try
