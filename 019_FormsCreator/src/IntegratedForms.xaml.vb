@@ -265,6 +265,7 @@ Public Class IntegratedForms
 
             ' Appends the ID of every checked form node to _newAssignedForms, so a form ticked
             ' under two groups is added twice.
+            _newAssignedForms = New ObservableCollection(Of Integer)
             LookForSelectedForms(MainTreeView)
 
             Dim fst As New FormsCreatorSvc.AssignOnlineFormList
