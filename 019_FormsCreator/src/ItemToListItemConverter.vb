@@ -10,7 +10,7 @@ Public Class ItemToListItemConverter
     ''' Offers two target formats, each named by its type's full name.
     ''' </summary>
     Public Overrides Function GetConvertToFormats() As String()
-        Return New String() {GetType(Button).FullName, GetType(RadListBoxItem).FullName}
+        Return New String() {GetType(System.Windows.Controls.Button).FullName, GetType(RadListBoxItem).FullName}
     End Function
 
     Public Overrides Function ConvertTo(data As Object, format As String) As Object
