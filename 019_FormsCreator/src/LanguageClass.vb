@@ -29,7 +29,7 @@ Public Class LanguageClass
                 ' A setting with no Text adds nothing at all, not even its type or tooltip, so its
                 ' Id is missing from the result.
                 If Not String.IsNullOrEmpty(langset.Text) Then
-                    langlang.Add(New JProperty("type", langset.MyType.ToString))
+                    langlang.Add(New JProperty("type", langset.MyType))
                     langlang.Add(New JProperty("label", langset.Text))
                     ' The tooltip key is left out, rather than sent empty, when there is no
                     ' tooltip.
@@ -127,7 +127,7 @@ Public Class LanguageClass
                                             lookchilds.Add(jsonclcld)
                                             ci = ci + 1
                                         Next
-                                        jsnclmns.Add("child", lookchilds)
+                                        jsnclmns("child") = lookchilds
                                         jsnclmns.Add(New JProperty("option", lookoptions))
                                     End If
                                     gridcolumns.Add(jsnclmns)
