@@ -169,6 +169,12 @@ Public Class Languages
 
         formIsLoading = False
 
+        Try
+            newCompanyService.Close()
+        Catch ex As Exception
+            newCompanyService.Abort()
+        End Try
+
     End Sub
 
     Private Sub GetTypes()
@@ -274,7 +280,10 @@ Public Class Languages
                 PropertyControl2.Content = _rightProperties
 
             Catch ex As Exception
-
+                _leftProperties = Nothing
+                _rightProperties = Nothing
+                PropertyControl.Content = Nothing
+                PropertyControl2.Content = Nothing
             End Try
 
         End If
@@ -646,6 +655,7 @@ Public Class Languages
             End If
 
             Dim ct As Integer = 0
+            .RowsNumericUpDown.Value = 0
             For Each itm2 As JObject In itm.First("child")
                 ' For this type, rows come only from children whose type is multiSelectGroup.
                 If itm2.Property("type").Value = "multiSelectGroup" Then
