@@ -71,8 +71,8 @@ Public Class LanguagesEditing
     Private Sub GotLanguages(sender As Object, e As ListlanguagesCompletedEventArgs) Handles newCompanyService.ListlanguagesCompleted
         BusyIndicator.IsBusy = False
         If e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Success Then
-            ' Add, Delete and Save work on this collection, so they assume a successful load has
-            ' already set it.
+            ' Add, Delete and Save work on this collection, so they need a successful load to have
+            ' set it; Add and Save do nothing until then.
             CompanyLanguages = e.Result.CompanyDetails.Languages
             ListLanguages()
 
@@ -121,6 +121,7 @@ Public Class LanguagesEditing
 #Region "Reference add or remove language"
     Private Sub AddLanguage_Click(sender As Object, e As RoutedEventArgs) Handles AddLanguage.Click
 
+        If CompanyLanguages Is Nothing Then Return
         Dim newLanguage As New LanguageDetail() With {.LanguageName = "New Language"}
         CompanyLanguages.Add(newLanguage)
         ListLanguages()
@@ -149,6 +150,7 @@ Public Class LanguagesEditing
 
 #Region "Save Language"
     Private Sub SaveButton_MouseLeftButtonUp(sender As Object, e As System.Windows.Input.MouseButtonEventArgs) Handles SaveButton.MouseLeftButtonUp
+        If CompanyLanguages Is Nothing Then Return
         BusyIndicator.IsBusy = True
         ' Every language is saved as active; there is no per-language choice.
         For Each ln As LanguageDetail In CompanyLanguages
