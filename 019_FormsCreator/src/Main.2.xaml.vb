@@ -247,6 +247,7 @@ Partial Public Class Main
     End Sub
 
     Private Sub FormStructureDeleted(sender As Object, e As FormsFunctionsCompletedEventArgs)
+        BusyIndicator.IsBusy = False
         ' On success the tree is reloaded in the same mode it is showing, drafts or live forms. If
         ' the content is no longer AllForms, the cast throws and the read error is shown instead.
         If e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Success Then
@@ -347,6 +348,7 @@ Partial Public Class Main
                         Globals.formIsLoading = False
                     Catch ex As Exception
                         'something went wrong when filling the structure
+                        Globals.formIsLoading = False
                     End Try
                 Else
                     formWindow = New MainWindow(e.Result.Forms.FormName, e.Result.Forms.FormID, 0, e.Result.Forms.FormID, MainContentControl.Content, MainContentControl, BreadCrumbStackPanel, Nothing, e.Result.Forms.DefaultStatus, Nothing, False, e.Result.Forms.SQLTriggerStatus, Nothing, hasRecords, e.Result.Forms.MetaDataLink, e.Result.Forms.DispatchOnly)
