@@ -95,11 +95,11 @@ Partial Public Class MainWindow
                 End If
             Catch ex As Exception
             End Try
-            ' Every Return below leaves the whole method, not just this column, so columns after
-            ' this one are not processed.
+            ' Every Continue For below skips only the rest of this column, so columns after
+            ' this one are still processed.
             If currConditionalLogic IsNot Nothing AndAlso (currConditionalLogic.HasConditionalLogic.IsChecked) Then
                 If Not currConditionalLogic.HasVisibilityLogic.IsChecked AndAlso Not currConditionalLogic.HasSelectionLogic.IsChecked Then
-                    Return
+                    Continue For
                 End If
                 If currConditionalLogic.HasVisibilityLogic.IsChecked Then
                     Dim currAction As String = ""
@@ -108,15 +108,15 @@ Partial Public Class MainWindow
                     If currConditionalLogic.ActionBox.SelectedItem IsNot Nothing Then
                         currAction = currConditionalLogic.ActionBox.SelectedItem.Content.ToString
                     Else
-                        Return
+                        Continue For
                     End If
                     If currConditionalLogic.DefaultBox.SelectedItem Is Nothing Then
-                        Return
+                        Continue For
                     Else
                         currDefault = currConditionalLogic.DefaultBox.SelectedItem.Content.ToString
                     End If
                     If currConditionalLogic.TopGroupCondition.OperatorComboBox.SelectedItem Is Nothing Then
-                        Return
+                        Continue For
                     Else
                         ' The group takes _myConditionGroups.Count before it is added at the end
                         ' of this block. Conditions built inside AddGroupConditions read the same
@@ -127,7 +127,7 @@ Partial Public Class MainWindow
 
                         Dim success = AddGroupConditions(currConditionalLogic.TopGroupCondition, _conditions, currAction, currDefault, currId, currMyConditionGroup.MyConditions)
                         If Not success Then
-                            Return
+                            Continue For
                         End If
                         _myConditionGroups.Add(currMyConditionGroup)
                     End If
@@ -220,10 +220,10 @@ Partial Public Class MainWindow
                             myStreamingIndex += 1
                         Next
 
-                        ' With no checked or typed rows, the method ends here and a new
+                        ' With no checked or typed rows, this column ends here and a new
                         ' Conditional is never added to _conditions.
                         If Not hasConditions Then
-                            Return
+                            Continue For
                         End If
 
                         ' An existing Conditional was found in _conditions, so only a new one is
@@ -232,7 +232,7 @@ Partial Public Class MainWindow
                             _conditions.Add(currConditional)
                         End If
                     Else
-                        Return
+                        Continue For
                     End If
 
 
@@ -323,7 +323,9 @@ Partial Public Class MainWindow
                 ' either control is linked to it. Both records share the current _conditionCount.
                 ' Only the first call adds the group reference, and the count rises once, after
                 ' both calls.
-                AddComparisonConditions(CType(stackChildren, CompareCondition).SelectedConditionalLogicSelectionItem.Id, newConditional, CType(stackChildren, CompareCondition), myConditions, currId, action, defaultVisibility, True)
+                If Not AddComparisonConditions(CType(stackChildren, CompareCondition).SelectedConditionalLogicSelectionItem.Id, newConditional, CType(stackChildren, CompareCondition), myConditions, currId, action, defaultVisibility, True) Then
+                    Return False
+                End If
                 AddComparisonConditions(CType(stackChildren, CompareCondition).SelectedCondition.Id, newConditional, CType(stackChildren, CompareCondition), myConditions, currId, action, defaultVisibility, False)
                 _conditionCount += 1
             End If
@@ -406,6 +408,7 @@ Partial Public Class MainWindow
         If ControlStackPanel.SelectedItem Is Nothing Then
             Return
         End If
+        Dim restoreJSON As String = Nothing
         Try
             ' ValidateForm returning Nothing stops the copy before the list is cleared.
             Dim newChildItems As List(Of ControlsClass) = ValidateForm(Nothing)
@@ -424,7 +427,8 @@ Partial Public Class MainWindow
             Dim currID = currControl.Content.ElementId
             Dim newID As Integer = GetNewID()
 
-            ' From here on, an exception leaves the list empty, and only the error toast is shown.
+            ' From here on, an exception refills the list from the JSON taken before the change.
+            restoreJSON = newJSON
             ControlStackPanel.Items.Clear()
 
             Dim fullObject As JObject = JObject.Parse(newJSON)
@@ -469,8 +473,8 @@ Partial Public Class MainWindow
                 fullObject("form_fields") = newObject
             End If
 
-            ' formIsLoading stays True while the form is rebuilt from the JSON. An exception
-            ' during the fill skips the reset below.
+            ' formIsLoading stays True while the form is rebuilt from the JSON. After an exception
+            ' during the fill, the Catch resets it once the list is refilled.
             Globals.formIsLoading = True
 
             _readJSON.FillFormCreator(fullObject, ControlStackPanel, False, Me, False, True, MainFid, Nothing, False)
@@ -482,6 +486,15 @@ Partial Public Class MainWindow
 
             ToastMessage.ShowToast("Copy Item", "Item copied successfully")
         Catch ex As Exception
+            If restoreJSON IsNot Nothing Then
+                Try
+                    ControlStackPanel.Items.Clear()
+                    Globals.formIsLoading = True
+                    _readJSON.FillFormCreator(JObject.Parse(restoreJSON), ControlStackPanel, False, Me, False, True, MainFid, Nothing, False)
+                Catch
+                End Try
+                Globals.formIsLoading = False
+            End If
             ToastMessage.ShowErrorToast("Copy Item", ex.Message)
         End Try
     End Sub
