@@ -379,8 +379,9 @@ Partial Public Class MainWindow
                         Else
                             ' When cloning, each column id becomes the new control Id followed by
                             ' the 1-based column position as decimals. For example, Id 57 and the
-                            ' third column give 57.3.
-                            child22.Add(New JProperty("id", CDbl(String.Format("{0}.{1}", item.Id, (srNo + 1)))))
+                            ' third column give 57.3. As in GetNewColumnID, positions that are
+                            ' multiples of ten are skipped, since 57.10 would equal 57.1.
+                            child22.Add(New JProperty("id", Double.Parse(String.Format("{0}.{1}", item.Id, srNo + 1 + srNo \ 9), Globalization.CultureInfo.InvariantCulture)))
                         End If
                         child22.Add(New JProperty("title", q.title))
                         child22.Add(New JProperty("name", q.name))
@@ -394,7 +395,7 @@ Partial Public Class MainWindow
                                 Dim option2_ As New JArray
                                 ' Column refs are letters derived from the position: 0 gives "A",
                                 ' 1 gives "B", and 25 gives "Z".
-                                child22.Add(New JProperty("ref", Chr(srNo + 65).ToString))
+                                child22.Add(New JProperty("ref", ColumnRef(srNo)))
                                 If q.child IsNot Nothing Then
                                     For Each itmmm In q.child
                                         Dim childControl As New JObject
@@ -412,11 +413,11 @@ Partial Public Class MainWindow
                                 If q.type = "input" Then
                                     child22.Add(New JProperty("rule", q.rule))
                                 End If
-                                child22.Add(New JProperty("ref", Chr(srNo + 65).ToString))
+                                child22.Add(New JProperty("ref", ColumnRef(srNo)))
                             Case "input"
                                 child22.Add(New JProperty("child", optionEmpty))
                                 child22.Add(New JProperty("option", optionEmpty))
-                                child22.Add(New JProperty("ref", Chr(srNo + 65).ToString))
+                                child22.Add(New JProperty("ref", ColumnRef(srNo)))
                                 If q.type = "input" Then
                                     ' An input column's rule is left out when it is zero or less.
                                     ' Numeric, currency and datetimecalc columns always write
@@ -430,7 +431,7 @@ Partial Public Class MainWindow
                                 child22.Add(New JProperty("child", optionEmpty))
                                 child22.Add(New JProperty("option", optionEmpty))
                                 child22.Add(New JProperty("sum", q.sum))
-                                child22.Add(New JProperty("ref", Chr(srNo + 65).ToString))
+                                child22.Add(New JProperty("ref", ColumnRef(srNo)))
                                 child22.Add(New JProperty("hasFormula", q.hasFormula))
                                 child22.Add(New JProperty("formula", q.formula))
                                 child22.Add(New JProperty("rounded", q.rounded))
@@ -451,13 +452,13 @@ Partial Public Class MainWindow
                                     child22.Add(New JProperty("option", optionEmpty))
                                 End If
                                 child22.Add(New JProperty("sum", q.sum))
-                                child22.Add(New JProperty("ref", Chr(srNo + 65).ToString))
+                                child22.Add(New JProperty("ref", ColumnRef(srNo)))
                                 child22.Add(New JProperty("hasFormula", q.hasFormula))
                                 child22.Add(New JProperty("formula", q.formula))
                                 child22.Add(New JProperty("rounded", q.rounded))
                                 child22.Add(New JProperty("rule", q.rule))
                             Case "lookup"
-                                child22.Add(New JProperty("ref", Chr(srNo + 65).ToString))
+                                child22.Add(New JProperty("ref", ColumnRef(srNo)))
                                 ' A lookup column with no option gets neither child nor option
                                 ' keys. An option whose inner list is Nothing gives an empty
                                 ' option object.
@@ -499,7 +500,7 @@ Partial Public Class MainWindow
                                 child22.Add(New JProperty("child", optionEmpty))
                                 child22.Add(New JProperty("option", optionEmpty))
                                 child22.Add(New JProperty("sum", q.sum))
-                                child22.Add(New JProperty("ref", Chr(srNo + 65).ToString))
+                                child22.Add(New JProperty("ref", ColumnRef(srNo)))
                                 child22.Add(New JProperty("hasFormula", q.hasFormula))
                                 child22.Add(New JProperty("formula", q.formula))
                                 child22.Add(New JProperty("output", q.output))
@@ -676,6 +677,17 @@ Partial Public Class MainWindow
         ' The full JSON is also written to the console output.
         Console.Write(json)
         Return json
+    End Function
+
+    Private Shared Function ColumnRef(position As Integer) As String
+        Dim ref = ""
+        Dim n = position + 1
+        While n > 0
+            n -= 1
+            ref = Chr(n Mod 26 + 65) & ref
+            n \= 26
+        End While
+        Return ref
     End Function
 
 End Class
