@@ -330,9 +330,9 @@ Partial Public Class MainWindow
 
     Private Sub UpdatedForm(ByVal sender As Object, ByVal e As FormsCreatorServiceConnector.FormsCreatorSvc.FormsFunctionsCompletedEventArgs)
         BusyIndicator.IsBusy = False
-        ' A save counts as successful only when there is no transport error and a result came
-        ' back.
-        If e.[Error] Is Nothing AndAlso Not e.Result Is Nothing Then
+        ' A save counts as successful only when there is no transport error, a result came
+        ' back and that result reports success.
+        If e.[Error] Is Nothing AndAlso Not e.Result Is Nothing AndAlso e.Result.Success = True Then
 
             ' A publish from the drafts list writes the live form first and then deletes the
             ' draft. The toast and the return to the form list wait for DraftFormStructureDeleted,
@@ -395,8 +395,8 @@ Partial Public Class MainWindow
 
     Private Sub DraftFormStructureDeleted(ByVal sender As Object, ByVal e As FormsCreatorServiceConnector.FormsCreatorSvc.FormsFunctionsCompletedEventArgs)
         BusyIndicator.IsBusy = False
-        ' Unlike UpdatedForm, this also requires Success to be True; a reply with Success False
-        ' goes to the error branch below.
+        ' As in UpdatedForm, Success must be True; a reply with Success False goes to the error
+        ' branch below.
         If e.[Error] Is Nothing AndAlso Not e.Result Is Nothing AndAlso e.Result.Success = True Then
             Try
                 'only show the message that form has been saved are we save the live version
