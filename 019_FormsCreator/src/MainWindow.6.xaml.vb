@@ -359,10 +359,9 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub GotFormStructure(ByVal sender As Object, ByVal e As FormsFunctionsCompletedEventArgs)
-        If Not String.IsNullOrEmpty(e.Result.Forms.FormData) Then
-            Dim _thisForm As JObject = JObject.Parse(e.Result.Forms.FormData)
-
+        If e.Error Is Nothing AndAlso Not e.Cancelled AndAlso Not String.IsNullOrEmpty(e.Result.Forms.FormData) Then
             Try
+                Dim _thisForm As JObject = JObject.Parse(e.Result.Forms.FormData)
                 ' Unlike the file import, ControlStackPanel is not cleared before filling, and the
                 ' last argument is True here.
                 _readJSON.FillFormCreator(_thisForm, ControlStackPanel, False, Me, False, True, MainFid, Nothing, True)
@@ -407,19 +406,25 @@ Partial Public Class MainWindow
             If openFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 Dim allJson As String = File.ReadAllText(openFileDialog1.FileName)
 
-                'Clear the list
-                ControlStackPanel.Items.Clear()
-
                 ' Stripping runs on the raw text before parsing, so the structure handed to
                 ' FillFormCreator never carries the subform ids saved in the file.
-                allJson = StripSubFormIds(allJson)
-                Dim tempFormJSON As JObject = JObject.Parse(allJson)
+                Dim tempFormJSON As JObject
+                Try
+                    allJson = StripSubFormIds(allJson)
+                    tempFormJSON = JObject.Parse(allJson)
+                Catch ex As Exception
+                    System.Windows.MessageBox.Show("There was a problem importing the form structure", "Form Creator", MessageBoxButton.OK)
+                    Exit Sub
+                End Try
+
+                'Clear the list
+                ControlStackPanel.Items.Clear()
 
                 'Flag to indicate that the form is loading - so things like automatic ID assignments do not kick in
                 Globals.formIsLoading = True
                 ' Must stay between the two formIsLoading assignments so automatic ID assignment
                 ' stays off for the whole import. Items already in ControlStackPanel were removed
-                ' as soon as a file was chosen, before the text was parsed.
+                ' once the text was parsed.
                 _readJSON.FillFormCreator(tempFormJSON, ControlStackPanel, False, Me, False, True, MainFid, Nothing, False)
                 Globals.formIsLoading = False
                 ' Read from the imported file. When the file has no languages key, the indexer
