@@ -33,7 +33,7 @@ Partial Public Class ManageStatus
 
     Private _main As Main
 
-    Private _users As ObservableCollection(Of UserResult)
+    Private _users As New ObservableCollection(Of UserResult)
     Private _allItems As New List(Of StatusControl)
     Private _allForms As AllForms
 
@@ -103,7 +103,7 @@ Partial Public Class ManageStatus
                     ControlStackPanel.Items.Add(item)
 
                 Next
-                ' Users are requested only when stored sets came back, so _users stays Nothing
+                ' Users are requested only when stored sets came back, so _users stays empty
                 ' otherwise.
                 newUserService.ListUsersAsync(Globals.UserCredentials)
                 ' This is cleared again in GetUsers.
@@ -155,10 +155,10 @@ Partial Public Class ManageStatus
             ' ItemId holds the full path, for example "sub[f1]" for a subform field, matching the
             ' ID written by SaveConditions.
             Dim control = _allItems.Where(Function(x) x.Condition.ItemId.Equals(setItem.Value("ID").ToString)).FirstOrDefault
-            ' One condition whose field is no longer in the form ends the whole load, and
-            ' conditions after it are not shown.
+            ' A condition whose field is no longer in the form is skipped, and the conditions
+            ' after it are still shown.
             If control Is Nothing Then
-                Exit Sub
+                Continue For
             End If
 
             If setItem.Value("Value") IsNot Nothing Then
@@ -553,7 +553,7 @@ Partial Public Class ManageStatus
     Private Sub SavedStatus(sender As Object, e As SaveStatusConditionsMultiCompletedEventArgs) Handles newFormsCreatorService.SaveStatusConditionsMultiCompleted
         BusyIndicator.IsBusy = False
 
-        If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
+        If e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Errors.Count = 0 Then
 
             ToastMessage.ShowToast("Forms Creator", "Status Conditions saved successfully")
 
