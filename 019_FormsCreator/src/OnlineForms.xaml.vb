@@ -302,7 +302,7 @@ Partial Public Class OnlineForms
                         _assignedUser = -1
                         Themes.ToastMessage.ShowErrorToast("Multiple Users Selected", "Can only select 1 user. Please re select")
                         Return
-                    Else
+                    ElseIf _assignedUser = 0 Then
                         _assignedUser = selectedItem.UserID
                     End If
                 End If
@@ -337,7 +337,7 @@ Partial Public Class OnlineForms
         ElseIf e.Error IsNot Nothing Then
             Themes.ToastMessage.ShowErrorToast("Saving Error", "There was an error saving the form online: " & vbCrLf & e.Error.ToString())
 
-        ElseIf e.Result.Errors IsNot Nothing Then
+        ElseIf e.Result IsNot Nothing AndAlso e.Result.Errors IsNot Nothing AndAlso e.Result.Errors.Count > 0 Then
             Themes.ToastMessage.ShowErrorToast("Saving Error", "There was an error saving the form online: " & vbCrLf & e.Result.Errors(0).ErrorText)
 
         Else
@@ -376,6 +376,8 @@ Partial Public Class OnlineForms
 
         ElseIf e.Error IsNot Nothing Then
             MessageBox.Show(e.Error.ToString(), "Online Forms", MessageBoxButton.OK, MessageBoxImage.Error)
+        Else
+            Themes.ToastMessage.ShowErrorToast("Reset Error", "There was a problem resetting the online link. Please try again later.")
         End If
     End Sub
 
