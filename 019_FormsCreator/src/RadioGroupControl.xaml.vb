@@ -35,7 +35,7 @@ Partial Public Class RadioGroupControl
     End Sub
 
     Private Sub SubFormControl_MouseEnter(sender As Object, e As MouseEventArgs) Handles Me.MouseEnter
-        RemoveMe.Visibility = Windows.Visibility.Visible
+        If Not ForLanguages Then RemoveMe.Visibility = Windows.Visibility.Visible
     End Sub
 
     Private Sub SubFormControl_MouseLeave(sender As Object, e As MouseEventArgs) Handles Me.MouseLeave
