@@ -211,6 +211,7 @@ Public Class SQLTableAssigning
 
     Private Sub SaveButton_MouseUp(sender As Object, e As Input.MouseEventArgs) Handles SaveButton.MouseUp
         Dim aList As AssignFlatFormList = New AssignFlatFormList()
+        _newAssignedForms.Clear()
         LookForSelectedForms(FormsTreeView)
         aList.FormID = _newAssignedForms
         aList.Security = FormsCreatorServiceConnector.Globals.SecurityData
@@ -223,12 +224,15 @@ Public Class SQLTableAssigning
 
     Private Sub SavedFlatTables(sender As Object, e As FlattableFormsCompletedEventArgs) Handles newCreatorNewService.FlattableFormsCompleted
         Try
-            ' On an error or empty result the dialog stays open and no message is shown.
+            ' On an error or empty result the dialog stays open and a message is shown.
             If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
                 Themes.ToastMessage.ShowToast("Save To Flat Tables", "Saved Successfully")
                 ' Setting DialogResult closes the hosting Window; this requires it to have been
                 ' opened with ShowDialog.
                 CType(Me.Parent, Window).DialogResult = True
+            Else
+                BusyIndicator.IsBusy = False
+                MessageBox.Show("The forms could not be saved to flat tables, please try again shortly", "Flat Tables", MessageBoxButton.OK)
             End If
             BusyIndicator.IsBusy = False
         Catch ex As Exception
