@@ -117,12 +117,15 @@ Public Class SingleSelectionItem
             'Try to load the new image
             Dim newImage As Bitmap = New Bitmap(myDialog.FileName)
             'if all good
+            Dim oldImage As Bitmap = MyBitmap
             MyBitmap = newImage 'set the global bitmap
+            If oldImage IsNot Nothing AndAlso oldImage IsNot newImage Then oldImage.Dispose()
             'Load the bitmap
             'resize the new bitmap
-            Dim tmpBitMap As Bitmap = ResizeImage(newImage)
-            ' Only the display uses the resized copy, while MyBitmap keeps the full-size file.
-            MyImage.Source = LoadBitmap(tmpBitMap)
+            Using tmpBitMap As Bitmap = ResizeImage(newImage)
+                ' Only the display uses the resized copy, while MyBitmap keeps the full-size file.
+                MyImage.Source = LoadBitmap(tmpBitMap)
+            End Using
         Catch
             MsgBox("Not a valid image file.")
         End Try
