@@ -131,27 +131,31 @@ Public Class StatusCombo
                 .Active = True,
                 .SecurityDetails = FormsManagerServiceConnector.Globals.SecurityData
             }
-        _formsManagerService.FilledFormStatusSelect(searchFilter)
+        _formsManagerService.FilledFormStatusSelectAsync(searchFilter)
 
     End Sub
 
     Private Sub GetFormStatusList(sender As Object, e As FilledFormStatusSelectCompletedEventArgs) Handles _formsManagerService.FilledFormStatusSelectCompleted
-        If e.Result IsNot Nothing Then
-            ' A Nothing result keeps the cached statuses; otherwise the cache is replaced
-            ' wholesale.
+        If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
+            ' An error or a Nothing result keeps the cached statuses; otherwise the cache is
+            ' replaced wholesale.
             Globals.FormStatuses.Clear()
             For i As Integer = 0 To e.Result.Count - 1 Step 1
                 Globals.FormStatuses.Add(e.Result(i).FilledFormStatusDetails)
             Next
+            If Globals.FormStatuses.Count > 0 Then
+                PopulateFormStatusCombo(_formStatus)
+            End If
         End If
     End Sub
 
     Private Sub StatusSelectionCombo_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles StatusSelectionCombo.SelectionChanged
         If StatusSelectionCombo.SelectedItem IsNot Nothing Then
             Dim selItem = DirectCast(StatusSelectionCombo.SelectedItem, RadComboBoxItem)
-            ' Raises and recolours only when the choice differs from the status given to
-            ' PopulateFormStatusCombo.
+            ' Raises and recolours only when the choice differs from the status last given to
+            ' PopulateFormStatusCombo or last chosen here.
             If selItem.Tag <> _formStatus Then
+                _formStatus = CInt(selItem.Tag)
                 RaiseEvent SelectionChanged(DirectCast(StatusSelectionCombo.SelectedItem, RadComboBoxItem))
                 StatusSelectionCombo.Background = DirectCast(DirectCast(StatusSelectionCombo.SelectedItem, RadComboBoxItem).Content, Border).Background
                 StatusSelectionCombo.BorderBrush = DirectCast(DirectCast(StatusSelectionCombo.SelectedItem, RadComboBoxItem).Content, Border).Background
