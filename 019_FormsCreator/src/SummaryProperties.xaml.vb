@@ -178,11 +178,11 @@ Public Class SummaryProperties
                     Me.FormulaTextBlock.Text &= "{" & SelectedSubform.SubId
                 End If
                 If CurrentItem.MyType = SummaryItem.Type.ConfigGridTotal Then
-                    Me.FormulaTextBlock.Text &= "{" & SelectedSubform.SubId & "[" & CurrentItem.SubformID & "_" & CurrentItem.SubId & "]}"
+                    Me.FormulaTextBlock.Text &= "[" & CurrentItem.SubformID & "_" & CurrentItem.SubId & "]}"
                 ElseIf CurrentItem.MyType = SummaryItem.Type.ConfigGridCell Then
-                    Me.FormulaTextBlock.Text &= "{" & SelectedSubform.SubId & "[" & CurrentItem.SubformID & "_" & CurrentItem.SubId & "_" & CurrentItem.CellRow & "]}"
+                    Me.FormulaTextBlock.Text &= "[" & CurrentItem.SubformID & "_" & CurrentItem.SubId & "_" & CurrentItem.CellRow & "]}"
                 Else
-                    Me.FormulaTextBlock.Text &= "{" & SelectedSubform.SubId & "[" & CurrentItem.SubformID & "]}"
+                    Me.FormulaTextBlock.Text &= "[" & CurrentItem.SubformID & "]}"
                 End If
             Else
                 If CurrentItem.MyType = SummaryItem.Type.ConfigGridTotal Then
@@ -207,12 +207,12 @@ Public Class SummaryProperties
                     Me.TextOutputTextBox.Text &= "{" & SelectedSubform.SubId
                 End If
                 If CurrentItem.MyType = SummaryItem.Type.ConfigGridTotal Then
-                    Me.TextOutputTextBox.Text &= "{" & SelectedSubform.SubId & "[" & CurrentItem.SubformID & "_" & CurrentItem.SubId & "]}"
+                    Me.TextOutputTextBox.Text &= "[" & CurrentItem.SubformID & "_" & CurrentItem.SubId & "]}"
                 ElseIf CurrentItem.MyType = SummaryItem.Type.ConfigGridCell Then
-                    Me.TextOutputTextBox.Text &= "{" & SelectedSubform.SubId & "[" & CurrentItem.SubformID & "_" & CurrentItem.SubId & "_" & CurrentItem.CellRow & "]}"
+                    Me.TextOutputTextBox.Text &= "[" & CurrentItem.SubformID & "_" & CurrentItem.SubId & "_" & CurrentItem.CellRow & "]}"
                 Else
 
-                    Me.TextOutputTextBox.Text &= "{" & SelectedSubform.SubId & "[" & CurrentItem.SubformID & "]}"
+                    Me.TextOutputTextBox.Text &= "[" & CurrentItem.SubformID & "]}"
                 End If
             Else
                 If CurrentItem.MyType = SummaryItem.Type.ConfigGridTotal Then
@@ -368,7 +368,7 @@ Public Class SummaryProperties
             cmbCurrency.DisplayMemberPath = "Code"
 
             If curr.Code IsNot Nothing Then
-                cmbCurrency.SelectedItem = e.Result.Currency.Where(Function(x) x.Code.Equals(curr.Code)).FirstOrDefault
+                cmbCurrency.SelectedItem = sterling
             End If
         End If
 
@@ -520,7 +520,9 @@ Public Class SummaryProperties
                     Else
                         NewPrefix = prefix & "[" & item.Name & "]"
                     End If
-                    FillTree(ReturnValue.Forms.FormData, NewItem, NewPrefix)
+                    If ReturnValue IsNot Nothing AndAlso ReturnValue.Forms IsNot Nothing AndAlso Not String.IsNullOrEmpty(ReturnValue.Forms.FormData) Then
+                        FillTree(ReturnValue.Forms.FormData, NewItem, NewPrefix)
+                    End If
                     ' After the recursion the subform node's Tag is replaced with "", so it acts
                     ' only as a container. Double-clicking it fails the SummaryItem cast, which
                     ' the handler's catch swallows.
