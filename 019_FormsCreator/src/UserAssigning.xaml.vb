@@ -52,7 +52,7 @@ Partial Public Class UserAssigning
 
     ''' <summary>
     ''' Starts a chain of three calls: users, then departments, then the form's current assignments.
-    ''' The busy indicator is cleared in the department or assignment handlers, or when a handler
+    ''' The busy indicator is cleared when a call fails, in the assignment handler, or when a handler
     ''' throws.
     ''' </summary>
     Public Sub Refresh()
@@ -82,7 +82,12 @@ Partial Public Class UserAssigning
 
                     newUserService.CompanyDepartmentsListGetbyCompanyIdAsync(listSettings)
 
+                Else
+                    BusyIndicator.IsBusy = False
                 End If
+            Else
+                BusyIndicator.IsBusy = False
+                MessageBox.Show(e.Error.Message, "Users", MessageBoxButton.OK, MessageBoxImage.Information)
             End If
         Catch ex As Exception
             BusyIndicator.IsBusy = False
@@ -290,6 +295,7 @@ Partial Public Class UserAssigning
 
         ' The owner is kept out of the tree and so can never be ticked. Adding the owner here
         ' keeps them in the saved list, ahead of the ticked users.
+        _newFormAssignedUsers.Clear()
         ReAddFormOwner()
 
         LookForSelectedForms(UserTreeView)
@@ -339,6 +345,8 @@ Partial Public Class UserAssigning
                     ' error or an empty result it stays open.
                     CType(Me.Parent, Window).DialogResult = True
                 End If
+            Else
+                MessageBox.Show(e.Error.Message, "User Assignment", MessageBoxButton.OK, MessageBoxImage.Information)
             End If
             BusyIndicator.IsBusy = False
         Catch ex As Exception
