@@ -25,6 +25,7 @@ Partial Public Class SubGroupName
     Private Sub CancelButton_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles CancelButton.MouseDown
         ' Assumes this control is the direct content of a Window; setting DialogResult closes it
         ' when shown with ShowDialog.
+        CloseService()
         CType(Me.Parent, Window).DialogResult = False
     End Sub
 
@@ -69,11 +70,20 @@ Partial Public Class SubGroupName
     Private WithEvents newFormsCreationService As FormsCreatorSvc.FormsCreationServiceClient = FormsCreatorServiceConnector.FormsCreatorServiceInstance.GetNewInstance
 
     Private Sub CreatedGroup(sender As Object, e As FormsCreatorSvc.FormsFunctionsCompletedEventArgs) Handles newFormsCreationService.FormsFunctionsCompleted
-        ' On a null or unsuccessful result the dialog stays open for another try.
-        If e.Result IsNot Nothing AndAlso e.Result.Success Then
+        ' On an error, a cancellation, a null or an unsuccessful result the dialog stays open for another try.
+        If e.Error Is Nothing AndAlso Not e.Cancelled AndAlso e.Result IsNot Nothing AndAlso e.Result.Success Then
+            CloseService()
             CType(Me.Parent, Window).DialogResult = True
         End If
         BusyIndicator.IsBusy = False
+    End Sub
+
+    Private Sub CloseService()
+        Try
+            newFormsCreationService.Close()
+        Catch ex As Exception
+            newFormsCreationService.Abort()
+        End Try
     End Sub
 #End Region
 End Class
