@@ -315,12 +315,12 @@ Public Class Mapping
                                 Dim thisSubTag As New FormStructureData.ItemTag
 
                                 TreeSubItem.Header = thisField.ColumnHeader
-                                TreeItem.Cursor = Cursors.Hand
-                                TreeItem.IsEnabled = thisType.CanMap
+                                TreeSubItem.Cursor = Cursors.Hand
+                                TreeSubItem.IsEnabled = thisType.CanMap
                                 Dim thisSubType As FormStructureData.ItemTypes = FormStructureData.FindItemTypeByName("input")
-                                If thisType IsNot Nothing Then
-                                    TreeItem.DefaultImageSrc = thisType.TypeIcon
-                                    thisTag.MyType = thisType.TypeTag
+                                If thisSubType IsNot Nothing Then
+                                    TreeSubItem.DefaultImageSrc = thisSubType.TypeIcon
+                                    thisSubTag.MyType = thisSubType.TypeTag
                                 End If
                                 thisSubTag.MyTagId = thisTag.MyTagId & "|" & thisField.ColumnID
                                 thisSubTag.MyTag = thisTag.MyTag & " > " & thisField.ColumnHeader
