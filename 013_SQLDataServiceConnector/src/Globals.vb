@@ -41,7 +41,7 @@ Public Module Globals
             MD5_Hash = Sb.ToString.TrimEnd(" "c).ToLower
 
         Catch ex As Exception
-            MD5_Hash = "0"
+            Throw
         End Try
 
     End Function
