@@ -36,7 +36,7 @@ Namespace Global.IntegrationServiceConnector
                 MD5_Hash = Sb.ToString.TrimEnd(" "c).ToLower
 
             Catch ex As Exception
-                MD5_Hash = "0"
+                Throw
             End Try
 
         End Function
