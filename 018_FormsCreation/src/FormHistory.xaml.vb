@@ -113,7 +113,7 @@ Public Class FormHistory
 
             newFormsManagementService.ViewFormsDataAsync(specificForm)
         Else
-            If Not e.Result Is Nothing Then
+            If e.Error IsNot Nothing OrElse Not e.Result Is Nothing Then
                 If e.Error Is Nothing Then
                     MessageBox.Show("The service is unavailable at this time, please try again shortly", "History Details", MessageBoxButton.OK)
                 Else
