@@ -352,7 +352,7 @@ ExitDoNext:
         ' Cleared first so it goes off whatever the outcome.
         _main.BusyIndicator.IsBusy = False
 
-        If Not e.Result Is Nothing Then
+        If e.Error IsNot Nothing OrElse Not e.Result Is Nothing Then
             If e.Error Is Nothing Then
                 If e.Result.Success Then
                     If Not e.Result.ListInsDetailDataObject Is Nothing Then
