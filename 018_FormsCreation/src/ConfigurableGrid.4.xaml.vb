@@ -216,7 +216,7 @@ Partial Public Class ConfigurableGrid
                         AddHandler TryCast(NewRadMaskedNumericInput, System.Windows.Controls.TextBox).TextChanged, AddressOf RuleTextChanged
                     End If
                     DirectCast(NewRadMaskedNumericInput, System.Windows.Controls.TextBox).Text = NewColumn
-                    NewRadMaskedNumericInput.Height = 20
+                    NewRadMaskedNumericInput.Height = Double.NaN
                 ElseIf Me._Columns.Values(Content.Id - 1) = "currency"
                     NewRadMaskedNumericInput = New Telerik.Windows.Controls.RadMaskedCurrencyInput() With {
                             .HorizontalAlignment = HorizontalAlignment.Center
