@@ -110,6 +110,7 @@ Public Class MetaDataTable
                     ' that it can be displayed.
                     Dim findObjectWindow = New DatabaseSearch(_dataTableId)
                     findObjectWindow.SetId(tempDataRowId)
+                    findObjectWindow.Close()
 
                     If findObjectWindow.SelectedId > 0 Then
                         SelectedItem.ItemsSource = findObjectWindow.SelectedRow
