@@ -201,7 +201,7 @@ Public Class NewImageControl : Implements INotifyPropertyChanged
             encoder.Frames.Add(BitmapFrame.Create(ImageEd.ImageEditorUi.ImageEditor.Image.Bitmap))
             encoder.Save(ms)
 
-            File.WriteAllBytes(fname, ms.GetBuffer())
+            File.WriteAllBytes(fname, ms.ToArray())
             ImagesList(_index).ImageUrl = fname
 
             MyImage.Source = New BitmapImage(New Uri(ImagesList(_index).ImageUrl))
@@ -426,7 +426,7 @@ Public Class NewImageControl : Implements INotifyPropertyChanged
             encoder.Frames.Add(BitmapFrame.Create(ImageEd.ImageEditorUi.ImageEditor.Image.Bitmap))
             encoder.Save(ms)
 
-            File.WriteAllBytes(fname2, ms.GetBuffer())
+            File.WriteAllBytes(fname2, ms.ToArray())
             ImagesList.Last.ImageUrl = fname2
 
             MyImage.Source = New BitmapImage(New Uri(ImagesList.Last.ImageUrl))
