@@ -143,7 +143,7 @@ Public Class SearchItem
                             OpenFormSearches()
                         End If
                     Else
-                        MessageBox.Show("The service is unavailable at this time, please try again shortly" & vbCrLf & e.Result.Errors(0).ToString, "Edit Form", MessageBoxButton.OK)
+                        MessageBox.Show("The service is unavailable at this time, please try again shortly" & vbCrLf & e.Result.Errors(0).errorText, "Edit Form", MessageBoxButton.OK)
                     End If
                 Else
                     MessageBox.Show("The form data is currently unavailable", "Edit Form", MessageBoxButton.OK)
