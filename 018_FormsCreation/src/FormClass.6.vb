@@ -268,7 +268,7 @@ Partial Public Class FormClass
                         CType(currentItem.ItemOption, SubFormItem).MyToolTip.ToolTipHeader.Text = item.Text
                         CType(currentItem.ItemOption, SubFormItem).TxtTitle.Text = item.Text
                         ' The embedded form's title is set to the same text as the item title.
-                        CType(currentItem.ItemOption, SubFormItem).NewForm.TxtTitle.Text = item.Text
+                        If CType(currentItem.ItemOption, SubFormItem).NewForm IsNot Nothing Then CType(currentItem.ItemOption, SubFormItem).NewForm.TxtTitle.Text = item.Text
                         ' Only the language name is passed on. The subform applies its own
                         ' settings for that language.
                         CType(currentItem.ItemOption, SubFormItem).SetLanguage(currLang.MyName)
