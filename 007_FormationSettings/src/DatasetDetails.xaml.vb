@@ -714,7 +714,7 @@ Public Class DatasetDetails
                 End If
             End If
         Else
-            Themes.ToastMessage.ShowErrorToast("Error Loading DataTable", e.Error().Message)
+            Themes.ToastMessage.ShowErrorToast("Error Loading DataTable", If(e.Error IsNot Nothing, e.Error.Message, ""))
         End If
     End Sub
 #End Region
