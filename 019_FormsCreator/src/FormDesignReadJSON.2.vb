@@ -132,7 +132,7 @@ Partial Public Class FormDesignReadJSON
                     If type = "input" Then
                         ' Column ID is ElementId and index joined by a dot and parsed, e.g.
                         ' element 12, index 3 gives 12.3.
-                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Text,, Nothing, Convert.ToDouble(gridItem.ElementId & "." & index))
+                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Text,, Nothing, Convert.ToDouble(gridItem.ElementId & "." & index, System.Globalization.CultureInfo.InvariantCulture))
                         AddHandler configSimpItem.ItemRemoved, AddressOf gridItem.MyProperties.ReassignIDs
                         configSimpItem.ColumnNameTextBox.Text = colName
                         If subitem.Property("rule") IsNot Nothing Then
@@ -155,7 +155,7 @@ Partial Public Class FormDesignReadJSON
                         calcitem.IsDate = True
                         calcitem.IsDateTimeCalc = True
                         gridItem.MyProperties.CalculationItems.Add(calcitem)
-                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Datey,, Nothing, Convert.ToDouble(gridItem.ElementId & "." & index))
+                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Datey,, Nothing, Convert.ToDouble(gridItem.ElementId & "." & index, System.Globalization.CultureInfo.InvariantCulture))
                         AddHandler configSimpItem.ItemRemoved, AddressOf gridItem.MyProperties.ReassignIDs
                         configSimpItem.ColumnNameTextBox.Text = colName
                         configSimpItem.RequiredCheckBox.IsChecked = requiredValue
@@ -166,7 +166,7 @@ Partial Public Class FormDesignReadJSON
                         calcitem.Index = gridItem.MyProperties.ColumnsStackPanel.Children.Count
                         calcitem.IsDateTimeCalc = True
                         gridItem.MyProperties.CalculationItems.Add(calcitem)
-                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Timey,, Nothing, Convert.ToDouble(gridItem.ElementId & "." & index))
+                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Timey,, Nothing, Convert.ToDouble(gridItem.ElementId & "." & index, System.Globalization.CultureInfo.InvariantCulture))
                         AddHandler configSimpItem.ItemRemoved, AddressOf gridItem.MyProperties.ReassignIDs
                         configSimpItem.ColumnNameTextBox.Text = colName
                         configSimpItem.RequiredCheckBox.IsChecked = requiredValue
@@ -174,7 +174,7 @@ Partial Public Class FormDesignReadJSON
 
                     ElseIf type = "image" Then
 
-                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Photo,, Nothing, Convert.ToDouble(gridItem.ElementId & "." & index))
+                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Photo,, Nothing, Convert.ToDouble(gridItem.ElementId & "." & index, System.Globalization.CultureInfo.InvariantCulture))
                         AddHandler configSimpItem.ItemRemoved, AddressOf gridItem.MyProperties.ReassignIDs
                         configSimpItem.ColumnNameTextBox.Text = colName
                         If subitem.Property("numberOfImages") IsNot Nothing Then
@@ -184,7 +184,7 @@ Partial Public Class FormDesignReadJSON
                         gridItem.MyProperties.ColumnsStackPanel.Children.Add(configSimpItem)
                     ElseIf type = "docusign" Then
 
-                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Sign,, Nothing, Convert.ToDouble(gridItem.ElementId & "." & index))
+                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Sign,, Nothing, Convert.ToDouble(gridItem.ElementId & "." & index, System.Globalization.CultureInfo.InvariantCulture))
                         AddHandler configSimpItem.ItemRemoved, AddressOf gridItem.MyProperties.ReassignIDs
                         configSimpItem.ColumnNameTextBox.Text = colName
                         configSimpItem.RequiredCheckBox.IsChecked = requiredValue
@@ -197,7 +197,7 @@ Partial Public Class FormDesignReadJSON
                         gridItem.MyProperties.CalculationItems.Add(calcitem)
                         ' Last is the CalculationItem just added for this column, which ties the
                         ' column to its calculation entry.
-                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Numeric,, gridItem.MyProperties.CalculationItems.Last, Convert.ToDouble(gridItem.ElementId & "." & index))
+                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Numeric,, gridItem.MyProperties.CalculationItems.Last, Convert.ToDouble(gridItem.ElementId & "." & index, System.Globalization.CultureInfo.InvariantCulture))
                         AddHandler configSimpItem.ItemRemoved, AddressOf gridItem.MyProperties.ReassignIDs
                         configSimpItem.ColumnNameTextBox.Text = colName
                         configSimpItem.RequiredCheckBox.IsChecked = requiredValue
@@ -237,7 +237,7 @@ Partial Public Class FormDesignReadJSON
                         Dim calcitem As New CalculationItem()
                         calcitem.Index = gridItem.MyProperties.ColumnsStackPanel.Children.Count
                         gridItem.MyProperties.CalculationItems.Add(calcitem)
-                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.DateTimeCalc, gridItem.MyProperties, gridItem.MyProperties.CalculationItems.Last, Convert.ToDouble(gridItem.ElementId & "." & index))
+                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.DateTimeCalc, gridItem.MyProperties, gridItem.MyProperties.CalculationItems.Last, Convert.ToDouble(gridItem.ElementId & "." & index, System.Globalization.CultureInfo.InvariantCulture))
                         AddHandler configSimpItem.ItemRemoved, AddressOf gridItem.MyProperties.ReassignIDs
 
                         configSimpItem.ColumnNameTextBox.Text = colName
@@ -302,7 +302,7 @@ Partial Public Class FormDesignReadJSON
                                 Dim calcitem As New CalculationItem()
                                 calcitem.Index = gridItem.MyProperties.ColumnsStackPanel.Children.Count
                                 gridItem.MyProperties.CalculationItems.Add(calcitem)
-                                Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Currency, gridItem.MyProperties, gridItem.MyProperties.CalculationItems.Last, Convert.ToDouble(gridItem.ElementId & "." & index))
+                                Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Currency, gridItem.MyProperties, gridItem.MyProperties.CalculationItems.Last, Convert.ToDouble(gridItem.ElementId & "." & index, System.Globalization.CultureInfo.InvariantCulture))
                                 AddHandler configSimpItem.ItemRemoved, AddressOf gridItem.MyProperties.ReassignIDs
                                 configSimpItem.ColumnNameTextBox.Text = colName
                                 If subitem.Property("rule") IsNot Nothing Then
@@ -332,7 +332,7 @@ Partial Public Class FormDesignReadJSON
                         Next
                     ElseIf type = "selectGroup" Then
 
-                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Selection,, Nothing, Convert.ToDouble(gridItem.ElementId & "." & index))
+                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Selection,, Nothing, Convert.ToDouble(gridItem.ElementId & "." & index, System.Globalization.CultureInfo.InvariantCulture))
                         AddHandler configSimpItem.ItemRemoved, AddressOf gridItem.MyProperties.ReassignIDs
                         configSimpItem.ColumnNameTextBox.Text = colName
                         ' Every child counts toward the row total, but only "select" children fill
@@ -353,7 +353,7 @@ Partial Public Class FormDesignReadJSON
                         gridItem.MyProperties.ColumnsStackPanel.Children.Add(configSimpItem)
                     ElseIf type = "lookup" Then
 
-                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Lookup,, Nothing, Convert.ToDouble(gridItem.ElementId & "." & index))
+                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Lookup,, Nothing, Convert.ToDouble(gridItem.ElementId & "." & index, System.Globalization.CultureInfo.InvariantCulture))
                         AddHandler configSimpItem.ItemRemoved, AddressOf gridItem.MyProperties.ReassignIDs
                         configSimpItem.ColumnNameTextBox.Text = colName
                         Dim children = subitem.Property("child").Value
@@ -380,7 +380,7 @@ Partial Public Class FormDesignReadJSON
                         gridItem.MyProperties.ColumnsStackPanel.Children.Add(configSimpItem)
                     ElseIf type = "subform" Then
                         ' Subform columns alone receive parentId.
-                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Subform,, Nothing, Convert.ToDouble(gridItem.ElementId & "." & index), parentId)
+                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.Subform,, Nothing, Convert.ToDouble(gridItem.ElementId & "." & index, System.Globalization.CultureInfo.InvariantCulture), parentId)
                         AddHandler configSimpItem.ItemRemoved, AddressOf gridItem.MyProperties.ReassignIDs
                         configSimpItem.ColumnNameTextBox.Text = colName
                         configSimpItem.RequiredCheckBox.IsChecked = requiredValue
@@ -395,7 +395,7 @@ Partial Public Class FormDesignReadJSON
                         gridItem.MyProperties.ColumnsStackPanel.Children.Add(configSimpItem)
                     ElseIf type = "observer" Then
 
-                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.GridRowObserver,, Nothing, Convert.ToDouble(gridItem.ElementId & "." & index))
+                        Dim configSimpItem = New ConfigGridSimple(gridItem.MyProperties.ColumnsStackPanel, ConfigGridSimple.MyType.GridRowObserver,, Nothing, Convert.ToDouble(gridItem.ElementId & "." & index, System.Globalization.CultureInfo.InvariantCulture))
                         AddHandler configSimpItem.ItemRemoved, AddressOf gridItem.MyProperties.ReassignIDs
                         configSimpItem.ColumnNameTextBox.Text = colName
                         ' Row observers are built without conditional logic.
