@@ -86,4 +86,12 @@ Public Class FormsCreatorTests
         Assert.That(saved("value").Select(Function(v) v.ToString()), [Is].EqualTo({"x"}))
     End Sub
 
+    ' A translated setting whose field type was never set still gives its label (LanguageClass.Output).
+    <Test>
+    Public Sub TranslatedSettingWithoutTypeIsStillWritten()
+        Dim language As New LanguageClass()
+        language.LanguageSettings.Add(New LanguageClass.LangSetting With {.Id = 3, .Text = "Nom"})
+        Assert.That(CStr(language.Output("3")("label")), [Is].EqualTo("Nom"))
+    End Sub
+
 End Class
