@@ -16,10 +16,7 @@ Public Class ThemeManagerServiceInstance
     ''' Each call builds a new binding and client, which the caller owns and must Close or Abort.
     ''' </summary>
     Public Shared Function GetNewInstance() As ThemeManagerSvc.ThemeServiceClient
-        Dim sb As BasicHttpBinding = securityBinding
-        Dim se As EndpointAddress = securityEndpoint
-        Dim themeSC As New ThemeManagerSvc.ThemeServiceClient(sb, se)
-        Return themeSC
+        Return New ThemeManagerSvc.ThemeServiceClient(securityBinding, securityEndpoint)
     End Function
 
     Private Shared ReadOnly Property securityBinding As BasicHttpBinding
@@ -70,8 +67,7 @@ Public Class ThemeManagerServiceInstance
     End Property
     Private Shared ReadOnly Property securityEndpoint As EndpointAddress
         Get
-            Dim URL As String = endpointURL
-            Return New EndpointAddress(URL)
+            Return New EndpointAddress(endpointURL)
         End Get
     End Property
 
