@@ -22,8 +22,8 @@ Public Class NotificationServiceInstance
             basicHttpBinding_securityInstance.BypassProxyOnLocal = False
             basicHttpBinding_securityInstance.HostNameComparisonMode = HostNameComparisonMode.StrongWildcard
             basicHttpBinding_securityInstance.MaxBufferSize = Integer.MaxValue
-            basicHttpBinding_securityInstance.MaxReceivedMessageSize = 2147483647L
-            basicHttpBinding_securityInstance.MaxBufferPoolSize = 2147483647L
+            basicHttpBinding_securityInstance.MaxReceivedMessageSize = Integer.MaxValue
+            basicHttpBinding_securityInstance.MaxBufferPoolSize = Integer.MaxValue
             basicHttpBinding_securityInstance.MessageEncoding = WSMessageEncoding.Text
             basicHttpBinding_securityInstance.TextEncoding = System.Text.Encoding.UTF8
             basicHttpBinding_securityInstance.TransferMode = TransferMode.Buffered
