@@ -32,8 +32,8 @@ Public Class UserManagementServiceInstance
             ' Buffered transfer requires MaxBufferSize to equal MaxReceivedMessageSize. Both are
             ' Integer.MaxValue (2147483647), so change them together.
             objBinding.MaxBufferSize = Integer.MaxValue
-            objBinding.MaxReceivedMessageSize = 2147483647
-            objBinding.MaxBufferPoolSize = 2147483647
+            objBinding.MaxReceivedMessageSize = Integer.MaxValue
+            objBinding.MaxBufferPoolSize = Integer.MaxValue
             objBinding.MessageEncoding = ServiceModel.WSMessageEncoding.Text
             objBinding.TextEncoding = System.Text.Encoding.UTF8
             objBinding.TransferMode = ServiceModel.TransferMode.Buffered
