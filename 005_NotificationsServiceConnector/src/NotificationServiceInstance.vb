@@ -54,9 +54,7 @@ Public Class NotificationServiceInstance
 
     Private Shared ReadOnly Property securityEndpoint() As EndpointAddress
         Get
-            Dim EndpointAddr As String = endpointURL
-
-            Return New EndpointAddress(EndpointAddr)
+            Return New EndpointAddress(endpointURL)
         End Get
     End Property
 End Class
