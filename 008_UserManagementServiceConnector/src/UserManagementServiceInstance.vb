@@ -64,9 +64,7 @@ Public Class UserManagementServiceInstance
 
     Private Shared ReadOnly Property securityEndpoint() As ServiceModel.EndpointAddress
         Get
-            Dim tempEndpointURL = endpointURL
-
-            Return New ServiceModel.EndpointAddress(tempEndpointURL)
+            Return New ServiceModel.EndpointAddress(endpointURL)
         End Get
     End Property
 
