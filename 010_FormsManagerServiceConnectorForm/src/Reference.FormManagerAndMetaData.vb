@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-' Data contracts of the forms manager service that no file held. FormManagerClass, MDCompany, MDPerson, MDProperty and Instance take the shape they have in the integration connector's Reference.2.vb/.3.vb (same service contract), with the further members their callers set.
+' Data contracts of the forms manager service that no file held. FormManagerClass, MDCompany, MDPerson, MDProperty and Instance take the shape they have in the integration connector's Reference.FormManagerAndMetaData.vb/Reference.FormsAndResults.vb (same service contract), with the further members their callers set.
 
 <System.Diagnostics.DebuggerStepThroughAttribute(),  _
  System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
