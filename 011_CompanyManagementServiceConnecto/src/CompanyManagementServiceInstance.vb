@@ -37,8 +37,8 @@ Public Class CompanyManagementServiceInstance
             ' Buffered transfer requires MaxBufferSize to equal MaxReceivedMessageSize. Both are
             ' 2147483647.
             retVal.MaxBufferSize = Integer.MaxValue
-            retVal.MaxReceivedMessageSize = 2147483647
-            retVal.MaxBufferPoolSize = 2147483647
+            retVal.MaxReceivedMessageSize = Integer.MaxValue
+            retVal.MaxBufferPoolSize = Integer.MaxValue
             retVal.MessageEncoding = WSMessageEncoding.Text
             retVal.TextEncoding = Text.Encoding.UTF8
             retVal.TransferMode = TransferMode.Buffered
