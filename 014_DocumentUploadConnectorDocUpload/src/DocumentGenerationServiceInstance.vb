@@ -26,8 +26,8 @@ Namespace Global.DocumentUploadConnector
                 retVal.BypassProxyOnLocal = False
                 retVal.HostNameComparisonMode = HostNameComparisonMode.StrongWildcard
                 retVal.MaxBufferSize = Integer.MaxValue
-                retVal.MaxReceivedMessageSize = 2147483647
-                retVal.MaxBufferPoolSize = 2147483647
+                retVal.MaxReceivedMessageSize = Integer.MaxValue
+                retVal.MaxBufferPoolSize = Integer.MaxValue
                 retVal.MessageEncoding = WSMessageEncoding.Text
                 retVal.TextEncoding = Text.Encoding.UTF8
                 retVal.TransferMode = TransferMode.Buffered
