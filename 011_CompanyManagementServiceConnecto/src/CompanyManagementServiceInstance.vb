@@ -18,9 +18,7 @@ Public Class CompanyManagementServiceInstance
     ''' Each call builds a new binding and client, which the caller owns and must Close or Abort.
     ''' </summary>
     Public Shared Function GetNewInstance() As CompanyManagementSvc.CompanyManagementClient
-        Dim sb As BasicHttpBinding = securityBinding
-        Dim se As EndpointAddress = securityEndpoint
-        Return New CompanyManagementSvc.CompanyManagementClient(sb, se)
+        Return New CompanyManagementSvc.CompanyManagementClient(securityBinding, securityEndpoint)
     End Function
 
     Private Shared ReadOnly Property securityBinding As BasicHttpBinding
@@ -69,8 +67,7 @@ Public Class CompanyManagementServiceInstance
     End Property
     Private Shared ReadOnly Property securityEndpoint As EndpointAddress
         Get
-            Dim URL As String = endpointURL
-            Return New EndpointAddress(URL)
+            Return New EndpointAddress(endpointURL)
         End Get
     End Property
 
