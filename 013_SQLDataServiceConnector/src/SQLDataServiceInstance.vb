@@ -73,10 +73,7 @@ Public Class SQLDataServiceInstance
 
     Private Shared ReadOnly Property securityEndpoint(ByVal url As String) As EndpointAddress
         Get
-
-            Dim httpEndPointAddress As New EndpointAddress(url)
-
-            Return httpEndPointAddress
+            Return New EndpointAddress(url)
         End Get
     End Property
 
