@@ -48,7 +48,7 @@ Public Class Datasets
     ''' One client serves the whole screen. WithEvents is what routes the async *Completed events to
     ''' the handlers at the bottom of this class.
     ''' </summary>
-    Private WithEvents DBIntegrationService As DBIntegrationSvc.DBIntegrationServiceClient = CType(Globals.NewServiceInstance(), DBIntegrationSvc.DBIntegrationServiceClient)
+    Private WithEvents DBIntegrationService As DBIntegrationSvc.DBIntegrationServiceClient = Globals.NewServiceInstance()
 
     Public Sub New()
         ' This call is required by the designer.

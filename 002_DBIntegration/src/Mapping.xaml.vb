@@ -293,8 +293,7 @@ Public Class Mapping
                         ' value into 0.
                         For Each subP As JProperty In CType(p.Value("option"), IEnumerable(Of JToken))
                             If subP.Name = "tab_id" Then
-                                Dim thisInt As String = subP.Value.ToString
-                                subType = Val(thisInt)
+                                subType = Val(subP.Value.ToString)
                             End If
                         Next
                         ' The subform's structure is requested with the current form as its
@@ -542,10 +541,8 @@ Public Class Mapping
         Next
     End Sub
     Private Sub BtnSaveForm_Click(sender As Object, e As MouseButtonEventArgs) Handles BtnSaveForm.MouseUp, BtnSaveForm.MouseDown
-        Dim successful As Boolean = Themes.Functions.isClicked(sender, e)
-        If successful = True Then
-            Dim saved As Boolean = SaveData()
-            If saved = True Then
+        If Themes.Functions.isClicked(sender, e) = True Then
+            If SaveData() = True Then
                 ' parentObj is late-bound, so the parent must expose PassthroughRemoveBreadCrumb
                 ' at run time.
                 parentObj.PassthroughRemoveBreadCrumb(breadCrumbObj)
@@ -555,8 +552,7 @@ Public Class Mapping
     End Sub
 
     Private Sub BtnCancel_MouseUp(sender As Object, e As MouseButtonEventArgs) Handles BtnCancel.MouseUp, BtnCancel.MouseDown
-        Dim successful As Boolean = Themes.Functions.isClicked(sender, e)
-        If successful = True Then
+        If Themes.Functions.isClicked(sender, e) = True Then
             If FrmRelationships IsNot Nothing AndAlso FrmRelationships.btnOnTopText.Text = "Always On Top" Then
                 FrmRelationships.SetupOnTopButton()
             End If
