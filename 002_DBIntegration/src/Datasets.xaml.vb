@@ -112,9 +112,9 @@ Public Class Datasets
 
     Private Sub cboConnection_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles cboConnection.SelectionChanged
         If cboConnection.SelectedItem IsNot Nothing Then
-            Dim list = CType(cboConnection.SelectedItem, DBIntegrationSvc.ConnectionStrings)
+            Dim connection = CType(cboConnection.SelectedItem, DBIntegrationSvc.ConnectionStrings)
             securityData = SecurityClass.GetSecurity()
-            Dim tables = DBIntegrationService.GetTables(list.ConnectionID, securityData)
+            Dim tables = DBIntegrationService.GetTables(connection.ConnectionID, securityData)
             If tables IsNot Nothing Then
                 tables.ResultList = (From x In tables.ResultList Order By x.ToString() Select x).ToList
                 cboTable.BeginInit()
@@ -130,11 +130,11 @@ Public Class Datasets
     End Sub
     Private Sub cboTable_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles cboTable.SelectionChanged
         If cboTable.SelectedItem IsNot Nothing And cboConnection.SelectedItem IsNot Nothing Then
-            Dim list = CType(cboConnection.SelectedItem, DBIntegrationSvc.ConnectionStrings)
+            Dim connection = CType(cboConnection.SelectedItem, DBIntegrationSvc.ConnectionStrings)
             securityData = SecurityClass.GetSecurity()
             ' The result is kept so PopulateGrid can rebuild the field grid after add or remove
             ' without calling the service again.
-            FieldsResults = DBIntegrationService.GetTableFields(list.ConnectionID, cboTable.SelectedValue, securityData)
+            FieldsResults = DBIntegrationService.GetTableFields(connection.ConnectionID, cboTable.SelectedValue, securityData)
             PopulateGrid()
         End If
     End Sub

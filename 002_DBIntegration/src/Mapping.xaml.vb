@@ -435,7 +435,7 @@ Public Class Mapping
                 Dim savResults As FormsManagerServiceConnector.FormsManagerSvc.BaseResults = structureLinkService.UpdateIntegrationStructureLink(newStructureMap, FormsManagerServiceConnector.Globals.SecurityData)
                 Dim links As FormsManagerServiceConnector.FormsManagerSvc.BaseResults = FormsManagerService.UpdateIntegrationTriggerLink(structureID, triggerID, FormsManagerServiceConnector.Globals.SecurityData)
             Else
-                Dim error1 As New ResultDetails(result.Success, result.ResultDetails)
+                Dim errorDetails As New ResultDetails(result.Success, result.ResultDetails)
             End If
         End If
         Return completed
@@ -579,7 +579,7 @@ Public Class Mapping
             Dim result As DBIntegrationSvc.ReturnResult_StructureMap = e.Result
             If result IsNot Nothing Then
                 If result.Success = False Then
-                    Dim error1 As New ResultDetails(result.Success, result.ResultDetails)
+                    Dim errorDetails As New ResultDetails(result.Success, result.ResultDetails)
                 End If
                 If result.ResultMap IsNot Nothing Then
                     ' A missing map starts empty. FormStructureID is always forced to this
