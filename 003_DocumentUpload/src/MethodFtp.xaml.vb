@@ -120,7 +120,7 @@ Public Class MethodFTP
                     ftp.DataConnectionType = FtpDataConnectionType.AutoPassive
             End Select
 
-            If CInt(_ftpDetails.LoginType) <> 0 Then
+            If _ftpDetails.LoginType <> FTPClass.LoginTypes.AnnonyMouse Then
                 Dim decryptPw As String = Str_Decrypt(_ftpDetails.Password, "Formation" & _companyID)
                 ftp.Credentials = New System.Net.NetworkCredential(_ftpDetails.Username, decryptPw)
             End If
