@@ -607,14 +607,14 @@ Partial Public Class DocuWareMapping
         Handles BtnMedia.MouseLeftButtonUp, BtnMedia.MouseLeftButtonDown
         If Themes.Functions.isClicked(sender, e) Then
             ' The selection dialog starts from the current ClippedMedia.
-            Dim myMeterDialog As New UploadSelection(UploadSelection.MyType.Media, DocuWareDetails.ClippedMedia, _formId, _companyId, Nothing)
-            If myMeterDialog.ShowDialog Then
+            Dim mediaDialog As New UploadSelection(UploadSelection.MyType.Media, DocuWareDetails.ClippedMedia, _formId, _companyId, Nothing)
+            If mediaDialog.ShowDialog Then
 
                 ' ClippedMedia is rebuilt from the items the selection dialog flagged
                 ' ValueDeleted. The flag is reset to False before each item is stored. Cancelling
                 ' leaves ClippedMedia unchanged.
                 DocuWareDetails.ClippedMedia = New ObjectModel.ObservableCollection(Of DocumentUploadConnector.DocUploadSvc.DataEnum)
-                For Each myDataItem As SelectionItem In myMeterDialog.ItemStackPanel.Children
+                For Each myDataItem As SelectionItem In mediaDialog.ItemStackPanel.Children
                     If myDataItem.DataEnum.ValueDeleted Then
                         myDataItem.DataEnum.ValueDeleted = False
                         DocuWareDetails.ClippedMedia.Add(myDataItem.DataEnum)

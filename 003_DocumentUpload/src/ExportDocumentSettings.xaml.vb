@@ -375,16 +375,16 @@ Public Class ExportDocumentSettings
         ' While this flag is set, a Checked event raised by the FileDetails replacement does not
         ' call CopyDefaults again.
         _changingFileDetails = True
-        Dim x As New Xml.Serialization.XmlSerializer(_uploadDetails.FileDetails.GetType)
+        Dim serializer As New Xml.Serialization.XmlSerializer(_uploadDetails.FileDetails.GetType)
         Dim sWriter As New IO.StringWriter
-        x.Serialize(sWriter, _uploadDetails.FileDetails)
+        serializer.Serialize(sWriter, _uploadDetails.FileDetails)
         Dim DocuWare = FileDetails.DocuWare
         Dim DocumentOutputs = FileDetails.DocumentOutputs
         Dim MediaFiles = FileDetails.MediaFiles
         Dim FileDetailsId = FileDetails.FileDetailsID
         Dim FormStructureId = FileDetails.FormStructureID
         Dim sreader As New IO.StringReader(sWriter.ToString)
-        FileDetails = x.Deserialize(sreader)
+        FileDetails = serializer.Deserialize(sreader)
         FileDetails.DocuWare = DocuWare
         FileDetails.DocumentOutputs = DocumentOutputs
         FileDetails.MediaFiles = MediaFiles

@@ -23,8 +23,8 @@ Public Class MethodFTP
             RaisePropertyChanged("FtpDetails")
 
             If Not String.IsNullOrEmpty(_ftpDetails.Password) Then
-                Dim d1 As String = Str_Decrypt(_ftpDetails.Password, "Formation" + _companyID.ToString())
-                PasswordBox.Password = d1
+                Dim pwd As String = Str_Decrypt(_ftpDetails.Password, "Formation" + _companyID.ToString())
+                PasswordBox.Password = pwd
             Else
                 PasswordBox.Password = ""
             End If

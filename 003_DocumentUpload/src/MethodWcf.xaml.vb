@@ -20,8 +20,8 @@ Public Class MethodWCF
             RaisePropertyChanged("WcfDetails")
 
             If Not String.IsNullOrEmpty(_wcfDetails.Password) Then
-                Dim d1 As String = Str_Decrypt(_wcfDetails.Password, "Formation" + _companyID.ToString())
-                PasswordBox.Password = d1
+                Dim pwd As String = Str_Decrypt(_wcfDetails.Password, "Formation" + _companyID.ToString())
+                PasswordBox.Password = pwd
             Else
                 PasswordBox.Password = ""
             End If

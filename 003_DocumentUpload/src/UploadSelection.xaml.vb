@@ -82,7 +82,7 @@ Public Class UploadSelection
                                 ' Already uploaded documents match on the numeric ValueID.
                                 ' ValueDeleted = True marks the item as uploaded, and the stored
                                 ' name and string ID replace the service's own.
-                                For Each existingItem As DataEnum In _items.Where(Function(item1) item1.ValueID.Equals(item.FormDocId))
+                                For Each existingItem As DataEnum In _items.Where(Function(stored) stored.ValueID.Equals(item.FormDocId))
                                     docRec.ValueDeleted = True
                                     docRec.ValueName = existingItem.ValueName
                                     docRec.ValueID_Str = existingItem.ValueID_Str
@@ -154,9 +154,9 @@ Public Class UploadSelection
                     If _items IsNot Nothing Then
                         ' Media items match on the ValueID_Str path, so every entry in _items
                         ' needs a ValueID_Str for this comparison.
-                        For Each gg As DataEnum In _items.Where(Function(item1) item1.ValueID_Str.Equals(mainName))
+                        For Each existingItem As DataEnum In _items.Where(Function(stored) stored.ValueID_Str.Equals(mainName))
                             dataItem.ValueDeleted = True
-                            dataItem.ValueName = gg.ValueName
+                            dataItem.ValueName = existingItem.ValueName
                         Next
                     End If
                     Dim selItem As New SelectionItem(dataItem, jPropertyGroup.First("label").ToString(), MyType.Media, _docuWareClass, _formId, _companyId, Nothing)
@@ -167,9 +167,9 @@ Public Class UploadSelection
                         }
                     dataItem.ValueName = jPropertyGroup.First("label").ToString()
                     If _items IsNot Nothing Then
-                        For Each gg As DataEnum In _items.Where(Function(item1) item1.ValueID_Str.Equals(mainName))
+                        For Each existingItem As DataEnum In _items.Where(Function(stored) stored.ValueID_Str.Equals(mainName))
                             dataItem.ValueDeleted = True
-                            dataItem.ValueName = gg.ValueName
+                            dataItem.ValueName = existingItem.ValueName
                         Next
                     End If
                     Dim selItem As New SelectionItem(dataItem, jPropertyGroup.First("label").ToString(), MyType.Media, _docuWareClass, _formId, _companyId, Nothing)
@@ -180,9 +180,9 @@ Public Class UploadSelection
                         }
                     dataItem.ValueName = jPropertyGroup.First("label").ToString()
                     If _items IsNot Nothing Then
-                        For Each gg As DataEnum In _items.Where(Function(item1) item1.ValueID_Str.Equals(mainName))
+                        For Each existingItem As DataEnum In _items.Where(Function(stored) stored.ValueID_Str.Equals(mainName))
                             dataItem.ValueDeleted = True
-                            dataItem.ValueName = gg.ValueName
+                            dataItem.ValueName = existingItem.ValueName
                         Next
                     End If
                     Dim selItem As New SelectionItem(dataItem, jPropertyGroup.First("label").ToString(), MyType.Media, _docuWareClass, _formId, _companyId, Nothing)
@@ -193,9 +193,9 @@ Public Class UploadSelection
                         }
                     dataItem.ValueName = jPropertyGroup.First("label").ToString()
                     If _items IsNot Nothing Then
-                        For Each gg As DataEnum In _items.Where(Function(item1) item1.ValueID_Str.Equals(mainName))
+                        For Each existingItem As DataEnum In _items.Where(Function(stored) stored.ValueID_Str.Equals(mainName))
                             dataItem.ValueDeleted = True
-                            dataItem.ValueName = gg.ValueName
+                            dataItem.ValueName = existingItem.ValueName
                         Next
                     End If
                     Dim selItem As New SelectionItem(dataItem, jPropertyGroup.First("label").ToString(), MyType.Media, _docuWareClass, _formId, _companyId, Nothing)
@@ -206,9 +206,9 @@ Public Class UploadSelection
                         }
                     dataItem.ValueName = jPropertyGroup.First("label").ToString()
                     If _items IsNot Nothing Then
-                        For Each gg As DataEnum In _items.Where(Function(item1) item1.ValueID_Str.Equals(mainName))
+                        For Each existingItem As DataEnum In _items.Where(Function(stored) stored.ValueID_Str.Equals(mainName))
                             dataItem.ValueDeleted = True
-                            dataItem.ValueName = gg.ValueName
+                            dataItem.ValueName = existingItem.ValueName
                         Next
                     End If
                     Dim selItem As New SelectionItem(dataItem, jPropertyGroup.First("label").ToString(), MyType.Media, _docuWareClass, _formId, _companyId, Nothing)
@@ -219,9 +219,9 @@ Public Class UploadSelection
                         }
                     dataItem.ValueName = jPropertyGroup.First("label").ToString()
                     If _items IsNot Nothing Then
-                        For Each gg As DataEnum In _items.Where(Function(item1) item1.ValueID_Str.Equals(mainName))
+                        For Each existingItem As DataEnum In _items.Where(Function(stored) stored.ValueID_Str.Equals(mainName))
                             dataItem.ValueDeleted = True
-                            dataItem.ValueName = gg.ValueName
+                            dataItem.ValueName = existingItem.ValueName
                         Next
                     End If
                     Dim selItem As New SelectionItem(dataItem, jPropertyGroup.First("label").ToString(), MyType.Media, _docuWareClass, _formId, _companyId, Nothing)
@@ -236,9 +236,9 @@ Public Class UploadSelection
                                 }
                             dataItem.ValueName = gCol("name").ToString()
                             If _items IsNot Nothing Then
-                                For Each gg As DataEnum In _items.Where(Function(item1) item1.ValueID_Str.Equals(dataItem.ValueID_Str))
+                                For Each existingItem As DataEnum In _items.Where(Function(stored) stored.ValueID_Str.Equals(dataItem.ValueID_Str))
                                     dataItem.ValueDeleted = True
-                                    dataItem.ValueName = gg.ValueName
+                                    dataItem.ValueName = existingItem.ValueName
                                 Next
                             End If
                             Dim selItem As New SelectionItem(dataItem, jPropertyGroup.First("label").ToString(), MyType.Media, _docuWareClass, _formId, _companyId, Nothing)
