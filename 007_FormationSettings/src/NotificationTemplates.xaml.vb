@@ -187,7 +187,7 @@ Public Class NotificationTemplates
             child.Notification.FormStructID = 0
             child.Notification.FormField = ""
 
-            If child.Notification.NotificationType = 3 Then
+            If child.Notification.NotificationType = TemplateTypeNotificationTemplates.Form Then
                 child.Notification.FormStructID = DirectCast(child.ComboFormDesigns.SelectedItem, FormsDetails).FormId
                 child.Notification.FormField = DirectCast(child.ComboFormFields.SelectedItem, FormItems).ItemId
             End If
