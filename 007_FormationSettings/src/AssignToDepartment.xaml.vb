@@ -201,7 +201,7 @@ Public Class AssignToDepartment
         End If
     End Sub
 
-    Private Sub UserTreeView_Checked(sender As Object, e As RadRoutedEventArgs) Handles DepartmentTreeView.Checked
+    Private Sub DepartmentTreeView_Checked(sender As Object, e As RadRoutedEventArgs) Handles DepartmentTreeView.Checked
         ' Ignored while ToggleDepartmentInTree is setting checks, so its changes do not trigger
         ' further toggles.
         If Not _updatingTree AndAlso e.Source.item IsNot Nothing AndAlso TypeOf e.Source.item.Tag Is UserManagementSvc.UserResult Then
@@ -210,7 +210,7 @@ Public Class AssignToDepartment
         End If
     End Sub
 
-    Private Sub UserTreeView_Unchecked(sender As Object, e As RadRoutedEventArgs) Handles DepartmentTreeView.Unchecked
+    Private Sub DepartmentTreeView_Unchecked(sender As Object, e As RadRoutedEventArgs) Handles DepartmentTreeView.Unchecked
         If Not _updatingTree AndAlso e.Source.item IsNot Nothing AndAlso TypeOf e.Source.item.Tag Is UserManagementSvc.UserResult Then
             Dim item As UserManagementSvc.UserResult = TryCast(e.Source.item.Tag, UserManagementSvc.UserResult)
             ToggleDepartmentInTree(item.UserID, DepartmentTreeView, False)

@@ -241,11 +241,11 @@ Public Class DatasetDetails
             .CreatedDate = GetDate()
             .DataTableHeaders = New ObservableCollection(Of ColumnHeaderClass)
             ' The three system columns are added in this order, putting Stro_Row_ID first.
-            Dim UpdatedDate As New ColumnHeaderClass With {.ColumnHeader = "Stro_Row_ID", .ColumnType = ColumnTypes.numeric}
-            Dim AddedDate As New ColumnHeaderClass With {.ColumnHeader = "Stro_UpdatedDate", .ColumnType = ColumnTypes.DateTime}
+            Dim RowID As New ColumnHeaderClass With {.ColumnHeader = "Stro_Row_ID", .ColumnType = ColumnTypes.numeric}
+            Dim UpdatedDate As New ColumnHeaderClass With {.ColumnHeader = "Stro_UpdatedDate", .ColumnType = ColumnTypes.DateTime}
             Dim RowDeleted As New ColumnHeaderClass With {.ColumnHeader = "Stro_RowDeleted", .ColumnType = ColumnTypes.bit}
+            .DataTableHeaders.Add(RowID)
             .DataTableHeaders.Add(UpdatedDate)
-            .DataTableHeaders.Add(AddedDate)
             .DataTableHeaders.Add(RowDeleted)
 
             .DataTableData = New ObservableCollection(Of RowClass)
@@ -551,12 +551,12 @@ Public Class DatasetDetails
 
     Private Sub UpdateData()
 
-        Dim currentCell As DataRow
+        Dim currentRow As DataRow
 
         ' The model in currentDataTable is what Save sends, so grid edits must be copied back
         ' here. Every other path rebuilds the grid from the model.
-        For Each currentCell In DataTableData.Rows
-            Dim selectedRow As RowClass = (From myList In currentDataTable.DataTableData Where myList.RowID = currentCell("Stro_Row_ID")).FirstOrDefault
+        For Each currentRow In DataTableData.Rows
+            Dim selectedRow As RowClass = (From myList In currentDataTable.DataTableData Where myList.RowID = currentRow("Stro_Row_ID")).FirstOrDefault
             If selectedRow IsNot Nothing Then
                 For Each columnData In selectedRow.ColumnData
                     If DataTableData.Columns.Contains(columnData.ColumnName) Then
@@ -564,13 +564,13 @@ Public Class DatasetDetails
                         ' counted equal. For example, an Integer 1 in the model and "1" in the
                         ' grid match and trigger no update, and a DBNull cell and a model value of
                         ' " " also match.
-                        If Not ObjectCompare(columnData.ColumnValue, currentCell(columnData.ColumnName)) Then
+                        If Not ObjectCompare(columnData.ColumnValue, currentRow(columnData.ColumnName)) Then
                             ' System columns cannot be changed from the grid, so any edit to them
                             ' is overwritten with the model's value.
                             If systemColumns.Contains(columnData.ColumnName) Then
-                                currentCell(columnData.ColumnName) = columnData.ColumnValue
+                                currentRow(columnData.ColumnName) = columnData.ColumnValue
                             Else
-                                columnData.ColumnValue = currentCell(columnData.ColumnName)
+                                columnData.ColumnValue = currentRow(columnData.ColumnName)
                                 ' The row is restamped only when a user column's value actually
                                 ' differs.
                                 Dim updateDateColumn As ColumnClass = (From myList In selectedRow.ColumnData Where myList.ColumnName = "Stro_UpdatedDate").FirstOrDefault
@@ -778,8 +778,8 @@ Public Class DatasetDetails
         Dim myDataTableResults As New DataTableResults
         If tableTreeItem IsNot Nothing Then
             treeDataSets.SelectedItem = tableTreeItem
-            Dim treeViewItem As TagItem = tableTreeItem.Tag
-            currentDataTableID = treeViewItem.itemID
+            Dim tableTagItem As TagItem = tableTreeItem.Tag
+            currentDataTableID = tableTagItem.itemID
             myDataTableResults = FormsManagerService.GetDataTableData(currentDataTableID, Nothing, True, FormsManagerServiceConnector.Globals.SecurityData)
         End If
 

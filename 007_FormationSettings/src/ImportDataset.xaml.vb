@@ -98,13 +98,13 @@ Public Class ImportDataset
                     ' The first row becomes data only when the header checkbox is cleared.
                     If (chkHeaderRow.IsChecked = False And (isFirstRow = True)) Or (isFirstRow = False) Then
                         'add the row
-                        Dim dr1 As DataRow
-                        dr1 = fileData.Rows.Add
+                        Dim newRow As DataRow
+                        newRow = fileData.Rows.Add
 
                         ' ItemArray fills from position 0, so each field sits one place left of
                         ' the column named for it and the last column stays empty. A row with two
                         ' or more fields beyond the first row's count throws and ends reading.
-                        dr1.ItemArray = currentRow.ToArray
+                        newRow.ItemArray = currentRow.ToArray
                     End If
                     isFirstRow = False
 

@@ -153,26 +153,26 @@ Public Class NotificationTemplateLine
         End If
         If e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Success Then
 
-            Dim htmlData As String = e.Result.Forms.FormData
+            Dim formData As String = e.Result.Forms.FormData
 
             ' Empty form data leaves the current field list unchanged.
-            If String.IsNullOrEmpty(htmlData) Then
+            If String.IsNullOrEmpty(formData) Then
                 Return
             End If
 
-            Dim hobj As Newtonsoft.Json.Linq.JObject = Newtonsoft.Json.Linq.JObject.Parse(htmlData)
-            Dim forms As List(Of NotificationTemplates.FormItems) = New List(Of NotificationTemplates.FormItems)
+            Dim formJson As Newtonsoft.Json.Linq.JObject = Newtonsoft.Json.Linq.JObject.Parse(formData)
+            Dim fields As List(Of NotificationTemplates.FormItems) = New List(Of NotificationTemplates.FormItems)
             ' Index 0 is a placeholder with ItemId "0", so SelectedIndex 0 means no field is
             ' picked. Only input and textarea fields follow, keyed by their JSON property name.
-            forms.Add(New NotificationTemplates.FormItems() With {.Name = "Please Select...", .ItemId = CStr(0)})
+            fields.Add(New NotificationTemplates.FormItems() With {.Name = "Please Select...", .ItemId = CStr(0)})
 
             ' Build list of form fields that match Form Item Classes\FieldType (Must be a text field)
-            forms.AddRange(From item As Newtonsoft.Json.Linq.JProperty In hobj("form_fields").Children() _
+            fields.AddRange(From item As Newtonsoft.Json.Linq.JProperty In formJson("form_fields").Children() _
                 Where item.First("type").ToString.Equals("input") OrElse item.First("type").ToString.Equals(
                     "textarea") _
                 Select New NotificationTemplates.FormItems With {.ItemId = item.Name, .Name = CType(item.First("label"), String)})
 
-            ComboFormFields.ItemsSource = forms
+            ComboFormFields.ItemsSource = fields
             ComboFormFields.DisplayMemberPath = "Name"
             ComboFormFields.SelectedIndex = 0
             ComboFormFields.IsEnabled = ComboBoxUploadTrigger.SelectedIndex.Equals(3)
