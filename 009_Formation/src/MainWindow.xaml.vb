@@ -404,8 +404,8 @@ Class MainWindow
     End Sub
 
     Private Sub CmdFoPreferences_Click(sender As Object, e As RoutedEventArgs) Handles CmdForSettings.Click
-        Dim set_tings As New FormationSettings.Main(Globals.UserCredentials)
-        OpenObjects.Add(set_tings)
+        Dim settings As New FormationSettings.Main(Globals.UserCredentials)
+        OpenObjects.Add(settings)
         PopulateTree()
     End Sub
     Private Sub CmdFoLogout_Click(sender As Object, e As RoutedEventArgs) Handles CmdFoLogout.Click
@@ -910,9 +910,9 @@ Class MainWindow
     ''' </summary>
     Private Sub CmdForDataset_Click(sender As Object, e As RoutedEventArgs) Handles CmdForDataset.Click
         If Globals.CompanyCredentials.Integrated >= 1 Then
-            Dim DatasetoriganlSettings As FormationSettings.Main = CType(MainContentControl.Content, FormationSettings.Main)
+            Dim settingsMain As FormationSettings.Main = CType(MainContentControl.Content, FormationSettings.Main)
 
-            DatasetoriganlSettings.OpenDataset(Globals.UserCredentials, DatasetoriganlSettings, New FormationSettings.Main(Globals.UserCredentials))
+            settingsMain.OpenDataset(Globals.UserCredentials, settingsMain, New FormationSettings.Main(Globals.UserCredentials))
             cmdDatasetsGroup.Visibility = Visibility.Visible
 
         Else
@@ -964,37 +964,37 @@ Class MainWindow
     End Sub
 
     Private Sub cmdNewDataset_Click(sender As Object, e As RoutedEventArgs) Handles cmdNewDataset.Click
-        Dim Datasetoriganl As FormationSettings.Main = CType(MainContentControl.Content, FormationSettings.Main)
-        Datasetoriganl.NewDataSet()
+        Dim settingsMain As FormationSettings.Main = CType(MainContentControl.Content, FormationSettings.Main)
+        settingsMain.NewDataSet()
     End Sub
 
     Private Sub cmdNewDataTable_Click(sender As Object, e As RoutedEventArgs) Handles cmdNewDataTable.Click
-        Dim Datasetoriganl As FormationSettings.Main = CType(MainContentControl.Content, FormationSettings.Main)
-        Datasetoriganl.newDataTable()
+        Dim settingsMain As FormationSettings.Main = CType(MainContentControl.Content, FormationSettings.Main)
+        settingsMain.newDataTable()
     End Sub
     Private Sub cmdDeleteSelectedData_Click(sender As Object, e As RoutedEventArgs) Handles cmdDeleteSelectedData.Click
-        Dim Datasetoriganl As FormationSettings.Main = CType(MainContentControl.Content, FormationSettings.Main)
-        Datasetoriganl.DeleteSelectedData()
+        Dim settingsMain As FormationSettings.Main = CType(MainContentControl.Content, FormationSettings.Main)
+        settingsMain.DeleteSelectedData()
     End Sub
 
     Private Sub cmdDatasetAssign_Click(sender As Object, e As RoutedEventArgs) Handles cmdDatasetAssign.Click
-        Dim Datasetoriganl As FormationSettings.Main = CType(MainContentControl.Content, FormationSettings.Main)
-        Datasetoriganl.Assign()
+        Dim settingsMain As FormationSettings.Main = CType(MainContentControl.Content, FormationSettings.Main)
+        settingsMain.Assign()
     End Sub
 
     Private Sub CmdDatasetDepartmentAssign_Click(sender As Object, e As RoutedEventArgs) Handles CmdDatasetDepartmentAssign.Click
-        Dim Datasetoriganl As FormationSettings.Main = CType(MainContentControl.Content, FormationSettings.Main)
-        Datasetoriganl.AssignToGroups()
+        Dim settingsMain As FormationSettings.Main = CType(MainContentControl.Content, FormationSettings.Main)
+        settingsMain.AssignToGroups()
     End Sub
 
     Private Sub cmdImportDataSetFromFile_Click(sender As Object, e As RoutedEventArgs) Handles cmdImportDataSetFromFile.Click
-        Dim Datasetoriganl As FormationSettings.Main = CType(MainContentControl.Content, FormationSettings.Main)
-        Datasetoriganl.ImportDatabaseFromFile()
+        Dim settingsMain As FormationSettings.Main = CType(MainContentControl.Content, FormationSettings.Main)
+        settingsMain.ImportDatabaseFromFile()
     End Sub
 
     Private Sub cmdImportDataSetFromDatabase_Click(sender As Object, e As RoutedEventArgs) Handles cmdImportDataSetFromDatabase.Click
-        Dim Datasetoriganl As FormationSettings.Main = CType(MainContentControl.Content, FormationSettings.Main)
-        Datasetoriganl.ImportDatabaseFromDB()
+        Dim settingsMain As FormationSettings.Main = CType(MainContentControl.Content, FormationSettings.Main)
+        settingsMain.ImportDatabaseFromDB()
     End Sub
 
     Private Sub CmdCreatorExportSettings_Click(sender As Object, e As RoutedEventArgs) Handles CmdCreatorExportSettings.Click
