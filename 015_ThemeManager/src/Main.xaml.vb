@@ -35,12 +35,12 @@ Public Class Main
         UserId = myUserId
         _userName = myUserName
 
-        Dim UserControl As New ThemeControl(Me, Me, _companyId, _userName)
-        UserControl.CancelUerButton.Visibility = Visibility.Collapsed
-        Me.MainContentControl.Content = UserControl
+        Dim myThemeControl As New ThemeControl(Me, Me, _companyId, _userName)
+        myThemeControl.CancelUerButton.Visibility = Visibility.Collapsed
+        Me.MainContentControl.Content = myThemeControl
 
 
-        AddBreadCrumb("Theme Manager", UserControl, BreadCrumbStackPanel, True)
+        AddBreadCrumb("Theme Manager", myThemeControl, BreadCrumbStackPanel, True)
     End Sub
 #End Region
 

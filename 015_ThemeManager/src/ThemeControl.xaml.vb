@@ -97,9 +97,9 @@ Public Class ThemeControl
             ' Every square bracket is removed, so "[{...}]" becomes "{...}" and deserialises as
             ' one ThemeObject. Brackets inside string values are removed as well. Encoding.ASCII
             ' turns any non-ASCII character into '?'.
-            Dim ms5 As New MemoryStream(Encoding.ASCII.GetBytes(e.Result.ReturnObject.Replace("[", "").Replace("]", "")))
+            Dim ms As New MemoryStream(Encoding.ASCII.GetBytes(e.Result.ReturnObject.Replace("[", "").Replace("]", "")))
 
-            MyTheme = DirectCast(transJsonSerialiser.ReadObject(ms5), ThemeObject)
+            MyTheme = DirectCast(transJsonSerialiser.ReadObject(ms), ThemeObject)
 
 
             Dim _svcsecurity As New ThemeManagerSvc.SecurityDetails With _
@@ -145,9 +145,9 @@ Public Class ThemeControl
             Dim transJsonSerialiser As New DataContractJsonSerializer(GetType(List(Of ThemeManagerSvc.ThemeColour)))
 
             ' Read the JSON stream into a collection of ThemeColour objects.
-            Dim ms5 As New MemoryStream(Encoding.UTF8.GetBytes(e.Result.ReturnObject))
+            Dim ms As New MemoryStream(Encoding.UTF8.GetBytes(e.Result.ReturnObject))
 
-            MyColours = DirectCast(transJsonSerialiser.ReadObject(ms5), List(Of ThemeManagerSvc.ThemeColour))
+            MyColours = DirectCast(transJsonSerialiser.ReadObject(ms), List(Of ThemeManagerSvc.ThemeColour))
             _myColoursString = e.Result.ReturnObject
             ' Must run after MyColours is replaced, because SetTheme binds the lists to whichever
             ' list instance MyColours holds at that moment.
