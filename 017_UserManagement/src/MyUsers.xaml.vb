@@ -135,8 +135,7 @@ Public Class MyUsers
                 userItem.DefaultImageSrc = New Uri("/Formation;component/Images/singleUserIcon.png", UriKind.Relative)
                 userItem.Cursor = Cursors.Hand
 
-                Dim departmentItem As RadTreeViewItem = userItem
-                UserTreeView.Items.Add(departmentItem)
+                UserTreeView.Items.Add(userItem)
             Else
                 For Each department As UserDepartmentResult In user.Departments
                     Dim userItem As New RadTreeViewItem
@@ -145,14 +144,12 @@ Public Class MyUsers
                     userItem.DefaultImageSrc = New Uri("/Formation;component/Images/singleUserIcon.png", UriKind.Relative)
                     userItem.Cursor = Cursors.Hand
 
-                    Dim departmentItem As RadTreeViewItem = userItem
-
                     ' This runs after the whole department tree is built, so any department can be
                     ' found. If a user's department isn't in the tree, that entry is dropped
                     ' without a message.
                     Dim parentItem As RadTreeViewItem = FindTreeItem(department.DepartmentID, UserTreeView)
                     If parentItem IsNot Nothing Then
-                        parentItem.Items.Add(departmentItem)
+                        parentItem.Items.Add(userItem)
                     End If
                 Next
             End If

@@ -442,15 +442,14 @@ Partial Public Class User
         treeNew.Header = group.GroupName
         treeNew.DefaultImageSrc = New Uri("/Formation;component/Images/Creator/group.png", UriKind.Relative)
         treeNew.Cursor = Cursors.Hand
-        Dim item As RadTreeViewItem = treeNew
 
         Dim children As List(Of FormGroupsResult) = _groups.Where(Function(b) b.GroupParentID.Equals(group.FromGrpId)).ToList()
         If children.Count > 0 Then
             For Each child In children
-                item.Items.Add(AddItemCheckForChildren(child))
+                treeNew.Items.Add(AddItemCheckForChildren(child))
             Next
         End If
-        Return item
+        Return treeNew
     End Function
 
     Private Sub PopulateTreeView()
@@ -481,8 +480,7 @@ Partial Public Class User
                             treeNew.Cursor = Cursors.Hand
                             treeNew.AllowDrop = False
 
-                            Dim item As RadTreeViewItem = treeNew
-                            FormsTreeView.Items.Add(item)
+                            FormsTreeView.Items.Add(treeNew)
                         Else
 
                             ' A form linked to several groups gets one tree item under each of
@@ -495,10 +493,8 @@ Partial Public Class User
                                 treeNew.Cursor = Cursors.Hand
                                 treeNew.AllowDrop = False
 
-                                Dim item As RadTreeViewItem = treeNew
-
                                 Dim parent As RadTreeViewItem = FindTreeItemForms(assignedGroup.FromGrpId, FormsTreeView)
-                                If parent IsNot Nothing Then parent.Items.Add(item)
+                                If parent IsNot Nothing Then parent.Items.Add(treeNew)
                             Next
                         End If
                     End If
@@ -581,12 +577,11 @@ Partial Public Class User
             treeNew.Header = group.DepartmentName
             treeNew.DefaultImageSrc = New Uri("/Formation;component/Images/Creator/group.png", UriKind.Relative)
             treeNew.Cursor = Cursors.Hand
-            Dim item As RadTreeViewItem = treeNew
             If group.DepartParentID = 0 Then
-                DepartmenTreeView.Items.Add(item)
+                DepartmenTreeView.Items.Add(treeNew)
             Else
                 Dim parent As RadTreeViewItem = FindTreeItem(group.DepartParentID, DepartmenTreeView)
-                parent.Items.Add(item)
+                parent.Items.Add(treeNew)
             End If
         Next
 
@@ -753,8 +748,7 @@ Partial Public Class User
             ' reports completion.
             _userCount += 1
         Else
-            Dim res As MessageBoxResult
-            res = MessageBox.Show("Import Completed!", "", MessageBoxButton.OK, MessageBoxImage.Information)
+            MessageBox.Show("Import Completed!", "", MessageBoxButton.OK, MessageBoxImage.Information)
 
             _main.BusyIndicator.IsBusy = False
             _userCount = 0
