@@ -758,7 +758,7 @@ Partial Public Class User
 #End Region
 
     Private Function GetPostcodes() As String
-        Dim postcodes = From TextBox In MyPostcode.Items.Cast(Of TextBox)()
+        Dim postcodes = From postcodeBox In MyPostcode.Items.Cast(Of TextBox)()
         ' Joins the text of every postcode box with commas, blank boxes included. Boxes "AB1", ""
         ' and "CD2" give "AB1,,CD2"; no boxes give "".
         Dim postcodeList = postcodes.Aggregate("", Function(current, item) current & If(current.Length = 0, item.Text, "," & item.Text))

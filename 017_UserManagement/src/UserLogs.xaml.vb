@@ -31,14 +31,14 @@ Partial Public Class UserLogs
 
             Dim csv = "First Name,Surname,Email,UserName,SoftwareType,SoftwareVersion,LogDate"
             csv += Environment.NewLine
-            For Each by In UserDetails
-                csv += String.Format("{0},", by.FirstName)
-                csv += String.Format("{0},", by.LastName)
-                csv += String.Format("{0},", by.Email)
-                csv += String.Format("{0},", by.UserName)
-                csv += String.Format("""{0}"",", by.SoftwareType)
-                csv += String.Format("{0},", by.SoftwareVersion)
-                csv += String.Format("{0},", by.LogDate.ToString("dd/MMM/yyyy HH:mm"))
+            For Each logEntry In UserDetails
+                csv += String.Format("{0},", logEntry.FirstName)
+                csv += String.Format("{0},", logEntry.LastName)
+                csv += String.Format("{0},", logEntry.Email)
+                csv += String.Format("{0},", logEntry.UserName)
+                csv += String.Format("""{0}"",", logEntry.SoftwareType)
+                csv += String.Format("{0},", logEntry.SoftwareVersion)
+                csv += String.Format("{0},", logEntry.LogDate.ToString("dd/MMM/yyyy HH:mm"))
                 csv += Environment.NewLine
             Next
 
