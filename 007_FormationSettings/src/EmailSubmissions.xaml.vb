@@ -25,13 +25,13 @@ Public Class EmailSubmissions
         Public ReadOnly Property EmailStatus As String
             Get
                 Select Case Email.Emailstatus
-                    Case 0
+                    Case SubmissionStatus.NotSent
                         Return "Not Sent"
-                    Case 1
+                    Case SubmissionStatus.Successful
                         Return "Sent Successfully"
-                    Case 2
+                    Case SubmissionStatus.Pending
                         Return "Pending"
-                    Case 99
+                    Case SubmissionStatus.Failed
                         Return "Error"
                     Case Else
                         Return "Unknown Status"
