@@ -381,8 +381,7 @@ Public Class DatasetDetails
         ' This marks the freshly filled rows as unchanged.
         DataTableData.AcceptChanges()
 
-        Dim mySourceData = New DataView()
-        mySourceData = New DataView(DataTableData)
+        Dim mySourceData = New DataView(DataTableData)
 
         grdRowData.ItemsSource = Nothing
         grdRowData.ItemsSource = mySourceData
