@@ -61,7 +61,7 @@ Public Class ChangeUserPassword
             labelError.Visibility = Visibility.Visible
         Else
 
-            Dim result As New PasswordRulesResult
+            Dim result As PasswordRulesResult
             ' Both entries are equal here, so validating the confirmation box checks the same
             ' text.
             result = ValidatePassword(PasswordBoxNewCheck.Password)
