@@ -36,12 +36,12 @@ Public Class LookupDrownGridItem
     Private Sub DdlContent_OnSelectionChanged(sender As Object, e As SelectionChangedEventArgs)
         ' A cleared selection converts to an empty pair whose Key is Nothing, which the check
         ' below skips.
-        Dim kos As KeyValuePair(Of String, List(Of String)) = DdlContent.SelectedItem
-        If kos.Key IsNot Nothing Then
+        Dim selectedOption As KeyValuePair(Of String, List(Of String)) = DdlContent.SelectedItem
+        If selectedOption.Key IsNot Nothing Then
             ' Each option needs at least three values, or this indexing throws.
-            TxtContentVal1.Text = kos.Value(0)
-            TxtContentVal2.Text = kos.Value(1)
-            TxtContentVal3.Text = kos.Value(2)
+            TxtContentVal1.Text = selectedOption.Value(0)
+            TxtContentVal2.Text = selectedOption.Value(1)
+            TxtContentVal3.Text = selectedOption.Value(2)
         End If
     End Sub
 
