@@ -870,7 +870,7 @@ Public Class VerticalGrid
                             End If
                         End If
                     Next
-                    Dim choEq As StringToFormula = New StringToFormula()
+                    Dim formulaEvaluator As StringToFormula = New StringToFormula()
 
                     If Not String.IsNullOrEmpty(expressionString) Then
                         ' ASCII 45 is "-". A leading minus gets a zero in front, so "-5*2" is
@@ -880,7 +880,7 @@ Public Class VerticalGrid
 
 
                     Try
-                        calcResult = choEq.Eval(expressionString)
+                        calcResult = formulaEvaluator.Eval(expressionString)
 
                     Catch ex As Exception
 
@@ -1146,12 +1146,12 @@ Public Class VerticalGrid
                         End If
                     Next
 
-                    Dim cool As Boolean = True
+                    Dim allLettersFound As Boolean = True
 
                     For Each item In uniqueLetters
                         Dim found As DateTimeCalcItem = datesOrdered.Where(Function(b) b.Param.Equals(item)).SingleOrDefault
                         If found Is Nothing Then
-                            cool = False
+                            allLettersFound = False
                         End If
                     Next
 
@@ -1161,7 +1161,7 @@ Public Class VerticalGrid
 
                     ' The formula is evaluated only when every letter in it has a date or time.
                     ' Otherwise the result keeps its old value and no error is shown.
-                    If datesOrdered.Count >= uniqueLetters.Count And cool Then
+                    If datesOrdered.Count >= uniqueLetters.Count And allLettersFound Then
                         For Each item In datesOrdered
                             expr.Parameters.Add(item.Param, item.Value)
                         Next
