@@ -129,7 +129,7 @@ Public Class DatabaseSearch
 
                     Next
 
-                    Dim redux As DataRow() = DataTableData.Select(rowFilter)
+                    Dim matchingRows As DataRow() = DataTableData.Select(rowFilter)
 
                     ' Matches are copied into a new table with the same schema, so DataTableData
                     ' stays whole for later searches.
@@ -137,7 +137,7 @@ Public Class DatabaseSearch
                         currentTable.Columns.Add(col.ColumnName, col.DataType)
                     Next
 
-                    For Each row As DataRow In redux
+                    For Each row As DataRow In matchingRows
                         currentTable.ImportRow(row)
                     Next
 
