@@ -16,15 +16,15 @@ Public Class DatabaseItem
         Me.FormID = formid
         TxtTitle.Text = label
 
-        Dim jsonthing = JObject.Parse(itemjson)
+        Dim parsedJson = JObject.Parse(itemjson)
         ' The tooltip is read only from the value of the root's first property.
-        If jsonthing.First.First("tooltip") IsNot Nothing Then
+        If parsedJson.First.First("tooltip") IsNot Nothing Then
             MyToolTip.Visibility = Windows.Visibility.Visible
             MyToolTip.ToolTipHeader.Text = label
-            MyToolTip.txtToolTip.Text = CType(jsonthing.First.First("tooltip"), String)
+            MyToolTip.txtToolTip.Text = CType(parsedJson.First.First("tooltip"), String)
         End If
         ' Every root property is visited, so dataTableID keeps the DatabaseID of the last one.
-        For Each component In jsonthing.Children()
+        For Each component In parsedJson.Children()
             Dim itemProperty As JProperty = component
             dataTableID = CType(itemProperty.Value("DatabaseID"), Integer)
         Next
@@ -42,13 +42,13 @@ Public Class DatabaseItem
     Public dataTableData As FormsManagerSvc.DataTableDetailsClass
 
     Private Sub SearchButton_Click(sender As Object, e As RoutedEventArgs) Handles SearchButton.Click
-        Dim thing As New DatabaseSearch(dataTableID)
-        If thing.ShowDialog Then
-            If thing.SelectedId > 0 Then
-                SelectedItem.ItemsSource = thing.SelectedRow
+        Dim searchWindow As New DatabaseSearch(dataTableID)
+        If searchWindow.ShowDialog Then
+            If searchWindow.SelectedId > 0 Then
+                SelectedItem.ItemsSource = searchWindow.SelectedRow
                 SelectedItem.Visibility = Windows.Visibility.Visible
-                selectedRowID = thing.SelectedId
-                dataTableData = thing.currentDataTable
+                selectedRowID = searchWindow.SelectedId
+                dataTableData = searchWindow.currentDataTable
                 ' SingleOrDefault gives Nothing when no row has this ID, so handlers can get
                 ' Nothing, and it throws if the ID repeats.
                 Dim sum = dataTableData.DataTableData.Where(Function(x) x.RowID = selectedRowID).SingleOrDefault()
@@ -68,16 +68,16 @@ Public Class DatabaseItem
         ' Empty or "{}" means no stored selection, and the current state is left unchanged.
         If String.IsNullOrEmpty(value) OrElse value.Equals("{}") Then
         Else
-            Dim jsonthing = JObject.Parse(value)
+            Dim storedSelection = JObject.Parse(value)
             Dim currentSearch = New DatabaseSearch(dataTableID)
 
             dataTableData = currentSearch.currentDataTable
             currentSearch.Close()
 
-            Dim stroid = dataTableData.DataTableHeaders.FirstOrDefault(Function(myList) myList.ColumnHeader = "Stro_Row_ID")
+            Dim rowIdHeader = dataTableData.DataTableHeaders.FirstOrDefault(Function(myList) myList.ColumnHeader = "Stro_Row_ID")
             ' The stored JSON is keyed by the Stro_Row_ID column's ID, e.g. ColumnID 5 is read
             ' from key "5".
-            selectedRowID = jsonthing(stroid.ColumnID.ToString())
+            selectedRowID = storedSelection(rowIdHeader.ColumnID.ToString())
             Dim sum = dataTableData.DataTableData.Where(Function(x) x.RowID = selectedRowID).SingleOrDefault()
 
             Dim myTable As New DataTable()
