@@ -62,8 +62,8 @@ Public Class LookUpDropDown
                 Dim mylist As New List(Of String)
                 Dim mykvp = CType(opt, KeyValuePair(Of String, JToken))
                 Dim mytoken As JToken = mykvp.Value
-                For Each thing As JProperty In mytoken
-                    mylist.Add(thing.Value)
+                For Each valueProperty As JProperty In mytoken
+                    mylist.Add(valueProperty.Value)
                 Next
                 Options.Add(menulist.Item(t), mylist)
                 t += 1
