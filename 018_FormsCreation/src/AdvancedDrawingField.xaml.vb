@@ -31,7 +31,7 @@ Public Class AdvancedDrawingField
     ''' </summary>
     Public Sub New(ByVal label As String, ByVal security As Boolean, ByVal required As Boolean, ByVal jSon As String)
         Me.InitializeComponent()
-        Dim axjson = Newtonsoft.Json.Linq.JToken.Parse(jSon)
+        Dim parsedJson = Newtonsoft.Json.Linq.JToken.Parse(jSon)
         Me.MySecurity = security
         Me.Required = required
         Me.TxtTitle.Text = label
