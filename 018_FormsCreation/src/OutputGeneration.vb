@@ -1055,15 +1055,15 @@ Public Class OutputGeneration
 							' row appended. Example: a table with 3 rows and grid row 4 gives 2 <
 							' 4.
 							If rowCounting - 1 < row Then
-								Dim tes = False
+								Dim isSumRow = False
 								' With SumRow set, the grid's last row holds the totals. It is
 								' never appended here because AddSumRow adds it after the loop.
 								If CType(item.ItemOption, ConfigurableGrid).SumRow Then
 									If row = CType(item.ItemOption, ConfigurableGrid).GrdContent.RowDefinitions.Count - 1 Then
-										tes = True
+										isSumRow = True
 									End If
 								End If
-								If Not tes Then
+								If Not isSumRow Then
 
 									' Grid children are not grouped by row. Raising rowCounting
 									' once the row is appended makes rowCounting - 1 equal that
@@ -1555,8 +1555,8 @@ Public Class OutputGeneration
 			' With no saved table data, the table is loaded by its ID and every column placeholder
 			' is blanked.
 			Dim currObj As New DatabaseSearch(CType(item.ItemOption, DatabaseItem).dataTableID)
-			Dim ctt = currObj.currentDataTable
-			For Each head In ctt.DataTableHeaders
+			Dim tableDetails = currObj.currentDataTable
+			For Each head In tableDetails.DataTableHeaders
 				Dim itm As String = getDBSearch(item, head, prefix)
 				Dim data As String = ""
 				ReplaceAllMatches(itm, data)
