@@ -116,8 +116,8 @@ Public Class EmailTemplateStatusAssign
 
     Public Sub GetForms()
         _main.BusyIndicator.IsBusy = True
-        Dim fScF As New FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass() With {.CompanyID = Globals.CompanyId, .Active = True, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .UserID = Globals.UserId}
-        newCreatorNewService.ListGroupsAndAssignedFormsWithEmailTemplatesAsync(fScF)
+        Dim formStructureRequest As New FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureClass() With {.CompanyID = Globals.CompanyId, .Active = True, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .UserID = Globals.UserId}
+        newCreatorNewService.ListGroupsAndAssignedFormsWithEmailTemplatesAsync(formStructureRequest)
 
     End Sub
 
@@ -130,8 +130,8 @@ Public Class EmailTemplateStatusAssign
         'GetForms gets its result from here - is triggered from a forms status result 
         _main.BusyIndicator.IsBusy = False
         If e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Success Then
-            Dim aC As List(Of FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureReturnClass) = e.Result.CompanyForm.ToList
-            For Each fStructure As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureReturnClass In aC
+            Dim companyForms As List(Of FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureReturnClass) = e.Result.CompanyForm.ToList
+            For Each fStructure As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureReturnClass In companyForms
                 Dim nEntry As Boolean = True
                 For Each currrentForm As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureReturnClass In _forms
                     If fStructure.Forms.FormID = currrentForm.Forms.FormID Then nEntry = False
@@ -236,12 +236,12 @@ Public Class EmailTemplateStatusAssign
     Private Function AddItemCheckForChildren(group As FormsCreatorServiceConnector.FormsCreatorSvc.FormGroupsResult) As Telerik.Windows.Controls.RadTreeViewItem
 
         'New group - so add it to the project group node as a node of its own
-        Dim gpITem As New Telerik.Windows.Controls.RadTreeViewItem
+        Dim groupItem As New Telerik.Windows.Controls.RadTreeViewItem
 
-        gpITem.Tag = group
-        gpITem.Header = group.GroupName
-        gpITem.DefaultImageSrc = New Uri("/Formation;component/Images/Creator/group.png", UriKind.Relative)
-        gpITem.Cursor = Cursors.Hand
+        groupItem.Tag = group
+        groupItem.Header = group.GroupName
+        groupItem.DefaultImageSrc = New Uri("/Formation;component/Images/Creator/group.png", UriKind.Relative)
+        groupItem.Cursor = Cursors.Hand
 
 
         'Now - potentially there are sub groups here - which being a parent group need adding to this new node
@@ -252,11 +252,11 @@ Public Class EmailTemplateStatusAssign
 
         If childGroups.Count > 0 Then
             For Each bcg As FormsCreatorServiceConnector.FormsCreatorSvc.FormGroupsResult In childGroups
-                gpITem.Items.Add(AddItemCheckForChildren(bcg))
+                groupItem.Items.Add(AddItemCheckForChildren(bcg))
             Next
         End If
 
-        Return gpITem
+        Return groupItem
     End Function
 
     ''' <summary>
@@ -312,8 +312,8 @@ Public Class EmailTemplateStatusAssign
 
     Private Sub FormCheckBox_Ticked(sender As Object, e As Telerik.Windows.RadRoutedEventArgs)
         If _statusId = 0 Then
-            Dim tit As Telerik.Windows.Controls.RadTreeViewItem = DirectCast(sender, Telerik.Windows.Controls.RadTreeViewItem)
-            tit.CheckState = ToggleState.Off
+            Dim tickedItem As Telerik.Windows.Controls.RadTreeViewItem = DirectCast(sender, Telerik.Windows.Controls.RadTreeViewItem)
+            tickedItem.CheckState = ToggleState.Off
             Exit Sub
         End If
         If Not _statusChanging Then
@@ -426,8 +426,8 @@ Public Class EmailTemplateStatusAssign
         ' A tick with no status selected is undone at once, so nothing is added to
         ' EmailTemplateStack.
         If _statusId = 0 Then
-            Dim tit As Telerik.Windows.Controls.RadTreeViewItem = DirectCast(e.Source, Telerik.Windows.Controls.RadTreeViewItem)
-            tit.CheckState = ToggleState.Off
+            Dim tickedItem As Telerik.Windows.Controls.RadTreeViewItem = DirectCast(e.Source, Telerik.Windows.Controls.RadTreeViewItem)
+            tickedItem.CheckState = ToggleState.Off
             Themes.ToastMessage.ShowErrorToast("Select a status", "Please select a status")
         Else
             Dim treeItem As Telerik.Windows.Controls.RadTreeViewItem = DirectCast(e.Source, Telerik.Windows.Controls.RadTreeViewItem)
@@ -501,8 +501,8 @@ Public Class EmailTemplateStatusAssign
             ' The gap fill adds every listed status the server did not return.
             If allStatuses.Statuses.Count > 0 Then
                 For Each x In allStatuses.Statuses
-                    Dim xx = (From frms In formEmailStatus.Statuses Where frms.StatusID = x.StatusID).FirstOrDefault
-                    If xx Is Nothing Then
+                    Dim existingStatus = (From frms In formEmailStatus.Statuses Where frms.StatusID = x.StatusID).FirstOrDefault
+                    If existingStatus Is Nothing Then
                         formEmailStatus.Statuses.Add(x)
                     End If
 
