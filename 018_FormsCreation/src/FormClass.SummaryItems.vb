@@ -62,8 +62,8 @@ Partial Public Class FormClass
                             MyFormTag = MyFormTagRef.Substring(0, PosOpenBrack)
                             MyFormTag = MyFormTag.Replace("{", "")
                             If MyFormTag.Contains("[") Then
-                                Dim PosFFb = MyFormTag.LastIndexOf("[")
-                                Dim FromLastBracket = MyFormTag.Substring(PosFFb + 1)
+                                Dim lastBracketPos = MyFormTag.LastIndexOf("[")
+                                Dim FromLastBracket = MyFormTag.Substring(lastBracketPos + 1)
                                 MySubId = FromLastBracket.Split("]")(0)
                             Else
                                 ' With a single bracket, as in "{5[7]}", the tag itself becomes
