@@ -228,20 +228,20 @@ Public Class CopyInstance
                             ' over. Keys missing from the source are left out rather than added
                             ' empty.
                             If (line.FormData.FormStrucId.Equals(1801) Or line.FormData.FormStrucId.Equals(1805)) Then
-                                Dim ondata As New JObject
+                                Dim carriedData As New JObject
                                 ' Only the first FormData entry is used.
                                 Dim mydata As JObject = JObject.Parse(formD2.FilledForm.FormData(0).FormFilledData)
                                 If Not IsNothing(mydata("21")) Then
-                                    ondata.Add("21", mydata("21").ToString)
+                                    carriedData.Add("21", mydata("21").ToString)
                                 End If
 
                                 If Not IsNothing(mydata("23")) Then
-                                    ondata.Add("23", mydata("23").ToString)
+                                    carriedData.Add("23", mydata("23").ToString)
                                 End If
                                 If Not IsNothing(mydata("26")) Then
-                                    ondata.Add("26", mydata("26").ToString)
+                                    carriedData.Add("26", mydata("26").ToString)
                                 End If
-                                formD.FilledFormData = ondata.ToString
+                                formD.FilledFormData = carriedData.ToString
                             Else
                                 formD.FilledFormData = formD2.FilledForm.FormData(0).FormFilledData
                             End If
@@ -268,13 +268,13 @@ Public Class CopyInstance
                 CType(Me.Parent, Windows.Window).DialogResult = True
             Else
                 Dim savErr As ObjectModel.ObservableCollection(Of Errors) = e.Result.Errors
-                Dim testString As String = ""
+                Dim errorLines As String = ""
                 For Each s As Errors In savErr
                     ' Error texts are joined one per line. For example, errors "A" and "B" give
                     ' "A" CrLf "B" CrLf.
-                    testString = testString + s.errorText + vbCrLf
+                    errorLines = errorLines + s.errorText + vbCrLf
                 Next
-                ToastMessage.ShowErrorToast("Form Creation", "There was a problem saving the details" + vbCrLf + testString)
+                ToastMessage.ShowErrorToast("Form Creation", "There was a problem saving the details" + vbCrLf + errorLines)
             End If
         Else
             ' Covers both a transport error and a missing result.
