@@ -48,13 +48,13 @@ Public Class NewImageControl : Implements INotifyPropertyChanged
     Public Sub New(label As String, security As Boolean, required As Boolean, jSon As String)
         InitializeComponent()
 
-        Dim vQP As Newtonsoft.Json.Linq.JToken = Newtonsoft.Json.Linq.JToken.Parse(jSon)
+        Dim parsedJson As Newtonsoft.Json.Linq.JToken = Newtonsoft.Json.Linq.JToken.Parse(jSon)
         ' The tooltip is read from the first child's first child. For {"f":{"tooltip":"t"}}, First
         ' is the property "f" and First.First is its object.
-        If vQP.First.First("tooltip") IsNot Nothing Then
+        If parsedJson.First.First("tooltip") IsNot Nothing Then
             MyToolTip.Visibility = Visibility.Visible
             MyToolTip.ToolTipHeader.Text = label
-            MyToolTip.txtToolTip.Text = CStr(vQP.First.First("tooltip"))
+            MyToolTip.txtToolTip.Text = CStr(parsedJson.First.First("tooltip"))
         End If
 
         mySecurity = security
@@ -264,14 +264,14 @@ Public Class NewImageControl : Implements INotifyPropertyChanged
                 ' event does not carry the entry.
                 _currentImage = vImage
 
-                Dim vMD As New MediaDetails
-                vMD.LocationID = vImage.OnlineId
-                vMD.MediaType = MediaTypeMedia.Photo
-                vMD.SecurityDetails = FormsManagerServiceConnector.Globals.SecurityData
-                vMD.UserID = Globals.UserId
-                vMD.CompanyID = Globals.CompanyId
+                Dim downloadRequest As New MediaDetails
+                downloadRequest.LocationID = vImage.OnlineId
+                downloadRequest.MediaType = MediaTypeMedia.Photo
+                downloadRequest.SecurityDetails = FormsManagerServiceConnector.Globals.SecurityData
+                downloadRequest.UserID = Globals.UserId
+                downloadRequest.CompanyID = Globals.CompanyId
 
-                newFormsManagementService.DownloadMediaAsync(vMD)
+                newFormsManagementService.DownloadMediaAsync(downloadRequest)
                 Exit Sub
             End If
         Next
