@@ -89,13 +89,13 @@ Public Class MetaDataTable
             If (Not String.IsNullOrEmpty(_myItem.Value)) Then
                 If _myItem.Value.Split(":"c).Count > 1 Then
                     ' Convert.ToInt32 throws FormatException if a segment is not numeric.
-                    Dim aceId As Integer = Convert.ToInt32(_myItem.Value.Split(":"c).First())
+                    Dim selectedDataSetId As Integer = Convert.ToInt32(_myItem.Value.Split(":"c).First())
 
                     ' Must be set before the data set is selected, because the selection handler
                     ' reads it to pick the table.
                     _dataTableId = Convert.ToInt32(_myItem.Value.Split(":"c)(1))
 
-                    Dim dSet As DataSetDetailsClass = dataSetList.FirstOrDefault(Function(x) x.DataSetID.Equals(aceId))
+                    Dim dSet As DataSetDetailsClass = dataSetList.FirstOrDefault(Function(x) x.DataSetID.Equals(selectedDataSetId))
                     If dSet IsNot Nothing Then
                         ' This fires DatabaseCombo_SelectionChanged at once. That fills
                         ' cboDataTable, selects the table matching _dataTableId and rewrites Value
