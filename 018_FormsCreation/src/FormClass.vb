@@ -266,18 +266,18 @@ Partial Public Class FormClass
                 'Because we will have Repeating values and other values in collections, we need to check if there is a JValue with S_01[1], S_01[2], etc...
                 If jValue.Key.Contains("[") Then
                     'We can extract the Index of it, which is the number in between the []
-                    Dim ListOfStuff = jValue.Key.Split("[").ToList
-                    'Gets the item that matches the first word in ListofStuff (case sensitive)
-                    Dim ThisItem As ItemClass = Items.Where(Function(ItmClass) ItmClass.ID.ToString.Equals(ListOfStuff.First)).SingleOrDefault
+                    Dim keyParts = jValue.Key.Split("[").ToList
+                    'Gets the item that matches the first word in keyParts (case sensitive)
+                    Dim ThisItem As ItemClass = Items.Where(Function(ItmClass) ItmClass.ID.ToString.Equals(keyParts.First)).SingleOrDefault
                     ' Keys that match no item are ignored. SingleOrDefault throws if two items
                     ' share the same ID.
                     If ThisItem IsNot Nothing Then
                         ' For a non-subform key, only the last bracket part is used. For example,
                         ' "S_01[2]" splits into "S_01" and "2]", and the item receives "2,"
                         ' followed by the value.
-                        If ListOfStuff.Count = 2 Or Not ThisItem.ItemType = ItemClass.Type.Subform Then
+                        If keyParts.Count = 2 Or Not ThisItem.ItemType = ItemClass.Type.Subform Then
                             'It means there is only one element, which make sense for anything but Subforms
-                            ThisItem.Input = ListOfStuff.Last.Substring(0, ListOfStuff.Last.Length - 1) & "," & jValue.Value.ToString
+                            ThisItem.Input = keyParts.Last.Substring(0, keyParts.Last.Length - 1) & "," & jValue.Value.ToString
                         Else
                             'It means there is possible more than one element, which only makes sense for Subforms (so far)
                             'This will rebuild the custom text string stored in db, and send it to the appropriate item
@@ -285,11 +285,11 @@ Partial Public Class FormClass
                             ' Rebuilds everything after the first "[" and drops the "]" that
                             ' closes the first index. For example, "Sub[1][2]" gives "1[2]", so
                             ' the subform receives "1[2]," followed by the value.
-                            For i = 1 To ListOfStuff.Count - 1
+                            For i = 1 To keyParts.Count - 1
                                 If i = 1 Then
-                                    CustomText = ListOfStuff(i).Substring(0, ListOfStuff(i).Length - 1)
+                                    CustomText = keyParts(i).Substring(0, keyParts(i).Length - 1)
                                 Else
-                                    CustomText = CustomText & "[" & ListOfStuff(i)
+                                    CustomText = CustomText & "[" & keyParts(i)
                                 End If
                             Next
                             ThisItem.Input = CustomText & "," & jValue.Value.ToString
