@@ -36,7 +36,7 @@ Partial Public Class ConfigurableGrid
 
                     Dim Calcstring As String = calc.MyCalculation
                     Dim params As New List(Of DateTimeCalcItem)
-                    Dim Params2 As New List(Of DateTimeCalcItem)
+                    Dim orderedParams As New List(Of DateTimeCalcItem)
 
                     Dim resultobj As New StringToFormula.CalcResult
                     Dim expression As String
@@ -65,17 +65,17 @@ Partial Public Class ConfigurableGrid
                         ' Sorting makes the earliest date the base of zero, and every value is its
                         ' distance from that date. For example, two dates ten days apart with
                         ' output "weeks" give A = 0 and B ≈ 1.43.
-                        Params2 = params.OrderBy(Function(b) b.Date).ToList
-                        For Each para In Params2
+                        orderedParams = params.OrderBy(Function(b) b.Date).ToList
+                        For Each para In orderedParams
                             Select Case calc.Output 'calc days decimal
                                 Case "days"
-                                    para.Value = (para.Date - Params2.First.Date).TotalDays
+                                    para.Value = (para.Date - orderedParams.First.Date).TotalDays
                                 Case "weeks"
-                                    para.Value = (para.Date - Params2.First.Date).TotalDays / 7
+                                    para.Value = (para.Date - orderedParams.First.Date).TotalDays / 7
                                 Case "months"
-                                    para.Value = (para.Date - Params2.First.Date).TotalDays / _daysinMonth
+                                    para.Value = (para.Date - orderedParams.First.Date).TotalDays / _daysinMonth
                                 Case "years"
-                                    para.Value = (para.Date - Params2.First.Date).TotalDays / _daysinYear
+                                    para.Value = (para.Date - orderedParams.First.Date).TotalDays / _daysinYear
                             End Select
 
                         Next
@@ -100,9 +100,9 @@ Partial Public Class ConfigurableGrid
                             Next
                         Next
 
-                        Params2 = params.OrderBy(Function(b) b.Time).ToList
-                        For Each para In Params2
-                            Dim x As TimeSpan = para.Time - Params2.First.Time
+                        orderedParams = params.OrderBy(Function(b) b.Time).ToList
+                        For Each para In orderedParams
+                            Dim x As TimeSpan = para.Time - orderedParams.First.Time
                             Select Case calc.Output
                                 Case "seconds"
 
@@ -135,7 +135,7 @@ Partial Public Class ConfigurableGrid
                     'all attributes present?
                     Dim error2 As Boolean = True
                     For Each f In plist
-                        If Params2.SingleOrDefault(Function(b) b.Param = f) Is Nothing Then
+                        If orderedParams.SingleOrDefault(Function(b) b.Param = f) Is Nothing Then
                             ' error2 stays True only when every letter in the formula was found
                             ' among the row's values.
                             error2 = False
@@ -152,9 +152,9 @@ Partial Public Class ConfigurableGrid
 
                     ' Evaluation runs only when every letter in the formula has a value. Otherwise
                     ' the result cell keeps its previous content and no message is shown.
-                    If Params2.Count >= plist.Count And error2 Then
+                    If orderedParams.Count >= plist.Count And error2 Then
                         'get paramaters
-                        For Each p In Params2
+                        For Each p In orderedParams
                             calculation.Parameters.Add(p.Param, p.Value)
                         Next
 
