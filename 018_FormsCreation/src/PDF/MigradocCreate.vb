@@ -784,7 +784,7 @@ Public Class MigradocCreate
         row.Cells(0).AddParagraph(textArea.TxtTitle.Text)
         row.Cells(0).Format.Font.Bold = True
         row.Cells(0).VerticalAlignment = Tables.VerticalAlignment.Center
-        row.Cells(1).AddParagraph(StripHtml.hi(textArea.TxtContent.Text))
+        row.Cells(1).AddParagraph(StripHtml.ToPlainText(textArea.TxtContent.Text))
         row.Cells(1).Format.Alignment = ParagraphAlignment.Left
         row.Cells(1).VerticalAlignment = Tables.VerticalAlignment.Center
     End Sub
@@ -1081,32 +1081,32 @@ Public Class MigradocCreate
         If ImageControl.ImagesList.Count > 0 Then
             Dim pictureSource As System.Collections.Generic.List(Of String) = New System.Collections.Generic.List(Of String)()
             Dim control As New AdvancedDrawingField()
-            Dim save2 As System.Windows.Controls.Canvas = New System.Windows.Controls.Canvas()
+            Dim canvasToRender As System.Windows.Controls.Canvas = New System.Windows.Controls.Canvas()
             If ImageControl.drawingCanvas.Background.ToString() <> "#FFFFFFFF" Then
-                save2 = ImageControl.drawingCanvas
+                canvasToRender = ImageControl.drawingCanvas
             End If
 
 
             ' Before layout, ActualWidth and ActualHeight are 0, which would give an empty bitmap,
             ' so 490 by 230 is used instead.
             If ImageControl.drawingCanvas.ActualWidth > 0 And ImageControl.drawingCanvas.ActualHeight > 0 Then
-                save2.Width = ImageControl.drawingCanvas.ActualWidth
-                save2.Height = ImageControl.drawingCanvas.ActualHeight
+                canvasToRender.Width = ImageControl.drawingCanvas.ActualWidth
+                canvasToRender.Height = ImageControl.drawingCanvas.ActualHeight
             Else
-                save2.Width = 490
-                save2.Height = 230
+                canvasToRender.Width = 490
+                canvasToRender.Height = 230
             End If
 
             ' At 96 DPI one bitmap pixel equals one device-independent unit, so a 490 by 230
             ' canvas gives a 490 by 230 pixel PNG.
             Dim rtb As New System.Windows.Media.Imaging.RenderTargetBitmap(
-                                                   CInt(save2.Width), CInt(save2.Height), 96, 96,
+                                                   CInt(canvasToRender.Width), CInt(canvasToRender.Height), 96, 96,
                                                    System.Windows.Media.PixelFormats.Pbgra32)
 
             ' Painting the canvas through a VisualBrush onto a rectangle at 0,0 puts it at the
             ' bitmap origin. Rendering the canvas directly would keep its offset within its
             ' parent.
-            Dim vb As New System.Windows.Media.VisualBrush(save2)
+            Dim vb As New System.Windows.Media.VisualBrush(canvasToRender)
             Dim dv As New System.Windows.Media.DrawingVisual()
             Dim dc As System.Windows.Media.DrawingContext = dv.RenderOpen()
 
@@ -1116,7 +1116,7 @@ Public Class MigradocCreate
                 dc.DrawRectangle(vb, Nothing,
                                  New System.Windows.Rect(
                                      New System.Windows.Point(0, 0),
-                                     New System.Windows.Point(save2.Width, save2.Height)))
+                                     New System.Windows.Point(canvasToRender.Width, canvasToRender.Height)))
             End Using
 
             rtb.Render(dv)
@@ -1640,7 +1640,7 @@ Public Class MigradocCreate
         row.Cells(0).AddParagraph(largeTextAccept.TxtTitle.Text)
         row.Cells(0).Format.Font.Bold = True
         row.Cells(0).VerticalAlignment = Tables.VerticalAlignment.Center
-        row.Cells(1).AddParagraph(StripHtml.hi(largeTextAccept.TxtContent.Text))
+        row.Cells(1).AddParagraph(StripHtml.ToPlainText(largeTextAccept.TxtContent.Text))
         row.Cells(1).Format.Alignment = ParagraphAlignment.Left
         row.Cells(1).VerticalAlignment = Tables.VerticalAlignment.Center
 
