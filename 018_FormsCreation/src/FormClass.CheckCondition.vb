@@ -174,7 +174,7 @@ Partial Public Class FormClass
                         '   0.  If either multiselect is empty, return false for ==   (We assume one control being EMPTY while the second control has data should be FALSE IN ALL circumstances)
 
                         Dim checkedA As New List(Of String)
-                        Dim ValuesA As New List(Of String)
+                        Dim checkedB As New List(Of String)
 
                         For Each item As Telerik.Windows.Controls.RadListBoxItem In CType(controlA.ItemOption, MultiSelectDropdown).ListBoxContent.Items
                             Dim chkBox = CType(item.Content, CheckBox)
@@ -187,38 +187,38 @@ Partial Public Class FormClass
                             Dim chkBox = CType(item.Content, CheckBox)
 
                             'Add all checked item's content to CheckedItems collection
-                            If chkBox.IsChecked Then ValuesA.Add(chkBox.Content)
+                            If chkBox.IsChecked Then checkedB.Add(chkBox.Content)
                         Next
 
                         ' If either list has nothing ticked, the result is False for every
                         ' condition type, including "NOT".
-                        If checkedA.Count = 0 Or ValuesA.Count = 0 Then Return False
+                        If checkedA.Count = 0 Or checkedB.Count = 0 Then Return False
                         '   2.  Condition
                         If condition.condition.type.Equals("EQUALS") Then
-                            If checkedA.Count = 0 Or ValuesA.Count = 0 Then
+                            If checkedA.Count = 0 Or checkedB.Count = 0 Then
                                 Return False
                             End If
 
                             ' Equal counts plus every label of A being found in B means both hold
                             ' the same labels in any order. For example, {Red, Blue} against
                             ' {Blue, Red} gives True for "EQUALS".
-                            If Not checkedA.Count = ValuesA.Count Then Return False
+                            If Not checkedA.Count = checkedB.Count Then Return False
 
                             For Each item As String In checkedA
-                                If Not ValuesA.Contains(item) Then
+                                If Not checkedB.Contains(item) Then
                                     Return False
                                 End If
                             Next
                             Return True
                         Else
-                            If checkedA.Count = 0 Or ValuesA.Count = 0 Then
+                            If checkedA.Count = 0 Or checkedB.Count = 0 Then
                                 Return True
                             End If
 
-                            If Not checkedA.Count = ValuesA.Count Then Return True
+                            If Not checkedA.Count = checkedB.Count Then Return True
 
                             For Each item As String In checkedA
-                                If Not ValuesA.Contains(item) Then
+                                If Not checkedB.Contains(item) Then
                                     Return True
                                 End If
                             Next
