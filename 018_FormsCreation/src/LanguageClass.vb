@@ -60,9 +60,9 @@ Public Class LanguageClass
                             Case "selectGroup", "multiSelectGroup", "radioGroup"
                                 Dim arr As New Newtonsoft.Json.Linq.JArray()
                                 For Each key In item.Rows
-                                    Dim nckey As New Newtonsoft.Json.Linq.JObject()
-                                    nckey.Add(New Newtonsoft.Json.Linq.JProperty("label", key))
-                                    arr.Add(nckey)
+                                    Dim choice As New Newtonsoft.Json.Linq.JObject()
+                                    choice.Add(New Newtonsoft.Json.Linq.JProperty("label", key))
+                                    arr.Add(choice)
                                 Next
                                 setting.Add(New Newtonsoft.Json.Linq.JProperty("child", arr))
 
