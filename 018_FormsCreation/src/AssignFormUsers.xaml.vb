@@ -119,14 +119,14 @@ Public Class AssignFormUsers
                         }
                     grid.Children.Add(txtview)
 
-                    Dim fIndex As New RadListBoxItem With
+                    Dim formEntry As New RadListBoxItem With
                         {
                         .Content = grid,
                         .Background = New SolidColorBrush(Color.FromRgb(37, 160, 218)),
                         .Cursor = System.Windows.Input.Cursors.Hand
                         }
-                    StyleManager.SetTheme(fIndex, New Telerik.Windows.Controls.VistaTheme())
-                    FormsListBox.Items.Add(fIndex)
+                    StyleManager.SetTheme(formEntry, New Telerik.Windows.Controls.VistaTheme())
+                    FormsListBox.Items.Add(formEntry)
                 Else
                     If result.Errors IsNot Nothing Then
                         Dim message As String = result.Errors.Aggregate("", Function(current, term) current & term.ErrorText & vbCrLf)
