@@ -77,7 +77,7 @@ Public Class AddForms
     End Sub
 
     Private Function AddItemCheckForChildren(ByVal group As FormsCreatorServiceConnector.FormsCreatorSvc.FormGroupsResult) As RadTreeViewItem
-        Dim temp As New RadTreeViewItem With {
+        Dim groupItem As New RadTreeViewItem With {
             .Tag = group,
             .Header = group.GroupName,
             .DefaultImageSrc = New Uri("/Formation;component/Images/Creator/group.png", UriKind.Relative),
@@ -89,11 +89,11 @@ Public Class AddForms
 
         If (childList.Count > 0) Then
             For Each child As FormsCreatorServiceConnector.FormsCreatorSvc.FormGroupsResult In childList
-                temp.Items.Add(AddItemCheckForChildren(child))
+                groupItem.Items.Add(AddItemCheckForChildren(child))
             Next
         End If
 
-        Return temp
+        Return groupItem
     End Function
 
     Private Function CreateHeaderStack(ByVal formName As String) As StackPanel
@@ -132,12 +132,12 @@ Public Class AddForms
                     If form.Forms.ParentFormID = 0 Then
                         Dim myAssignedGroups = _assignedGroups.Where(Function(b) b.FormID.Equals(form.Forms.FormID)).ToList
 
-                        Dim temp As RadTreeViewItem
+                        Dim formItem As RadTreeViewItem
 
                         ' Forms with no group assignment are placed at the root, after all the
                         ' groups.
                         If myAssignedGroups.Count = 0 Then
-                            temp = New RadTreeViewItem With {
+                            formItem = New RadTreeViewItem With {
                                 .Tag = form.Forms,
                                 .Header = CreateHeaderStack(form.Forms.FormName),
                                 .DefaultImageSrc = New Uri("/Formation;component/Images/Creator/EditForm.png", UriKind.Relative),
@@ -145,14 +145,14 @@ Public Class AddForms
                                 .AllowDrop = False
                                 }
 
-                            MainTreeView.Items.Add(temp)
+                            MainTreeView.Items.Add(formItem)
 
                         Else
                             ' A form assigned to several groups gets its own node under each one.
                             ' Each node has its own checkbox and copy count, so the user can tick
                             ' the same form more than once.
                             For Each myAssignment As FormsCreatorServiceConnector.FormsCreatorSvc.AssignFormGroupsResult In myAssignedGroups ' add a treeviewitem to EVERY node it's assigned to
-                                temp = New RadTreeViewItem With {
+                                formItem = New RadTreeViewItem With {
                                     .Tag = form.Forms,
                                     .Header = CreateHeaderStack(form.Forms.FormName),
                                     .DefaultImageSrc = New Uri("/Formation;component/Images/Creator/EditForm.png", UriKind.Relative),
@@ -166,7 +166,7 @@ Public Class AddForms
                                 ' assignment to a group that is not in the tree is dropped without
                                 ' notice.
                                 If parentNode IsNot Nothing Then
-                                    parentNode.Items.Add(temp)
+                                    parentNode.Items.Add(formItem)
                                 End If
                             Next
                         End If
