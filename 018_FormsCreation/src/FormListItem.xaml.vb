@@ -94,17 +94,17 @@ Public Class FormListItem
             For Each ff As FormsManagerServiceConnector.FormsManagerSvc.FormClass In _instance.FormDetails
                 ' Newest first, since the highest IntegrationID is taken as latest. The header is
                 ' built from that first entry.
-                Dim test = integrationList.Where(Function(b) b.FilledFormID.Equals(ff.FilledFormID)).OrderByDescending(Function(b) b.IntegrationID)
-                If test.Count > 0 Then
+                Dim formIntegrations = integrationList.Where(Function(b) b.FilledFormID.Equals(ff.FilledFormID)).OrderByDescending(Function(b) b.IntegrationID)
+                If formIntegrations.Count > 0 Then
                     IntegrationInfo.Visibility = Windows.Visibility.Visible
-                    Dim IH As IntegratedHeader = New IntegratedHeader(test(0).IntegrationID, test(0).Status, _instanceDetails)
+                    Dim IH As IntegratedHeader = New IntegratedHeader(formIntegrations(0).IntegrationID, formIntegrations(0).Status, _instanceDetails)
                     ' A refresh rebuilds from the stored _integrationList. It does not fetch new
                     ' data.
                     AddHandler IH.RefreshIntegrated, AddressOf RefreshMe
                     Dim stack As New StackPanel
                     stack.Children.Add(IH)
                     stack.Visibility = Windows.Visibility.Visible
-                    For Each item As IntegrationClass In test
+                    For Each item As IntegrationClass In formIntegrations
                         If item IsNot Nothing Then
                             Dim st As String = GetIntegrationStatusText(item.Status)
                             Dim sd As String = item.DateSent.ToShortDateString & " " & item.DateSent.ToShortTimeString
