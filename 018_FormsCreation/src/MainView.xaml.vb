@@ -256,14 +256,14 @@ Public Class MainView
 
         If Not FormJson("languages") Is Nothing Then
 
-            Dim cdt = New LanguageClass()
-            cdt.Language = New LanguageDetail With {.LanguageName = "Default"}
+            Dim defaultLanguage = New LanguageClass()
+            defaultLanguage.Language = New LanguageDetail With {.LanguageName = "Default"}
             'For the default language
             For Each item As JProperty In FormJson("form_fields").Children
 
-                cdt.LanguageSettings.Add(GetLangSetting(item))
+                defaultLanguage.LanguageSettings.Add(GetLangSetting(item))
             Next
-            CompanyLanguages.Add(cdt)
+            CompanyLanguages.Add(defaultLanguage)
 
             For Each item As JProperty In FormJson("languages").Children
 
@@ -1265,19 +1265,19 @@ Public Class MainView
                     If Not item.Output Is Nothing Then
                         If item.Output.Count > 1 Then
                             For Each item2 In item.Output
-                                Dim jsZ = New JObject(item2)
+                                Dim outputJson = New JObject(item2)
                                 ' An output whose first value has more than one entry is expanded
                                 ' into one CSV row per entry, keyed "label-name".
-                                If Not jsZ.First.Children().First.Count > 1 Then
+                                If Not outputJson.First.Children().First.Count > 1 Then
                                     Try
                                         myDictionary1.Add(New MyDictionary With {
-                                        .Key = item.Label & "-" & CType(jsZ.First, JProperty).Name.ToString,
-                                        .Value = CType(jsZ.First, JProperty).Value.ToString})
+                                        .Key = item.Label & "-" & CType(outputJson.First, JProperty).Name.ToString,
+                                        .Value = CType(outputJson.First, JProperty).Value.ToString})
                                     Catch ex As Exception
 
                                     End Try
                                 Else
-                                    For Each item1 In jsZ.First.Children().First
+                                    For Each item1 In outputJson.First.Children().First
                                         If CType(item1, JProperty).Name Is Nothing Then
                                             Exit For
                                         Else
@@ -1291,9 +1291,9 @@ Public Class MainView
 
                             Next
                         Else
-                            Dim jsZ = New JObject(item.Output)
-                            If jsZ.First.Children().First.Count > 1 Then
-                                For Each item1 In jsZ.First.Children().First
+                            Dim outputJson = New JObject(item.Output)
+                            If outputJson.First.Children().First.Count > 1 Then
+                                For Each item1 In outputJson.First.Children().First
 
                                     If TypeOf (item1) Is JValue Then
                                         If item.ItemType = ItemClass.Type.MultiSelect Then
@@ -1432,8 +1432,8 @@ Public Class MainView
                     Return False
                 End If
             ElseIf TypeOf (uiElement) Is SubFormItem Then
-                Dim bb = CheckMedia(CType(uiElement, SubFormItem).NewForm.StcForm)
-                If Not bb Then
+                Dim subFormMediaLoaded = CheckMedia(CType(uiElement, SubFormItem).NewForm.StcForm)
+                If Not subFormMediaLoaded Then
                     Return False
                 End If
             End If
