@@ -115,7 +115,7 @@ End Class
 
 ''' <summary>Plain text from rich (HTML) text for the PDF.</summary>
 Public Class StripHtml
-    Public Shared Function hi(html As String) As String
+    Public Shared Function ToPlainText(html As String) As String
         If String.IsNullOrEmpty(html) Then Return ""
         Dim text = System.Text.RegularExpressions.Regex.Replace(html, "<br\s*/?>|</p>", vbLf, System.Text.RegularExpressions.RegexOptions.IgnoreCase)
         text = System.Text.RegularExpressions.Regex.Replace(text, "<[^>]*>", "")
