@@ -697,7 +697,7 @@ ExitDoNext:
                                                 itemDtl.Values.Add(CType(valItem, String))
                                             Next
                                         Else
-                                            itemDtl.Value = CType(item.Value.ToString(), String)
+                                            itemDtl.Value = item.Value.ToString()
                                         End If
                                         lstItems.Items.Add(itemDtl)
                                     End If

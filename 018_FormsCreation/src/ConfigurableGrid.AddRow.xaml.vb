@@ -349,7 +349,7 @@ Partial Public Class ConfigurableGrid
             Dim stream_ As New MemoryStream
 
             Dim m_encoder As New PngBitmapEncoder
-            m_encoder.Frames.Add(BitmapFrame.Create(CType(imgEditor.ImageEditorUi.ImageEditor.Image.Bitmap, System.Windows.Media.Imaging.BitmapSource)))
+            m_encoder.Frames.Add(BitmapFrame.Create(imgEditor.ImageEditorUi.ImageEditor.Image.Bitmap))
             m_encoder.Save(stream_)
             File.WriteAllBytes(newImFname, stream_.ToArray())
             img.Source = New BitmapImage(New Uri(newImFname))

@@ -309,19 +309,19 @@ Partial Public Class ConfigurableGrid
                         Select Case calccol.Output 'else calc days decimal
                             Case "days"
 
-                                thissum.Text = GetDisplayDate(CDbl(TotalSum), Globals.DateType.Days)
+                                thissum.Text = GetDisplayDate(TotalSum, Globals.DateType.Days)
 
                             Case "weeks"
 
-                                thissum.Text = GetDisplayDate(CDbl(TotalSum) * 7, Globals.DateType.Weeks)
+                                thissum.Text = GetDisplayDate(TotalSum * 7, Globals.DateType.Weeks)
 
                             Case "months"
 
-                                thissum.Text = GetDisplayDate(CDbl(TotalSum * _daysinMonth), Globals.DateType.Months)
+                                thissum.Text = GetDisplayDate(TotalSum * _daysinMonth, Globals.DateType.Months)
 
                             Case "years"
 
-                                thissum.Text = GetDisplayDate(CDbl(TotalSum * _daysinYear), Globals.DateType.Years)
+                                thissum.Text = GetDisplayDate(TotalSum * _daysinYear, Globals.DateType.Years)
 
                         End Select
                         calculationdone = True

@@ -130,8 +130,8 @@ Partial Public Class ConfigurableGrid : Inherits UserControl
                         ElseIf TypeOf (item) Is RadMaskedNumericInput Then
                             ' When Globals.DoesContainTimeText accepts the shown text, that
                             ' text is exported instead of the numeric Value.
-                            If Globals.DoesContainTimeText(DirectCast(DirectCast(item, RadMaskedNumericInput), RadMaskedInputBase).Text) Then
-                                input &= DirectCast(DirectCast(item, RadMaskedNumericInput), RadMaskedInputBase).Text.ToString.Replace(",", "") & ","
+                            If Globals.DoesContainTimeText(DirectCast(item, RadMaskedNumericInput).Text) Then
+                                input &= DirectCast(item, RadMaskedNumericInput).Text.ToString.Replace(",", "") & ","
                             Else
                                 input &= DirectCast(item, RadMaskedNumericInput).Value.ToString.Replace(",", "") & ","
                             End If
@@ -141,10 +141,10 @@ Partial Public Class ConfigurableGrid : Inherits UserControl
                             flag = True
                         ElseIf TypeOf (item) Is RadDatePicker Then
                             Dim stringDate As String
-                            If Not DirectCast(DirectCast(item, RadDatePicker), RadDateTimePicker).SelectedDate.HasValue Then
+                            If Not DirectCast(item, RadDatePicker).SelectedDate.HasValue Then
                                 stringDate = ""
                             Else
-                                Dim mDate = DirectCast(DirectCast(item, RadDatePicker), RadDateTimePicker).SelectedDate.Value
+                                Dim mDate = DirectCast(item, RadDatePicker).SelectedDate.Value
                                 stringDate = mDate.Month & "/" & mDate.Day & "/" & mDate.Year
                             End If
                             input &= stringDate.Replace(",", "") & ","

@@ -168,7 +168,7 @@ Public Class DefaultFormStatus
                             If parent IsNot Nothing Then
                                 AddHandler moduleItem.Checked, AddressOf FormCheckBox_Ticked
                                 AddHandler moduleItem.Unchecked, AddressOf FormCheckBox_UnTicked
-                                CType(parent, RadTreeViewItem).Items.Add(moduleItem)
+                                parent.Items.Add(moduleItem)
                             End If
                         Next
                     End If

@@ -91,7 +91,7 @@ Public Class EmailTemplateStatusAssign
         allStatuses.Statuses = New ObjectModel.ObservableCollection(Of FormsCreatorServiceConnector.FormsCreatorSvc.EmailStatuses)
         For Each statusListBoxItem As Telerik.Windows.Controls.RadListBoxItem In statusList.Items
             ' Each source item's Content must be a StatusItem, otherwise the DirectCast throws.
-            Dim statusId As FormsManagerServiceConnector.FormsManagerSvc.FilledFormStatus = DirectCast(DirectCast(statusListBoxItem, Telerik.Windows.Controls.RadListBoxItem).Content, StatusItem).FormStatusDetails
+            Dim statusId As FormsManagerServiceConnector.FormsManagerSvc.FilledFormStatus = DirectCast(statusListBoxItem.Content, StatusItem).FormStatusDetails
             Dim statusItem As New StatusItem(statusId, True)
             ' The Tag is copied from the source item because StatusChanged reads the status ID
             ' from it.

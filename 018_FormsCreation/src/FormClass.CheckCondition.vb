@@ -62,15 +62,15 @@ Partial Public Class FormClass
                         If condition.condition.type.Equals("EQUALS") Then
                             ' -1 means no option is chosen. With one side unset, "EQUALS" is False
                             ' and every other type is True.
-                            If CInt(CType(controlA.ItemOption, RadioGroup).GetChecked()).Equals(-1) Or
-                           CInt(CType(controlB.ItemOption, RadioGroup).GetChecked).Equals(-1) Then Return False
+                            If CType(controlA.ItemOption, RadioGroup).GetChecked().Equals(-1) Or
+                           CType(controlB.ItemOption, RadioGroup).GetChecked.Equals(-1) Then Return False
 
-                            Return CInt(CType(controlA.ItemOption, RadioGroup).GetChecked).Equals(CType(controlB.ItemOption, RadioGroup).GetChecked)
+                            Return CType(controlA.ItemOption, RadioGroup).GetChecked.Equals(CType(controlB.ItemOption, RadioGroup).GetChecked)
                         Else
-                            If CInt(CType(controlA.ItemOption, RadioGroup).GetChecked()).Equals(-1) Or
-                           CInt(CType(controlB.ItemOption, RadioGroup).GetChecked).Equals(-1) Then Return True
+                            If CType(controlA.ItemOption, RadioGroup).GetChecked().Equals(-1) Or
+                           CType(controlB.ItemOption, RadioGroup).GetChecked.Equals(-1) Then Return True
 
-                            Return Not CInt(CType(controlA.ItemOption, RadioGroup).GetChecked).Equals(CType(controlB.ItemOption, RadioGroup).GetChecked)
+                            Return Not CType(controlA.ItemOption, RadioGroup).GetChecked.Equals(CType(controlB.ItemOption, RadioGroup).GetChecked)
                         End If
 
                     Case ItemClass.Type.SelectGroup
@@ -78,15 +78,15 @@ Partial Public Class FormClass
                         If condition.condition.type.Equals("EQUALS") Then
                             ' -1 means nothing is selected. Unset on either side gives False for
                             ' "EQUALS" and True otherwise.
-                            If CInt(CType(controlA.ItemOption, SelectionItem).CboContent.SelectedIndex).Equals(-1) Or
-                               CInt(CType(controlB.ItemOption, SelectionItem).CboContent.SelectedIndex).Equals(-1) Then Return False
+                            If CType(controlA.ItemOption, SelectionItem).CboContent.SelectedIndex.Equals(-1) Or
+                               CType(controlB.ItemOption, SelectionItem).CboContent.SelectedIndex.Equals(-1) Then Return False
 
-                            Return CInt(CType(controlA.ItemOption, SelectionItem).CboContent.SelectedIndex).Equals(CType(controlB.ItemOption, SelectionItem).CboContent.SelectedIndex)
+                            Return CType(controlA.ItemOption, SelectionItem).CboContent.SelectedIndex.Equals(CType(controlB.ItemOption, SelectionItem).CboContent.SelectedIndex)
                         Else
-                            If CInt(CType(controlA.ItemOption, SelectionItem).CboContent.SelectedIndex).Equals(-1) Or
-                               CInt(CType(controlB.ItemOption, SelectionItem).CboContent.SelectedIndex).Equals(-1) Then Return True
+                            If CType(controlA.ItemOption, SelectionItem).CboContent.SelectedIndex.Equals(-1) Or
+                               CType(controlB.ItemOption, SelectionItem).CboContent.SelectedIndex.Equals(-1) Then Return True
 
-                            Return Not CInt(CType(controlA.ItemOption, SelectionItem).CboContent.SelectedIndex).Equals(CType(controlB.ItemOption, SelectionItem).CboContent.SelectedIndex)
+                            Return Not CType(controlA.ItemOption, SelectionItem).CboContent.SelectedIndex.Equals(CType(controlB.ItemOption, SelectionItem).CboContent.SelectedIndex)
                         End If
 
                     Case ItemClass.Type.Input

@@ -119,7 +119,7 @@ Partial Public Class FormClass
                         Dim RefRowSplit As String() = RefDbObj.Ref.Split(New Char() {"_"c}, 2)
                         If RefRowSplit(0).Equals(DbControl.Ref) Then
                             If RefRowSplit.Length > 1 Then
-                                Dim DbColObj = DirectCast(DirectCast(DbControl, ItemClass).ItemOption, DatabaseItem).dataTableData.DataTableHeaders.Where(Function(ColHeader) ColHeader.ColumnHeader = RefRowSplit(1)).SingleOrDefault
+                                Dim DbColObj = DirectCast(DbControl.ItemOption, DatabaseItem).dataTableData.DataTableHeaders.Where(Function(ColHeader) ColHeader.ColumnHeader = RefRowSplit(1)).SingleOrDefault
 
                                 ' Only visible columns, or the row ID column, feed a summary.
                                 If DbColObj IsNot Nothing AndAlso (DbColObj.ColumnVisible Or DbColObj.ColumnHeader = "Stro_Row_ID") Then
@@ -267,7 +267,7 @@ Partial Public Class FormClass
                 ' Conversion happens only when the summary shows its currency selector and the
                 ' changed item is a Currency item; other sources keep the value already set on the
                 ' reference.
-                If DirectCast(DirectCast(SummaryControl, ItemClass).ItemOption, SummaryNumber).CultureSelection.Visibility = Visibility.Visible Then
+                If DirectCast(SummaryControl.ItemOption, SummaryNumber).CultureSelection.Visibility = Visibility.Visible Then
                     If currControl.ItemType = ItemClass.Type.Currency Then
                         Dim convertedVal As Double
                         Dim getFromCurrency As FormsCreatorServiceConnector.FormsCreatorSvc.CurrencyListDetails = Nothing
@@ -300,15 +300,15 @@ Partial Public Class FormClass
                     End If
                 End If
 
-                If DirectCast(DirectCast(SummaryControl, ItemClass).ItemOption, SummaryNumber) IsNot Nothing Then
+                If DirectCast(SummaryControl.ItemOption, SummaryNumber) IsNot Nothing Then
                     ' Val reads the leading number of the output and gives 0 when there is none.
-                    DirectCast(DirectCast(SummaryControl, ItemClass).ItemOption, SummaryNumber).TxtContent.Value = Val(sObj.Output)
-                    DirectCast(DirectCast(SummaryControl, ItemClass).ItemOption, SummaryNumber).MyToolTip.txtSymmaryVal.Text = sObj.SummaryValues
-                    DirectCast(DirectCast(SummaryControl, ItemClass).ItemOption, SummaryNumber).UpdateCalc()
+                    DirectCast(SummaryControl.ItemOption, SummaryNumber).TxtContent.Value = Val(sObj.Output)
+                    DirectCast(SummaryControl.ItemOption, SummaryNumber).MyToolTip.txtSymmaryVal.Text = sObj.SummaryValues
+                    DirectCast(SummaryControl.ItemOption, SummaryNumber).UpdateCalc()
                 End If
             Else
-                If DirectCast(DirectCast(SummaryControl, ItemClass).ItemOption, SummaryText) IsNot Nothing Then
-                    DirectCast(DirectCast(SummaryControl, ItemClass).ItemOption, SummaryText).TxtContent.Text = sObj.Output
+                If DirectCast(SummaryControl.ItemOption, SummaryText) IsNot Nothing Then
+                    DirectCast(SummaryControl.ItemOption, SummaryText).TxtContent.Text = sObj.Output
                 End If
             End If
         End If

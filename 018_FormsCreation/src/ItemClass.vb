@@ -2088,7 +2088,7 @@ Public Class ItemClass
 
                             Dim data = DirectCast(Me._ItemOption, VerticalGrid)
 
-                            For Each item As RadTabItem In CType(data.TabControl.Items, IEnumerable)
+                            For Each item As RadTabItem In data.TabControl.Items
 
                                 If Not item.Content Is Nothing Then
 

@@ -899,7 +899,7 @@ Public Class MainView
 
                     If jArr.GetType() = GetType(JArray) Then
                         'For multiple items
-                        Dim iC As Integer = CInt(jArr.Count()) - 1
+                        Dim iC As Integer = jArr.Count() - 1
                         For i As Integer = 0 To iC
                             Dim sT = jArr(i).ToString
                             Dim list1 = sT.Split(CChar(",")).ToList()

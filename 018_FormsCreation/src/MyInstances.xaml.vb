@@ -547,7 +547,7 @@ Public Class MyInstances
             ' Property, Item decides which type is searched. Reordering the items changes the
             ' query.
             Dim search As New FormManagerClass With {.CompanyId = CompanyId,
-                .MetaDataType = CInt(MetaDataComboBox.SelectedIndex),
+                .MetaDataType = MetaDataComboBox.SelectedIndex,
                 .SearchStr = MetaDataTextBox.Text,
                 .Security = FormsManagerServiceConnector.Globals.SecurityData}
             formsManagerService.MetadataSearchAsync(search)
@@ -657,7 +657,7 @@ Public Class MyInstances
                   .WindowStartupLocation = WindowStartupLocation.CenterScreen,
                   .Width = 500,
                   .Height = 600}
-            Dim obj As Object = CType(InstanceGridViews.SelectedItem, Object)
+            Dim obj As Object = InstanceGridViews.SelectedItem
             Dim details As New CopyInstance(CurrentInstance, CType(obj, InstanceDetails))
             win.Content = details
             If win.ShowDialog Then

@@ -167,7 +167,7 @@ Public Class OutputGeneration
 	End Sub
 	Private Sub DeleteImages()
 		For Each image In _images
-			If Not String.IsNullOrEmpty(CStr(image.Image.Tag)) Then
+			If Not String.IsNullOrEmpty(image.Image.Tag) Then
 				If Not image.Used Then
 					' Only tagged placeholder images that no item filled are removed. Untagged
 					' template images and floating images always stay.
@@ -279,7 +279,7 @@ Public Class OutputGeneration
 		If allRanges.Count > 0 Then
 			Return True
 		Else
-			Dim imagesCont As List(Of DocImages) = _images.Where(Function(b) DirectCast(b.Image.Tag, String).Equals(toSearch)).ToList()
+			Dim imagesCont As List(Of DocImages) = _images.Where(Function(b) b.Image.Tag.Equals(toSearch)).ToList()
 			If imagesCont.Count > 0 Then
 				Return True
 			Else
@@ -455,7 +455,7 @@ Public Class OutputGeneration
 		Dim headRow = New TableRow()
 		Dim headCellLab As TableCell
 		headCellLab = New TableCell()
-		headCellLab.Background = Windows.Media.Color.FromRgb(CByte(37), CByte(160), CByte(218))
+		headCellLab.Background = Windows.Media.Color.FromRgb(37, 160, 218)
 		headCellLab.TextAlignment = RadTextAlignment.Center
 		headCellLab.ColumnSpan = colSpan
 		headCellLab.VerticalAlignment = RadVerticalAlignment.Center
@@ -475,7 +475,7 @@ Public Class OutputGeneration
 		'Setup the first cell, in the first row
 		Dim headCellLab As TableCell
 		headCellLab = New TableCell()
-		headCellLab.Background = Windows.Media.Color.FromRgb(CByte(37), CByte(160), CByte(218))
+		headCellLab.Background = Windows.Media.Color.FromRgb(37, 160, 218)
 		headCellLab.VerticalAlignment = RadVerticalAlignment.Center
 
 
@@ -505,7 +505,7 @@ Public Class OutputGeneration
 			For Each item In items
 				'Setup a cell for each item in the row
 				Dim headCell = New TableCell()
-				headCell.Background = Windows.Media.Color.FromRgb(CByte(255), CByte(255), CByte(255))
+				headCell.Background = Windows.Media.Color.FromRgb(255, 255, 255)
 				headCell.TextAlignment = RadTextAlignment.Center
 				headCell.VerticalAlignment = RadVerticalAlignment.Center
 
@@ -526,7 +526,7 @@ Public Class OutputGeneration
 		Dim headRow = New TableRow()
 		Try
 			Dim headCell = New TableCell()
-			headCell.Background = Windows.Media.Color.FromRgb(CByte(255), CByte(255), CByte(255))
+			headCell.Background = Windows.Media.Color.FromRgb(255, 255, 255)
 			headCell.TextAlignment = RadTextAlignment.Center
 			headCell.VerticalAlignment = RadVerticalAlignment.Center
 			headCell.ColumnSpan = 3
@@ -696,7 +696,7 @@ Public Class OutputGeneration
 					End If
 					imgStr = IO.File.ReadAllBytes(url)
 					If jp.First.Count > 1 Then
-						For j = 1 To CInt(jp.First.Count) - 1
+						For j = 1 To jp.First.Count - 1
 							jtoken = jp.First(j).ToString()
 							marray = jtoken.Split(",").ToList
 							If marray.Count > 2 Then
@@ -721,7 +721,7 @@ Public Class OutputGeneration
 			End If
 
 			If imgStr IsNot Nothing Then
-				Dim currImages As List(Of DocImages) = _images.Where(Function(b) DirectCast(b.Image.Tag, String).Equals(itm)).ToList()
+				Dim currImages As List(Of DocImages) = _images.Where(Function(b) b.Image.Tag.Equals(itm)).ToList()
 
 				If currImages IsNot Nothing Then
 					For Each img In currImages
@@ -806,8 +806,8 @@ Public Class OutputGeneration
 
 		Dim bmDest As System.Drawing.Bitmap = New System.Drawing.Bitmap(TargetWidth, TargetHeight, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
 
-		Dim nSourceAspectRatio As Double = CDbl(bmSource.Width) / bmSource.Height
-		Dim nDestAspectRatio As Double = CDbl(bmDest.Width) / bmDest.Height
+		Dim nSourceAspectRatio As Double = bmSource.Width / bmSource.Height
+		Dim nDestAspectRatio As Double = bmDest.Width / bmDest.Height
 
 		Dim NewX As Integer = 0
 		Dim NewY As Integer = 0
@@ -904,7 +904,7 @@ Public Class OutputGeneration
 			para.Children.Add(val)
 			Dim hColAns As New TableCell
 			hColAns.ColumnSpan = 2
-			hColAns.Background = Windows.Media.Color.FromRgb(CByte(37), CByte(160), CByte(218))
+			hColAns.Background = Windows.Media.Color.FromRgb(37, 160, 218)
 			hColAns.VerticalAlignment = RadVerticalAlignment.Center
 			hColAns.Children.Add(para)
 			tr.Children.Add(hColAns)
@@ -1036,7 +1036,7 @@ Public Class OutputGeneration
 		Dim itm1 As String = getSearch(item, prefix)
 		' Document tables are matched to this grid by a tag equal to the item's full placeholder.
 		' A tag is compared only after SearchTable has set null tags to "".
-		Dim checkTables = _tables.Where(Function(b) DirectCast(b.Tag, String).Equals(itm1)).ToList()
+		Dim checkTables = _tables.Where(Function(b) b.Tag.Equals(itm1)).ToList()
 		If checkTables IsNot Nothing Then
 			For Each ct In checkTables
 				Dim cellProps As New List(Of ColumnProperties)
@@ -1148,7 +1148,7 @@ Public Class OutputGeneration
 							ElseIf TypeOf child Is System.Windows.Controls.Image Then
 								If Not String.IsNullOrEmpty(CType(child.tag, GridImage).MyImage.ImageUrl) Then
 									Dim imgStr = IO.File.ReadAllBytes(child.tag.MyImage.ImageUrl)
-									Dim currImages As List(Of DocImages) = _images.Where(Function(b) DirectCast(b.Image.Tag, String).Equals(itm1)).ToList()
+									Dim currImages As List(Of DocImages) = _images.Where(Function(b) b.Image.Tag.Equals(itm1)).ToList()
 									If currImages IsNot Nothing Then
 										For Each im In currImages
 											im.Used = True

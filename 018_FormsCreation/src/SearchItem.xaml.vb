@@ -85,7 +85,7 @@ Public Class SearchItem
                 ' Selecting the saved form here sends no request because OpeningForm is already
                 ' True; the request is sent explicitly below.
                 FormsCombobox.SelectedIndex = _forms.IndexOf(currentForm)
-                CurrFormsStructureReturnClass = DirectCast(currentForm, FormsCreatorSvc.FormStructureReturnClass)
+                CurrFormsStructureReturnClass = currentForm
 
                 ' Get the form struct and builds the list for inputbox use.
                 Dim myFormManager = New FormsManagerSvc.FormManagerClass

@@ -699,7 +699,7 @@ Public Class MigradocCreate
             Dim row = table.AddRow()
             For index As Integer = 0 To ColumnList.Count - 1
                 ' Create a paragraph for title 
-                Dim titleStyle = DirectCast(_section, DocumentObject).Document.Styles.Item("Normal")
+                Dim titleStyle = _section.Document.Styles.Item("Normal")
                 Dim heightOf As New MigraDocCore.DocumentObjectModel.TextMeasurement(PdfSharpCore.Drawing.XGraphics.CreateMeasureContext(New PdfSharpCore.Drawing.XSize(2000, 2000), PdfSharpCore.Drawing.XGraphicsUnit.Point, PdfSharpCore.Drawing.XPageDirection.Downwards), titleStyle.Font.Clone())
                 Dim height As Double = heightOf.MeasureString(ColumnList(index).ColumnHeader, UnitType.Millimeter).Height
                 Dim width As Double = heightOf.MeasureString(ColumnList(index).ColumnHeader, UnitType.Millimeter).Width
@@ -1028,7 +1028,7 @@ Public Class MigradocCreate
                 Try
                     ' A file that cannot be loaded leaves its row with the title and an empty
                     ' image cell.
-                    ImageSized = System.Drawing.Image.FromFile(CStr(imageListObj.ImageUrl))
+                    ImageSized = System.Drawing.Image.FromFile(imageListObj.ImageUrl)
                 Catch ex As Exception
 
                 End Try
@@ -1037,12 +1037,12 @@ Public Class MigradocCreate
                     ' pixel width as a plain number, which MigraDoc reads as points, so a
                     ' 300-pixel image becomes 300pt, about 10.6cm wide.
                     If ImageSized.Width > 370 Then
-                        Dim image = row.Cells(1).AddImage(MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.FromFile(CStr(imageListObj.ImageUrl)))
+                        Dim image = row.Cells(1).AddImage(MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.FromFile(imageListObj.ImageUrl))
                         '    ' Height and width may be set instead of scale.
                         image.Width = "11cm"
                         image.LockAspectRatio = True
                     Else
-                        Dim image = row.Cells(1).AddImage(MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.FromFile(CStr(imageListObj.ImageUrl)))
+                        Dim image = row.Cells(1).AddImage(MigraDocCore.DocumentObjectModel.MigraDoc.DocumentObjectModel.Shapes.ImageSource.FromFile(imageListObj.ImageUrl))
                         '    ' Height and width may be set instead of scale.
                         image.Width = ImageSized.Width
                         image.LockAspectRatio = True
@@ -1449,14 +1449,14 @@ Public Class MigradocCreate
             If TypeOf tabitem.Header Is TextBlock Then
                 table.Rows(table.Rows.Count - 1).Cells(0).AddParagraph(DirectCast(tabitem.Header, TextBlock).Text)
             Else
-                table.Rows(table.Rows.Count - 1).Cells(0).AddParagraph(CStr(tabitem.Header.ToString))
+                table.Rows(table.Rows.Count - 1).Cells(0).AddParagraph(tabitem.Header.ToString)
 
             End If
 
             ' RGB 7, 160, 218 shades the tab header row.
             table.Rows(table.Rows.Count - 1).Cells(0).Format.Shading.Color = New Color(7, 160, 218)
 
-            Dim itemGrid = DirectCast(DirectCast(tabitem, System.Windows.Controls.HeaderedContentControl).Content, Grid)
+            Dim itemGrid = DirectCast(tabitem.Content, Grid)
             ' Each tab's content must be a Grid whose first child is a StackPanel of
             ' VerticalGridRow controls. Any other child type fails the For Each cast.
             Dim itemStack = DirectCast(itemGrid.Children(0), StackPanel)
