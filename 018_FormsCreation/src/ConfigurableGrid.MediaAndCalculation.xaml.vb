@@ -102,7 +102,7 @@ Partial Public Class ConfigurableGrid
 		' _currImage must be set, and its Tag must be a GridImage, before this is called.
 		Dim Mypic As GridImage = _currImage.Tag
 		p.LocationID = Mypic.MyImage.OnlineId
-		p.MediaType = 0
+		p.MediaType = MediaTypeMedia.Photo
 		p.SecurityDetails = FormsManagerServiceConnector.Globals.SecurityData
 		p.UserID = Globals.UserId
 		p.CompanyID = Globals.CompanyId
@@ -153,7 +153,7 @@ Partial Public Class ConfigurableGrid
                 If DirectCast(GrdContent.Children.Item(i), Image).Tag IsNot Nothing AndAlso String.IsNullOrEmpty(DirectCast(DirectCast(GrdContent.Children.Item(i), Image).Tag, GridImage).MyImage.ImageUrl) AndAlso DirectCast(DirectCast(GrdContent.Children.Item(i), Image).Tag, GridImage).MyImage.OnlineId > 0 Then
                     Dim p As New FormsManagerServiceConnector.FormsManagerSvc.MediaDetails()
                     p.LocationID = DirectCast(DirectCast(GrdContent.Children.Item(i), Image).Tag, GridImage).MyImage.OnlineId
-                    p.MediaType = 0
+                    p.MediaType = MediaTypeMedia.Photo
                     p.SecurityDetails = FormsManagerServiceConnector.Globals.SecurityData
                     p.UserID = Globals.UserId
                     p.CompanyID = Globals.CompanyId

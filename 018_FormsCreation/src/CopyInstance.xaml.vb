@@ -100,7 +100,7 @@ Public Class CopyInstance
                         .TemplateId = MDItem.TemplateId,
                         .Type = MDItem.Type
                     }
-                    If newItem.Type = 4 Then
+                    If newItem.Type = MetaDataDataType._DropDown Then
                         newItem.Values = New ObjectModel.ObservableCollection(Of String)
                         For i = 0 To MDItem.Values.Count - 2
                             newItem.Values.Add(MDItem.Values.Item(i))

@@ -155,20 +155,20 @@ Public Class CreateNotification
             RowTarget.Height = New GridLength(0)
             TxtType.Content = ""
             TxtTitle.Text = ""
-        ElseIf template.NotificationType < 3 Then
+        ElseIf template.NotificationType < NotificationService.TemplateTypeNotificationTemplates.Form Then
             RowSpare.Height = New GridLength(0)
             RowForms.Height = New GridLength(0)
             RowTarget.Height = New GridLength(1, GridUnitType.Star)
             TxtType.Content = ""
-            If template.NotificationType = 1 Then
+            If template.NotificationType = NotificationService.TemplateTypeNotificationTemplates.Acknowledge Then
                 TxtType.Content = "Type: Acknowledge"
-            ElseIf template.NotificationType = 0 Then
+            ElseIf template.NotificationType = NotificationService.TemplateTypeNotificationTemplates.Information Then
                 TxtType.Content = "Type: Information"
-            ElseIf template.NotificationType = 2 Then
+            ElseIf template.NotificationType = NotificationService.TemplateTypeNotificationTemplates.Responses Then
                 TxtType.Content = "Type: Response"
             End If
         Else
-            If template.NotificationType = 3 Then
+            If template.NotificationType = NotificationService.TemplateTypeNotificationTemplates.Form Then
                 TxtFormOrMeta.Text = "Forms Within Instance"
             Else
                 TxtFormOrMeta.Text = "Assigned Meta Data"
@@ -345,12 +345,12 @@ Public Class CreateNotification
         BusyIndicator.IsBusy = True
         ' The template type decides the call: type 3 lists filled forms and type 4 lists metadata
         ' items.
-        If template.NotificationType = 3 Then
+        If template.NotificationType = NotificationService.TemplateTypeNotificationTemplates.Form Then
             ' Filled forms are requested with UserID 0, while the metadata request below passes
             ' the current user's ID and the instance status.
             formsManagerService.ListFilledFormsByInstanceIDAsync(New FormsManagerSvc.FormManagerClass() With {.ACTIVE = True, .CompanyId = Globals.CompanyId,
                       .UserID = 0, .InstanceDetails = New FormsManagerSvc.Instance With {.InstanceID = instance.InstanceID}, .Security = FormsManagerServiceConnector.Globals.SecurityData})
-        ElseIf template.NotificationType = 4 Then
+        ElseIf template.NotificationType = NotificationService.TemplateTypeNotificationTemplates.MetaData Then
             formsManagerService.ViewMetadataAsync(New FormsManagerSvc.FormManagerClass() With {.ACTIVE = True, .CompanyId = Globals.CompanyId,
                       .UserID = Globals.UserCredentials.UserID, .InstanceDetails = New FormsManagerSvc.Instance With {.InstanceID = instance.InstanceID, .Status = instance.Status}, .Security = FormsManagerServiceConnector.Globals.SecurityData})
         End If
@@ -413,7 +413,7 @@ Public Class CreateNotification
                                                                                      .Active = True, .CompanyID = Globals.CompanyId, .NotificationType = template.NotificationType,
                                                                                      .Users = New ObjectModel.ObservableCollection(Of Integer)}
         ' Types 0 to 2 send every selected user's ID. An empty selection stops the save.
-        If template.NotificationType < 3 Then
+        If template.NotificationType < NotificationService.TemplateTypeNotificationTemplates.Form Then
             If SelectedUsers.Count.Equals(0) Then
                 MessageBox.Show("There are not users selected.")
                 Exit Sub
@@ -433,7 +433,7 @@ Public Class CreateNotification
                 ' The sole recipient is the user recorded on the chosen filled form.
                 assignRequest.Users.Add(DirectCast(LstForms.SelectedItem, FormsManagerSvc.FilledFormData).UserID)
 
-            ElseIf template.NotificationType = 4 Then
+            ElseIf template.NotificationType = NotificationService.TemplateTypeNotificationTemplates.MetaData Then
                 If LstInstances.SelectedItem Is Nothing OrElse LstForms.SelectedItem Is Nothing Then
                     MessageBox.Show("Please select the meta data item for which the notification is assigned against.")
                     Exit Sub

@@ -33,8 +33,7 @@ Public Class Docusign
         ' layouts find no tooltip.
         Dim ob = JToken.Parse(jSon)
         If ob.First.First("tooltip") IsNot Nothing Then
-            ' Zero is Visibility.Visible.
-            MyToolTip.Visibility = 0
+            MyToolTip.Visibility = Visibility.Visible
             MyToolTip.ToolTipHeader.Text = label
             MyToolTip.txtToolTip.Text = ob.First.First("tooltip")
         End If

@@ -134,11 +134,11 @@ Public Class FormListItem
     ''' </summary>
     Private Function GetIntegrationStatusText(status As Integer) As String
         Select Case status
-            Case 0
+            Case Global.Utilities.Common.Enums.IntegrationStatus.Queued
                 Return "Queued"
-            Case 1
+            Case Global.Utilities.Common.Enums.IntegrationStatus.Failed
                 Return "Failed"
-            Case 2
+            Case Global.Utilities.Common.Enums.IntegrationStatus.Success
                 Return "Success"
         End Select
         Return ""

@@ -91,7 +91,7 @@ Public Class InstanceDetails
                 For Each Result As IntegrationResult In integ
                     If Result.Success = True Then
                         Select Case Result.Integration.Status
-                            Case 2
+                            Case Global.Utilities.Common.Enums.IntegrationStatus.Success
                                 success += 1
                             Case Else
                         End Select

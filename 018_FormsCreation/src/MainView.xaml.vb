@@ -988,9 +988,9 @@ Public Class MainView
                 With newMediaDetails
                     .Active = True
                     .CompanyID = CompanyId
-                    ' MediaType value 0 uploads as png, Video as mov and anything else as mp3.
+                    ' A Photo uploads as png, a Video as mov and anything else as mp3.
                     ' Documents are overridden next.
-                    .FileExtension = If(item.MediaType = 0, "png", If(item.MediaType = MediaElement.MType.Video, "mov", "mp3"))
+                    .FileExtension = If(item.MediaType = MediaElement.MType.Photo, "png", If(item.MediaType = MediaElement.MType.Video, "mov", "mp3"))
                     .SecurityDetails = FormsManagerServiceConnector.Globals.SecurityData
                     .UserID = UserId
                     .FilledFormID = FormDetails.FormsReturn.FilledForm.FormData.First.FilledFormID
