@@ -153,23 +153,23 @@ Partial Public Class ConfigurableGrid
             For Index As Integer = 1 To Pair.Value.Count
                 Dim Content = New With {Key .Id = Index}
                 Dim NewColumn = Pair.Value.Item(Content.Id - 1).Value
-                Dim NewRadMaskedNumericInput As Object
+                Dim cellControl As Object
                 If Me._Columns.Values(Content.Id - 1) = "numeric"
-                    NewRadMaskedNumericInput = New Telerik.Windows.Controls.RadMaskedNumericInput() With {.HorizontalAlignment = HorizontalAlignment.Center}
+                    cellControl = New Telerik.Windows.Controls.RadMaskedNumericInput() With {.HorizontalAlignment = HorizontalAlignment.Center}
                     If Me._calculation
-                        AddHandler TryCast(NewRadMaskedNumericInput, RadMaskedNumericInput).ValueChanged, AddressOf Me.DoCalculation
+                        AddHandler TryCast(cellControl, RadMaskedNumericInput).ValueChanged, AddressOf Me.DoCalculation
                     End If
                     ' Each column may have at most one calculation, rule or currency entry.
                     ' SingleOrDefault throws on duplicates, and nothing in this method catches
                     ' that. A calculated column is disabled so it cannot be typed into.
                     Dim Calculation = Me._calculationColumns.Where(Function(c) c.Index = Content.Id - 1).SingleOrDefault
                     If Calculation IsNot Nothing
-                        NewRadMaskedNumericInput.IsEnabled = False
+                        cellControl.IsEnabled = False
                     End If
 
 
                     If Me._summedColumns.Contains(Content.Id - 1)
-                        AddHandler TryCast(NewRadMaskedNumericInput, RadMaskedNumericInput).ValueChanged, AddressOf Me.DoSumForColumn
+                        AddHandler TryCast(cellControl, RadMaskedNumericInput).ValueChanged, AddressOf Me.DoSumForColumn
                     End If
                     Me.GrdContent.ColumnDefinitions(Content.Id).Width = GridLength.Auto
 
@@ -177,7 +177,7 @@ Partial Public Class ConfigurableGrid
                     Dim Rule = Me._ruleColumns.Where(Function(r) r.Index = Content.Id - 1).SingleOrDefault
                     If Rule IsNot Nothing
                         ' Rule.Rule supplies the part after the dot, so a rule of 2 gives "#15.2".
-                        NewRadMaskedNumericInput.Mask = "#15." & Rule.Rule.ToString
+                        cellControl.Mask = "#15." & Rule.Rule.ToString
                     End If
 
 
@@ -185,59 +185,59 @@ Partial Public Class ConfigurableGrid
                     ' by this assignment already reaches them. Val reads only a leading number
                     ' with "." as the decimal separator: "12.5" gives 12.5, "1,5" gives 1, and
                     ' text or an empty value gives 0.
-                    TryCast(NewRadMaskedNumericInput, RadMaskedNumericInput).Value = Val(NewColumn)
-                    NewRadMaskedNumericInput.Height = 20
+                    TryCast(cellControl, RadMaskedNumericInput).Value = Val(NewColumn)
+                    cellControl.Height = 20
                 ElseIf Me._Columns.Values(Content.Id - 1) = "datetimecalc"
                     Dim RadMaskedNumericInput = New Telerik.Windows.Controls.RadMaskedNumericInput
                     RadMaskedNumericInput.HorizontalAlignment = HorizontalAlignment.Center
                     ' The saved value is never applied to this cell.
                     RadMaskedNumericInput.IsReadOnly = True
                     RadMaskedNumericInput.Tag = 1
-                    NewRadMaskedNumericInput = RadMaskedNumericInput
+                    cellControl = RadMaskedNumericInput
                     If Me._calculation
-                        AddHandler TryCast(NewRadMaskedNumericInput, Telerik.Windows.Controls.RadMaskedNumericInput).ValueChanged, AddressOf Me.DoCalculation
+                        AddHandler TryCast(cellControl, Telerik.Windows.Controls.RadMaskedNumericInput).ValueChanged, AddressOf Me.DoCalculation
                     End If
                     Dim Calculation = Me._calculationColumns.Where(Function(c) c.Index = Content.Id - 1).SingleOrDefault
                     If Calculation IsNot Nothing
-                        NewRadMaskedNumericInput.IsEnabled = False
+                        cellControl.IsEnabled = False
                     End If
 
                     If Me._summedColumns.Contains(Content.Id - 1)
-                        AddHandler TryCast(NewRadMaskedNumericInput, Telerik.Windows.Controls.RadMaskedNumericInput).ValueChanged, AddressOf Me.DoSumForColumn
+                        AddHandler TryCast(cellControl, Telerik.Windows.Controls.RadMaskedNumericInput).ValueChanged, AddressOf Me.DoSumForColumn
                     End If
 
                     Me.GrdContent.ColumnDefinitions(Content.Id).Width = GridLength.Auto
-                    NewRadMaskedNumericInput.Height = 20
+                    cellControl.Height = 20
                 ElseIf Me._Columns.Values(Content.Id - 1) = "input" Or Me._Columns.Values(Content.Id - 1) = "observer" Then
-                    NewRadMaskedNumericInput = New System.Windows.Controls.TextBox
-                    NewRadMaskedNumericInput.AcceptsReturn = True
+                    cellControl = New System.Windows.Controls.TextBox
+                    cellControl.AcceptsReturn = True
                     Dim Rule = Me._ruleColumns.Where(Function(r) r.Index = Content.Id - 1).SingleOrDefault
                     If Rule IsNot Nothing
-                        AddHandler TryCast(NewRadMaskedNumericInput, System.Windows.Controls.TextBox).TextChanged, AddressOf RuleTextChanged
+                        AddHandler TryCast(cellControl, System.Windows.Controls.TextBox).TextChanged, AddressOf RuleTextChanged
                     End If
-                    DirectCast(NewRadMaskedNumericInput, System.Windows.Controls.TextBox).Text = NewColumn
-                    NewRadMaskedNumericInput.Height = Double.NaN
+                    DirectCast(cellControl, System.Windows.Controls.TextBox).Text = NewColumn
+                    cellControl.Height = Double.NaN
                 ElseIf Me._Columns.Values(Content.Id - 1) = "currency"
-                    NewRadMaskedNumericInput = New Telerik.Windows.Controls.RadMaskedCurrencyInput() With {
+                    cellControl = New Telerik.Windows.Controls.RadMaskedCurrencyInput() With {
                             .HorizontalAlignment = HorizontalAlignment.Center
                         }
                     If Me._calculation
-                        AddHandler TryCast(NewRadMaskedNumericInput, RadMaskedCurrencyInput).ValueChanged, AddressOf Me.DoCalculation
+                        AddHandler TryCast(cellControl, RadMaskedCurrencyInput).ValueChanged, AddressOf Me.DoCalculation
                     End If
                     Dim Calculation = Me._calculationColumns.Where(Function(c) c.Index = Content.Id - 1).SingleOrDefault
                     If Calculation IsNot Nothing
-                        NewRadMaskedNumericInput.IsEnabled = False
+                        cellControl.IsEnabled = False
                     End If
 
                     If Me._summedColumns.Contains(Content.Id - 1)
-                        AddHandler TryCast(NewRadMaskedNumericInput, RadMaskedCurrencyInput).ValueChanged, AddressOf Me.DoSumForColumn
+                        AddHandler TryCast(cellControl, RadMaskedCurrencyInput).ValueChanged, AddressOf Me.DoSumForColumn
                     End If
                     Me.GrdContent.ColumnDefinitions(Content.Id).Width = GridLength.Auto
 
                     Dim Rule = Me._ruleColumns.Where(Function(r) r.Index = Content.Id - 1).SingleOrDefault
 
                     If Rule IsNot Nothing
-                        NewRadMaskedNumericInput.Mask = "c9." & Rule.Rule.ToString
+                        cellControl.Mask = "c9." & Rule.Rule.ToString
                     End If
 
                     Dim Currency_ = Me._currencies.Where(Function(c) c.Index = Content.Id - 1).SingleOrDefault
@@ -245,70 +245,70 @@ Partial Public Class ConfigurableGrid
                         If Currency_.Currency.Equals("EUR")
                             ' Only EUR and USD set a culture; any other code keeps the control's
                             ' default.
-                            NewRadMaskedNumericInput.Culture = New System.Globalization.CultureInfo("en-IE")
+                            cellControl.Culture = New System.Globalization.CultureInfo("en-IE")
                         ElseIf Currency_.Currency.Equals("USD")
-                            NewRadMaskedNumericInput.Culture = New System.Globalization.CultureInfo("en-US")
+                            cellControl.Culture = New System.Globalization.CultureInfo("en-US")
                         End If
                     End If
 
-                    TryCast(NewRadMaskedNumericInput, RadMaskedCurrencyInput).Value = Val(NewColumn)
-                    NewRadMaskedNumericInput.Height = 20
+                    TryCast(cellControl, RadMaskedCurrencyInput).Value = Val(NewColumn)
+                    cellControl.Height = 20
                 ElseIf Me._Columns.Values(Content.Id - 1) = "selectGroup"
-                    NewRadMaskedNumericInput = New System.Windows.Controls.ComboBox
+                    cellControl = New System.Windows.Controls.ComboBox
 
-                    NewRadMaskedNumericInput.ItemsSource = Me.DropDowns.Item(Me._Columns.Keys(Content.Id - 1))
+                    cellControl.ItemsSource = Me.DropDowns.Item(Me._Columns.Keys(Content.Id - 1))
                     If Not Me.Lang Is Nothing
                         ' WPF does not allow Items to change while ItemsSource is set, so the
                         ' binding is cleared before the translated selections are added.
-                        NewRadMaskedNumericInput.ItemsSource = Nothing
-                        NewRadMaskedNumericInput.Items.Clear()
+                        cellControl.ItemsSource = Nothing
+                        cellControl.Items.Clear()
                         For Item_ = 0 To Me.Lang.Columns(Content.Id - 1).Selections.Count - 1
-                            NewRadMaskedNumericInput.Items.Add(Me.Lang.Columns(Content.Id - 1).Selections(Item_))
+                            cellControl.Items.Add(Me.Lang.Columns(Content.Id - 1).Selections(Item_))
                         Next
                     End If
 
                     ' This selects only an item equal to the saved text; otherwise nothing is
                     ' selected.
-                    NewRadMaskedNumericInput.SelectedItem = NewColumn
-                    NewRadMaskedNumericInput.Height = 20
+                    cellControl.SelectedItem = NewColumn
+                    cellControl.Height = 20
                 ElseIf Me._Columns.Values(Content.Id - 1) = "date"
-                    NewRadMaskedNumericInput = New Telerik.Windows.Controls.RadDatePicker With {.Cursor = Input.Cursors.Hand}
+                    cellControl = New Telerik.Windows.Controls.RadDatePicker With {.Cursor = Input.Cursors.Hand}
                     If Me._calculation
-                        AddHandler TryCast(NewRadMaskedNumericInput, RadDatePicker).SelectionChanged, AddressOf Me.DoTimeDateCalculation
+                        AddHandler TryCast(cellControl, RadDatePicker).SelectionChanged, AddressOf Me.DoTimeDateCalculation
                     End If
                     Me.GrdContent.ColumnDefinitions(Content.Id).Width = GridLength.Auto
-                    StyleManager.SetTheme(NewRadMaskedNumericInput, New Windows8Theme())
+                    StyleManager.SetTheme(cellControl, New Windows8Theme())
 
                     If Not String.IsNullOrEmpty(NewColumn)
                         Try
                             Dim DateString = NewColumn.Split("/")
                             ' Saved dates are in month/day/year order, so parts 0, 1 and 2 are
                             ' month, day and year. Any parse failure leaves the picker empty.
-                            TryCast(NewRadMaskedNumericInput, RadDatePicker).SelectedDate = New Date(DateString(2), DateString(0), DateString(1))
-                            DoTimeDateCalculation(NewRadMaskedNumericInput, Nothing)
+                            TryCast(cellControl, RadDatePicker).SelectedDate = New Date(DateString(2), DateString(0), DateString(1))
+                            DoTimeDateCalculation(cellControl, Nothing)
                         Catch ex As Exception
 
                         End Try
                     End If
 
-                    NewRadMaskedNumericInput.Height = 20
+                    cellControl.Height = 20
                 ElseIf Me._Columns.Values(Content.Id - 1) = "time"
-                    NewRadMaskedNumericInput = New Telerik.Windows.Controls.RadDateTimePicker() With {.InputMode = InputMode.DateTimePicker, .Cursor = Input.Cursors.Hand}
+                    cellControl = New Telerik.Windows.Controls.RadDateTimePicker() With {.InputMode = InputMode.DateTimePicker, .Cursor = Input.Cursors.Hand}
                     If Me._calculation
-                        AddHandler TryCast(NewRadMaskedNumericInput, RadDateTimePicker).SelectionChanged, AddressOf Me.DoTimeDateCalculation
+                        AddHandler TryCast(cellControl, RadDateTimePicker).SelectionChanged, AddressOf Me.DoTimeDateCalculation
                     End If
-                    NewRadMaskedNumericInput.DateTimeWatermarkContent = "Enter time"
+                    cellControl.DateTimeWatermarkContent = "Enter time"
                     Me.GrdContent.ColumnDefinitions(Content.Id).Width = GridLength.Auto
-                    StyleManager.SetTheme(NewRadMaskedNumericInput, New Windows8Theme())
+                    StyleManager.SetTheme(cellControl, New Windows8Theme())
                     If Not String.IsNullOrEmpty(NewColumn)
                         Dim TimeString = NewColumn.Split(":").ToList
                         ' "14:30" gives 14 hours 30 minutes. A value without a colon makes
                         ' TimeString(1) throw, and nothing in this method catches it.
-                        TryCast(NewRadMaskedNumericInput, RadDateTimePicker).SelectedTime = New TimeSpan(0, Val(TimeString(0)), Val(TimeString(1)), 0)
-                        DoTimeDateCalculation(NewRadMaskedNumericInput, Nothing)
+                        TryCast(cellControl, RadDateTimePicker).SelectedTime = New TimeSpan(0, Val(TimeString(0)), Val(TimeString(1)), 0)
+                        DoTimeDateCalculation(cellControl, Nothing)
                     End If
 
-                    NewRadMaskedNumericInput.Height = 20
+                    cellControl.Height = 20
                 ElseIf Me._Columns.Values(Content.Id - 1) = "image"
                     NewColumn = NewColumn.Replace("image/png;base64,", "")
                     NewColumn = NewColumn.Replace("<M|e|D|1|A>", "")
@@ -331,7 +331,7 @@ Partial Public Class ConfigurableGrid
                     AddHandler NewImage.MouseLeftButtonUp, AddressOf Me.ImageClicked
                     NewImage.MaxHeight = 115
 
-                    NewRadMaskedNumericInput = NewImage
+                    cellControl = NewImage
                 ElseIf Me._Columns.Values(Content.Id - 1) = "docusign"
                     NewColumn = NewColumn.Replace("image/png;base64,", "")
                     NewColumn = NewColumn.Replace("<M|e|D|1|A>", "")
@@ -351,7 +351,7 @@ Partial Public Class ConfigurableGrid
                     AddHandler NewImage.MouseLeftButtonUp, AddressOf Me.SignClicked
                     NewImage.MaxHeight = 115
 
-                    NewRadMaskedNumericInput = NewImage
+                    cellControl = NewImage
                 ElseIf Me._Columns.Values(Content.Id - 1) = "subform"
                     NewColumn = NewColumn.Replace("image/png;base64,", "")
                     Dim NewImage As System.Windows.Controls.Image
@@ -365,34 +365,34 @@ Partial Public Class ConfigurableGrid
                     AddHandler NewImage.MouseLeftButtonUp, AddressOf Me.SubformClicked
                     NewImage.MaxHeight = 30
 
-                    NewRadMaskedNumericInput = NewImage
+                    cellControl = NewImage
                 ElseIf Me._Columns.Values(Content.Id - 1) = "lookup"
                     Dim TableItemJson = JObject.Parse(Me._itemJson)
                     ' _itemJson is parsed again for every lookup cell. The column settings come
                     ' from its ID, option, grid_columns entry at this column's index.
-                    NewRadMaskedNumericInput = New LookupDrownGridItem(TableItemJson.Item(Me.ID.ToString)("option")("grid_columns")(Content.Id - 1).ToString)
+                    cellControl = New LookupDrownGridItem(TableItemJson.Item(Me.ID.ToString)("option")("grid_columns")(Content.Id - 1).ToString)
                     If Not Me.Lang Is Nothing
-                        NewRadMaskedNumericInput.Options.Clear()
+                        cellControl.Options.Clear()
                         For Each Item In Me.Lang.Columns(Content.Id - 1).Lookups
                             Dim infos As New List(Of String)
                             infos.Add(Item.Info1)
                             infos.Add(Item.Info2)
                             infos.Add(Item.Info3)
-                            NewRadMaskedNumericInput.Options.Add(Item.label, infos)
+                            cellControl.Options.Add(Item.label, infos)
                         Next
                         ' ItemsSource is cleared first so the drop-down picks up the refilled
                         ' Options.
-                        DirectCast(NewRadMaskedNumericInput, LookupDrownGridItem).DdlContent.ItemsSource = Nothing
-                        DirectCast(NewRadMaskedNumericInput, LookupDrownGridItem).DdlContent.ItemsSource = NewRadMaskedNumericInput.Options
-                        DirectCast(NewRadMaskedNumericInput, LookupDrownGridItem).DdlContent.DisplayMemberPath = "Key"
+                        DirectCast(cellControl, LookupDrownGridItem).DdlContent.ItemsSource = Nothing
+                        DirectCast(cellControl, LookupDrownGridItem).DdlContent.ItemsSource = cellControl.Options
+                        DirectCast(cellControl, LookupDrownGridItem).DdlContent.DisplayMemberPath = "Key"
                     End If
-                    DirectCast(NewRadMaskedNumericInput, LookupDrownGridItem).SelectedItem = NewColumn
+                    DirectCast(cellControl, LookupDrownGridItem).SelectedItem = NewColumn
                 Else
                     ' Unknown column types get an empty text box; the saved value is not shown.
-                    NewRadMaskedNumericInput = New System.Windows.Controls.TextBox
+                    cellControl = New System.Windows.Controls.TextBox
                 End If
-                NewRadMaskedNumericInput.Margin = New Thickness(5, 2, 5, 2)
-                Dim TextBox = NewRadMaskedNumericInput
+                cellControl.Margin = New Thickness(5, 2, 5, 2)
+                Dim TextBox = cellControl
                 TextBox.SetValue(Grid.ColumnProperty, Content.Id)
                 TextBox.SetValue(Grid.RowProperty, Coderow)
                 If TypeOf TextBox Is Image
@@ -420,12 +420,12 @@ Partial Public Class ConfigurableGrid
         ' The per-cell calls above ran before later cells existed. This pass repeats the date and
         ' time calculation for every picker, including rows loaded earlier, with all cells in
         ' place.
-        For Each RadDatePicker As Object In Me.GrdContent.Children
-            If TypeOf RadDatePicker Is RadDatePicker
-                DoTimeDateCalculation(RadDatePicker, Nothing)
+        For Each child As Object In Me.GrdContent.Children
+            If TypeOf child Is RadDatePicker
+                DoTimeDateCalculation(child, Nothing)
             End If
-            If TypeOf RadDatePicker Is RadDateTimePicker
-                DoTimeDateCalculation(RadDatePicker, Nothing)
+            If TypeOf child Is RadDateTimePicker
+                DoTimeDateCalculation(child, Nothing)
             End If
 
         Next
