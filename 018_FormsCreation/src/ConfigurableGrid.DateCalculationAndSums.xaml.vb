@@ -39,7 +39,6 @@ Partial Public Class ConfigurableGrid
                     Dim orderedParams As New List(Of DateTimeCalcItem)
 
                     Dim resultobj As New StringToFormula.CalcResult
-                    Dim expression As String
 
                     If calc.IsDateCalc Then
                         For I = 0 To calc.Index

@@ -53,8 +53,7 @@ Partial Public Class ConfigurableGrid
                             ' "<Row_12>" gives "12".
                             RowText = RowText.Remove(RowText.Length - 1)
                             Row.Id = Val(RowText)
-                            Dim Item = RowText
-                            RowIds.Add(Item)
+                            RowIds.Add(RowText)
                             Dim RowTextList = New List(Of String)
                             ' Only a one-digit row tag serves as a separator here. With Me.ID "G",
                             ' "G[<Row_2>Total<Col>Price]" splits into "Total" and "Price". For
@@ -133,20 +132,18 @@ Partial Public Class ConfigurableGrid
             txtBox1.Background = New SolidColorBrush(Color.FromRgb(37, 160, 218))
             txtBox1.FontWeight = FontWeights.Bold
             txtBox1.Foreground = Brushes.White
-            Dim StaticText = txtBox1
-            StaticText.SetValue(Grid.ColumnProperty, 0)
-            StaticText.SetValue(Grid.RowProperty, Coderow)
-            StaticText.Margin = New Thickness(1)
+            txtBox1.SetValue(Grid.ColumnProperty, 0)
+            txtBox1.SetValue(Grid.RowProperty, Coderow)
+            txtBox1.Margin = New Thickness(1)
             Dim ColBorder As New Border()
             ColBorder.BorderBrush = Brushes.Black
             ColBorder.BorderThickness = New Thickness(1)
-            Dim TextBoxBorder = ColBorder
-            TextBoxBorder.SetValue(Grid.ColumnProperty, 0)
-            TextBoxBorder.SetValue(Grid.RowProperty, Coderow)
+            ColBorder.SetValue(Grid.ColumnProperty, 0)
+            ColBorder.SetValue(Grid.RowProperty, Coderow)
             ' The border is added before the text box, so the text box is drawn over it in the
             ' same cell.
-            Control.Children.Add(TextBoxBorder)
-            Control.Children.Add(StaticText)
+            Control.Children.Add(ColBorder)
+            Control.Children.Add(txtBox1)
             ' Cells are placed by position, not by key. The nth sorted entry goes to grid column n
             ' and takes the type of _Columns entry n - 1, so values line up only when a row has
             ' one entry for every column. Grid column 0 holds the row header.
@@ -392,10 +389,9 @@ Partial Public Class ConfigurableGrid
                     cellControl = New System.Windows.Controls.TextBox
                 End If
                 cellControl.Margin = New Thickness(5, 2, 5, 2)
-                Dim TextBox = cellControl
-                TextBox.SetValue(Grid.ColumnProperty, Content.Id)
-                TextBox.SetValue(Grid.RowProperty, Coderow)
-                If TypeOf TextBox Is Image
+                cellControl.SetValue(Grid.ColumnProperty, Content.Id)
+                cellControl.SetValue(Grid.RowProperty, Coderow)
+                If TypeOf cellControl Is Image
                     Dim SubValue As New GridImage
                     ' _rows is zero-based, so the current row is Coderow - 1. Row "<Row_3>Unit
                     ' cost" and column "Net price" give "<Row_3>Unit_cost<Col>Net_price".
@@ -410,11 +406,11 @@ Partial Public Class ConfigurableGrid
                         SubValue.FilledJson = NewColumn
                     End If
 
-                    TextBox.Tag = SubValue
+                    cellControl.Tag = SubValue
                 Else
-                    TextBox.Tag = Me._rows(Coderow - 1).Replace(" ", "_") & "<Col>" & Me._Columns.Keys.ElementAtOrDefault(Content.Id - 1).Replace(" ", "_")
+                    cellControl.Tag = Me._rows(Coderow - 1).Replace(" ", "_") & "<Col>" & Me._Columns.Keys.ElementAtOrDefault(Content.Id - 1).Replace(" ", "_")
                 End If
-                Me.GrdContent.Children.Add(TextBox)
+                Me.GrdContent.Children.Add(cellControl)
             Next
         Next
         ' The per-cell calls above ran before later cells existed. This pass repeats the date and

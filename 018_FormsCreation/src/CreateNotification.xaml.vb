@@ -72,8 +72,7 @@ Public Class CreateNotification
                     ' entry is collected into a separate list. IDs with no match are skipped.
                     Dim matchedTemplates = New List(Of NotificationService.ListNotificationTemplateRequest)
                     For Each tempId In _filledForm.NotificationTemplates
-                        Dim local = tempId
-                        Dim add = (From t In ordered Where t.NotificationTempaletID.Equals(local) Select t).FirstOrDefault
+                        Dim add = (From t In ordered Where t.NotificationTempaletID.Equals(tempId) Select t).FirstOrDefault
                         If add IsNot Nothing Then
                             matchedTemplates.Add(add)
                         End If

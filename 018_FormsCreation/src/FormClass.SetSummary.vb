@@ -81,18 +81,17 @@ Partial Public Class FormClass
                 End If
 
                 If currCtrl IsNot Nothing Then
-                    Dim currControl = currCtrl
                     ' An untagged control gets "" so the tag comparison below works on a string.
-                    If currControl.FormTag() Is Nothing Then currControl.FormTag = ""
+                    If currCtrl.FormTag() Is Nothing Then currCtrl.FormTag = ""
 
                     ' A reference matches when its tag is this form's tag or the tag of the
                     ' control found for it.
-                    If FormTag.Equals(RefObj.FormTag) AndAlso RefObj.Id = currControl.ID Then
+                    If FormTag.Equals(RefObj.FormTag) AndAlso RefObj.Id = currCtrl.ID Then
                         RefObj.Value = value
-                        SetSummaryValue(currControl, s, RefObj, value)
-                    ElseIf RefObj.FormTag.Equals(currControl.FormTag()) AndAlso RefObj.Id = currControl.ID Then
+                        SetSummaryValue(currCtrl, s, RefObj, value)
+                    ElseIf RefObj.FormTag.Equals(currCtrl.FormTag()) AndAlso RefObj.Id = currCtrl.ID Then
                         RefObj.Value = value
-                        SetSummaryValue(currControl, s, RefObj, value)
+                        SetSummaryValue(currCtrl, s, RefObj, value)
                     End If
                 End If
             End If
@@ -142,17 +141,16 @@ Partial Public Class FormClass
     Private Sub SetSummary(itemId As Integer, value As String, Optional subFormTagID As String = Nothing, Optional subId As String = Nothing, Optional cellRow As String = Nothing)
         Dim currCtrl = Items.Where(Function(xItem) xItem.ID = itemId).SingleOrDefault
         If currCtrl IsNot Nothing Then
-            Dim currControl As ItemClass = currCtrl
 
             For Each s As Summary In AllSummaries
                 For Each RefObj In s.Refs
                     If RefObj.Ref IsNot Nothing Then
-                        If currControl.ItemType = ItemClass.Type.LookUpDropDown AndAlso RefObj.Ref.Contains("_") Then
+                        If currCtrl.ItemType = ItemClass.Type.LookUpDropDown AndAlso RefObj.Ref.Contains("_") Then
                             Dim recExtRefString As List(Of String) = value.Split("/").ToList
                             Dim RefRowSplit As String() = RefObj.Ref.Split("_")
                             ' Only the part before the last "_" of the reference is compared with
                             ' the control Ref plus any subform and row suffixes.
-                            If RefObj.Ref.Substring(0, RefObj.Ref.LastIndexOf("_")).Equals(currControl.Ref & If(Not String.IsNullOrEmpty(subId), "_" & subId, "") & If(Not String.IsNullOrEmpty(cellRow), "_" & cellRow, "")) Then
+                            If RefObj.Ref.Substring(0, RefObj.Ref.LastIndexOf("_")).Equals(currCtrl.Ref & If(Not String.IsNullOrEmpty(subId), "_" & subId, "") & If(Not String.IsNullOrEmpty(cellRow), "_" & cellRow, "")) Then
                                 If recExtRefString.Count > 1 AndAlso Convert.ToInt16(RefRowSplit.Last) < recExtRefString.Count Then
                                     ' The last "_" part of the reference is an index into the
                                     ' "/"-separated lookup value; for example reference "L1_2"
@@ -167,16 +165,16 @@ Partial Public Class FormClass
                                 ' The full lookup value is passed on, but SetSummaryValue reads it
                                 ' only for Currency sources, so the segment stored above is what
                                 ' the summary keeps.
-                                SetSummaryValue(currControl, s, RefObj, value)
+                                SetSummaryValue(currCtrl, s, RefObj, value)
                                 Exit For
                             End If
                         End If
 
                         ' Exit For stops at the first matching reference, so a summary that lists
                         ' the same reference twice updates only the first.
-                        If RefObj.Ref.Equals(currControl.Ref & If(Not String.IsNullOrEmpty(subId), "_" & subId, "") & If(Not String.IsNullOrEmpty(cellRow), "_" & cellRow, "")) Then
+                        If RefObj.Ref.Equals(currCtrl.Ref & If(Not String.IsNullOrEmpty(subId), "_" & subId, "") & If(Not String.IsNullOrEmpty(cellRow), "_" & cellRow, "")) Then
                             RefObj.Value = value
-                            SetSummaryValue(currControl, s, RefObj, value)
+                            SetSummaryValue(currCtrl, s, RefObj, value)
                             Exit For
                         End If
 
@@ -225,7 +223,7 @@ Partial Public Class FormClass
                                 ' Passes the changed control, not the referenced one, so any
                                 ' currency conversion uses the changed control's type and
                                 ' currency.
-                                SetSummaryValue(currControl, s, RefObj, value)
+                                SetSummaryValue(currCtrl, s, RefObj, value)
                                 Exit For
                             ElseIf RefObj.FormTag.Equals(currCtrl2.FormTag()) AndAlso RefObj.Id = currCtrl2.ID Then
                                 If currCtrl2 IsNot Nothing AndAlso currCtrl2.Output IsNot Nothing Then
@@ -269,7 +267,6 @@ Partial Public Class FormClass
                 ' reference.
                 If DirectCast(SummaryControl.ItemOption, SummaryNumber).CultureSelection.Visibility = Visibility.Visible Then
                     If currControl.ItemType = ItemClass.Type.Currency Then
-                        Dim convertedVal As Double
                         Dim getFromCurrency As FormsCreatorServiceConnector.FormsCreatorSvc.CurrencyListDetails = Nothing
                         Dim getToCurrency As FormsCreatorServiceConnector.FormsCreatorSvc.CurrencyListDetails = Nothing
 

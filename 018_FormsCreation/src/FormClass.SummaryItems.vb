@@ -205,9 +205,6 @@ Partial Public Class FormClass
                     Next
                 End If
 
-                Dim FoundMine As Boolean = False
-                Dim MyFirst As String = ""
-                Dim IsOtherReference As Boolean = False
 
                 For Each references In MySumm.Refs
 
@@ -320,9 +317,8 @@ Partial Public Class FormClass
                     End If
 
                 Else
-                    Dim ItemNew = MyParentField
-                    If Not ItemNew Is Nothing Then
-                        AssignSubCondition(ItemNew)
+                    If Not MyParentField Is Nothing Then
+                        AssignSubCondition(MyParentField)
                     End If
 
 

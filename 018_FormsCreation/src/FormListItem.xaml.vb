@@ -57,7 +57,6 @@ Public Class FormListItem
         _status = status
         ' A default Date means no date was recorded, so the date badge and text are both hidden.
         Dim testDate As New Date
-        testDate = New Date()
         If testDate.Equals(FilledFormData.CreatedOn) Then
             bdDateModified.Visibility = Windows.Visibility.Collapsed
             DateStackPanel.Visibility = Windows.Visibility.Collapsed

@@ -612,9 +612,7 @@ Public Class ItemClass
                         ' as hours and minutes.
                         Dim myDate As String = DirectCast(Me._ItemOption, TimeControl).DatePicker.SelectedTime.ToString
 
-                        Dim result As String = myDate
-
-                        MyJProperty = New JProperty(ID.ToString(), result)
+                        MyJProperty = New JProperty(ID.ToString(), myDate)
                         Return MyJProperty
 
                     End If

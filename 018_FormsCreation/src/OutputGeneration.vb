@@ -290,8 +290,7 @@ Public Class OutputGeneration
 
 	Private Function addEscape(searchString As String, randCharacter As String) As String
 		'Add escape to the string to look for a specific characeter
-		Dim parseString As String = searchString.Replace(randCharacter, "\" & randCharacter)
-		Return parseString
+		Return searchString.Replace(randCharacter, "\" & randCharacter)
 	End Function
 
 	''' <summary>
@@ -794,8 +793,7 @@ Public Class OutputGeneration
 		' gives a 300×200 bitmap. The Double sizes are converted to Integer by VB rounding.
 		bm = ResizeImage(bm, currImage.Width * 2, currImage.Height * 2)
 		Dim converter1 As New System.Drawing.ImageConverter
-		Dim retData As Byte() = DirectCast(converter1.ConvertTo(bm, GetType(Byte())), Byte())
-		Return retData
+		Return DirectCast(converter1.ConvertTo(bm, GetType(Byte())), Byte())
 	End Function
 
 	''' <summary>

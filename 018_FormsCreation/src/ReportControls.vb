@@ -164,11 +164,10 @@ Public Class ReportControls
 
     Function GetRandomName() As String
         Dim builder = "ABCDEFGHIJKLMNOPQRSTUVWXYZ"
-        Dim random As Random = SharedRandom
         Dim stringValue As New List(Of Char)
         ' 0 To 8 runs nine times, so the suffix has nine characters.
         For i As Integer = 0 To 8
-            stringValue.Add(builder(random.Next(builder.Length)))
+            stringValue.Add(builder(SharedRandom.Next(builder.Length)))
         Next
         Return New String(stringValue.ToArray())
     End Function

@@ -380,12 +380,10 @@ Public Class SearchItem
     ''' every call resets, so calls must not overlap.
     ''' </summary>
     Private Function BuildParentSubRefString(ByVal parentId As Integer, ByVal formStructId As Integer, ByVal formStr As ObservableCollection(Of FormsManagerSvc.FormStructureDetails)) As String
-        Dim s As String = ""
         strList = New List(Of String)
         formStructList = formStr
         BuildChildrenList(parentId, formStructId)
-        s = BuildString()
-        Return s
+        Return BuildString()
     End Function
 
     ''' <summary>

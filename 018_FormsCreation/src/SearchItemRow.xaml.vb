@@ -60,7 +60,6 @@ Public Class SearchItemRow
 
         InitializeComponent()
 
-        Dim dummy As New FormProperties
         Dim dummnyList As New List(Of FormProperties)
         ' The order of this list fixes the indexes used in the Select Case of the pre-filling
         ' constructor, so keep the two in step.
@@ -102,7 +101,6 @@ Public Class SearchItemRow
 
         InitializeComponent()
 
-        Dim dummy As New FormProperties
         Dim dummnyList As New List(Of FormProperties)
         ' Same order as the other property constructor; the index mapping below depends on it.
         dummnyList.Add(New FormProperties With {.Type = FormProperties.PropertyType.Status})

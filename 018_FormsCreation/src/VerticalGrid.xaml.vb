@@ -270,9 +270,8 @@ Public Class VerticalGrid
 
                         rowNoString = rowNoString.Remove(rowNoString.Length - 1)
                         Dim rowNo As Integer = CInt(Val(rowNoString))
-                        Dim rowNoObj As Object = rowNoString
 
-                        rows.Add(CInt(rowNoObj))
+                        rows.Add(CInt(rowNoString))
 
                         Dim idStringList As List(Of String) = New List(Of String)
                         idStringList.Add(singleRow.Value)
