@@ -160,16 +160,16 @@ Partial Public Class MainWindow
             ' includeColour flag is on, whatever the child holds.
             If item.child IsNot Nothing Then
                 Dim myArray As New JArray
-                For Each itmmm In item.child
+                For Each childOption In item.child
                     Dim childControl As New JObject
-                    childControl.Add(New JProperty("label", itmmm.label))
-                    childControl.Add(New JProperty("type", itmmm.type))
-                    childControl.Add(New JProperty("order", itmmm.order))
+                    childControl.Add(New JProperty("label", childOption.label))
+                    childControl.Add(New JProperty("type", childOption.type))
+                    childControl.Add(New JProperty("order", childOption.order))
                     If item.includeImages Then
-                        childControl.Add(New JProperty("image", itmmm.image))
+                        childControl.Add(New JProperty("image", childOption.image))
                     End If
                     If item.includeColour Then
-                        childControl.Add(New JProperty("colour", itmmm.colour))
+                        childControl.Add(New JProperty("colour", childOption.colour))
                     End If
                     myArray.Add(childControl)
                 Next
@@ -300,24 +300,24 @@ Partial Public Class MainWindow
             ' control with no option, gets option null.
             If item.option IsNot Nothing Then
                 If item.type = "grid" Then
-                    Dim kl As New ControlsClass.optionList
-                    kl = item.option
-                    Dim s1 As New JObject
-                    For Each itm In kl.grid_Rows
+                    Dim itemOptions As New ControlsClass.optionList
+                    itemOptions = item.option
+                    Dim optionJson As New JObject
+                    For Each itm In itemOptions.grid_Rows
                         Dim children_ As New JObject
                         children_.Add(New JProperty("title", itm.title))
                         children_.Add(New JProperty("name", itm.name))
                         option2.Add(children_)
                     Next
-                    s1.Add(New JProperty("grid_rows", option2))
-                    For Each q In kl.grid_Columns
-                        Dim child22 As New JObject
-                        child22.Add(New JProperty("title", q.title))
-                        child22.Add(New JProperty("name", q.name))
-                        optionGridColumns.Add(child22)
+                    optionJson.Add(New JProperty("grid_rows", option2))
+                    For Each q In itemOptions.grid_Columns
+                        Dim columnJson As New JObject
+                        columnJson.Add(New JProperty("title", q.title))
+                        columnJson.Add(New JProperty("name", q.name))
+                        optionGridColumns.Add(columnJson)
                     Next
-                    s1.Add(New JProperty("grid_columns", optionGridColumns))
-                    option1 = s1
+                    optionJson.Add(New JProperty("grid_columns", optionGridColumns))
+                    option1 = optionJson
                     control.Add(New JProperty("option", option1))
                 ElseIf item.type = "document" Then
                     ' The option must be a DocumentDetails here, otherwise CType throws
@@ -332,37 +332,37 @@ Partial Public Class MainWindow
                     ' Options are written as an object keyed by position rather than as an array,
                     ' so three options give keys "0", "1" and "2".
                     Dim index = 0
-                    Dim kl As New ControlsClass.OptionForLookupDDL
-                    kl = item.option
-                    Dim s1 As New JObject
-                    Dim shinyHideOption As New JObject
-                    For Each eb In kl.option
+                    Dim itemOptions As New ControlsClass.OptionForLookupDDL
+                    itemOptions = item.option
+                    Dim optionJson As New JObject
+                    Dim lookupOptions As New JObject
+                    For Each lookupOption In itemOptions.option
                         Dim hideObj As New JObject
                         Dim lookupVal As New ControlsClass.ListOfLookupObj
-                        lookupVal = eb
+                        lookupVal = lookupOption
                         hideObj.Add(New JProperty("info1", lookupVal.info1))
                         hideObj.Add(New JProperty("info2", lookupVal.info2))
                         hideObj.Add(New JProperty("info3", lookupVal.info3))
-                        shinyHideOption.Add(New JProperty(index.ToString, hideObj))
+                        lookupOptions.Add(New JProperty(index.ToString, hideObj))
                         index += 1
                     Next
-                    control.Add(New JProperty("option", shinyHideOption))
+                    control.Add(New JProperty("option", lookupOptions))
                 ElseIf item.type = "configurableGrid" Or item.type = "verticalGrid" Then
-                    Dim kl As ControlsClass.optionList = item.option
-                    Dim s1 As New JObject
-                    For Each itm In kl.grid_Rows
+                    Dim itemOptions As ControlsClass.optionList = item.option
+                    Dim optionJson As New JObject
+                    For Each itm In itemOptions.grid_Rows
                         Dim children_ As New JObject
                         children_.Add(New JProperty("title", itm.title))
                         children_.Add(New JProperty("name", itm.name))
                         option3.Add(children_)
                     Next
-                    s1.Add(New JProperty("grid_rows", option3))
-                    s1.Add(New JProperty("addRows", kl.addRows))
-                    s1.Add(New JProperty("preventDeleting", kl.preventDeleting))
+                    optionJson.Add(New JProperty("grid_rows", option3))
+                    optionJson.Add(New JProperty("addRows", itemOptions.addRows))
+                    optionJson.Add(New JProperty("preventDeleting", itemOptions.preventDeleting))
                     ' rowSum is true when at least one column is summed.
                     Dim isRowSum As Boolean = False
-                    For Each asdf In kl.grid_Columns
-                        If asdf.sum = True Then
+                    For Each gridColumn In itemOptions.grid_Columns
+                        If gridColumn.sum = True Then
                             isRowSum = True
                         End If
                     Next
@@ -371,72 +371,72 @@ Partial Public Class MainWindow
                     ' type. Refs and cloned ids therefore follow position, even past columns that
                     ' emit no ref.
                     Dim srNo = 0
-                    For Each q In kl.grid_Columns
-                        Dim child22 As New JObject
+                    For Each q In itemOptions.grid_Columns
+                        Dim columnJson As New JObject
                         If newID = 0 Then
-                            child22.Add(New JProperty("id", q.id))
+                            columnJson.Add(New JProperty("id", q.id))
 
                         Else
                             ' When cloning, each column id becomes the new control Id followed by
                             ' the 1-based column position as decimals. For example, Id 57 and the
                             ' third column give 57.3. As in GetNewColumnID, positions that are
                             ' multiples of ten are skipped, since 57.10 would equal 57.1.
-                            child22.Add(New JProperty("id", Double.Parse(String.Format("{0}.{1}", item.Id, srNo + 1 + srNo \ 9), Globalization.CultureInfo.InvariantCulture)))
+                            columnJson.Add(New JProperty("id", Double.Parse(String.Format("{0}.{1}", item.Id, srNo + 1 + srNo \ 9), Globalization.CultureInfo.InvariantCulture)))
                         End If
-                        child22.Add(New JProperty("title", q.title))
-                        child22.Add(New JProperty("name", q.name))
-                        child22.Add(New JProperty("type", q.type))
-                        child22.Add(New JProperty("required", q.required))
+                        columnJson.Add(New JProperty("title", q.title))
+                        columnJson.Add(New JProperty("name", q.name))
+                        columnJson.Add(New JProperty("type", q.type))
+                        columnJson.Add(New JProperty("required", q.required))
                         If q.imageCount > 0 Then
-                            child22.Add(New JProperty("numberOfImages", q.imageCount))
+                            columnJson.Add(New JProperty("numberOfImages", q.imageCount))
                         End If
                         Select Case q.type
                             Case "selectGroup"
                                 Dim option2_ As New JArray
                                 ' Column refs are letters derived from the position: 0 gives "A",
                                 ' 1 gives "B", and 25 gives "Z".
-                                child22.Add(New JProperty("ref", ColumnRef(srNo)))
+                                columnJson.Add(New JProperty("ref", ColumnRef(srNo)))
                                 If q.child IsNot Nothing Then
-                                    For Each itmmm In q.child
+                                    For Each childOption In q.child
                                         Dim childControl As New JObject
-                                        childControl.Add(New JProperty("label", itmmm.label))
-                                        childControl.Add(New JProperty("type", itmmm.type))
-                                        childControl.Add(New JProperty("order", itmmm.order))
+                                        childControl.Add(New JProperty("label", childOption.label))
+                                        childControl.Add(New JProperty("type", childOption.type))
+                                        childControl.Add(New JProperty("order", childOption.order))
                                         option2_.Add(childControl)
                                     Next
-                                    child22.Add(New JProperty("child", option2_))
+                                    columnJson.Add(New JProperty("child", option2_))
                                 End If
-                                child22.Add(New JProperty("option", optionEmpty))
+                                columnJson.Add(New JProperty("option", optionEmpty))
                             Case "date", "time"
-                                child22.Add(New JProperty("child", optionEmpty))
-                                child22.Add(New JProperty("option", optionEmpty))
+                                columnJson.Add(New JProperty("child", optionEmpty))
+                                columnJson.Add(New JProperty("option", optionEmpty))
                                 If q.type = "input" Then
-                                    child22.Add(New JProperty("rule", q.rule))
+                                    columnJson.Add(New JProperty("rule", q.rule))
                                 End If
-                                child22.Add(New JProperty("ref", ColumnRef(srNo)))
+                                columnJson.Add(New JProperty("ref", ColumnRef(srNo)))
                             Case "input"
-                                child22.Add(New JProperty("child", optionEmpty))
-                                child22.Add(New JProperty("option", optionEmpty))
-                                child22.Add(New JProperty("ref", ColumnRef(srNo)))
+                                columnJson.Add(New JProperty("child", optionEmpty))
+                                columnJson.Add(New JProperty("option", optionEmpty))
+                                columnJson.Add(New JProperty("ref", ColumnRef(srNo)))
                                 If q.type = "input" Then
                                     ' An input column's rule is left out when it is zero or less.
                                     ' Numeric, currency and datetimecalc columns always write
                                     ' theirs.
                                     If q.rule > 0 Then
-                                        child22.Add(New JProperty("rule", q.rule))
+                                        columnJson.Add(New JProperty("rule", q.rule))
                                     End If
                                 End If
-                                child22.Add(New JProperty("isReadOnly", q.isReadOnly))
+                                columnJson.Add(New JProperty("isReadOnly", q.isReadOnly))
                             Case "numeric"
-                                child22.Add(New JProperty("child", optionEmpty))
-                                child22.Add(New JProperty("option", optionEmpty))
-                                child22.Add(New JProperty("sum", q.sum))
-                                child22.Add(New JProperty("ref", ColumnRef(srNo)))
-                                child22.Add(New JProperty("hasFormula", q.hasFormula))
-                                child22.Add(New JProperty("formula", q.formula))
-                                child22.Add(New JProperty("rounded", q.rounded))
-                                child22.Add(New JProperty("rule", q.rule))
-                                child22.Add(New JProperty("isReadOnly", q.isReadOnly))
+                                columnJson.Add(New JProperty("child", optionEmpty))
+                                columnJson.Add(New JProperty("option", optionEmpty))
+                                columnJson.Add(New JProperty("sum", q.sum))
+                                columnJson.Add(New JProperty("ref", ColumnRef(srNo)))
+                                columnJson.Add(New JProperty("hasFormula", q.hasFormula))
+                                columnJson.Add(New JProperty("formula", q.formula))
+                                columnJson.Add(New JProperty("rounded", q.rounded))
+                                columnJson.Add(New JProperty("rule", q.rule))
+                                columnJson.Add(New JProperty("isReadOnly", q.isReadOnly))
 
                             Case "currency"
                                 ' Without a currency option the column gets no child key and a
@@ -446,66 +446,66 @@ Partial Public Class MainWindow
                                     Dim op As New ControlsClass.OptionGrid
                                     op = q.option
                                     currChild.Add(New JProperty("currency", op.currency))
-                                    child22.Add(New JProperty("child", optionEmpty))
-                                    child22.Add(New JProperty("option", currChild))
+                                    columnJson.Add(New JProperty("child", optionEmpty))
+                                    columnJson.Add(New JProperty("option", currChild))
                                 Else
-                                    child22.Add(New JProperty("option", optionEmpty))
+                                    columnJson.Add(New JProperty("option", optionEmpty))
                                 End If
-                                child22.Add(New JProperty("sum", q.sum))
-                                child22.Add(New JProperty("ref", ColumnRef(srNo)))
-                                child22.Add(New JProperty("hasFormula", q.hasFormula))
-                                child22.Add(New JProperty("formula", q.formula))
-                                child22.Add(New JProperty("rounded", q.rounded))
-                                child22.Add(New JProperty("rule", q.rule))
+                                columnJson.Add(New JProperty("sum", q.sum))
+                                columnJson.Add(New JProperty("ref", ColumnRef(srNo)))
+                                columnJson.Add(New JProperty("hasFormula", q.hasFormula))
+                                columnJson.Add(New JProperty("formula", q.formula))
+                                columnJson.Add(New JProperty("rounded", q.rounded))
+                                columnJson.Add(New JProperty("rule", q.rule))
                             Case "lookup"
-                                child22.Add(New JProperty("ref", ColumnRef(srNo)))
+                                columnJson.Add(New JProperty("ref", ColumnRef(srNo)))
                                 ' A lookup column with no option gets neither child nor option
                                 ' keys. An option whose inner list is Nothing gives an empty
                                 ' option object.
                                 If q.option IsNot Nothing Then
                                     Dim childArr As New JArray
                                     If q.child IsNot Nothing Then
-                                        For Each itmmm In q.child
+                                        For Each childOption In q.child
                                             Dim childControl As New JObject
-                                            childControl.Add(New JProperty("label", itmmm.label))
-                                            childControl.Add(New JProperty("type", itmmm.type))
-                                            childControl.Add(New JProperty("order", itmmm.order))
+                                            childControl.Add(New JProperty("label", childOption.label))
+                                            childControl.Add(New JProperty("type", childOption.type))
+                                            childControl.Add(New JProperty("order", childOption.order))
                                             childArr.Add(childControl)
                                         Next
-                                        child22.Add(New JProperty("child", childArr))
+                                        columnJson.Add(New JProperty("child", childArr))
                                     End If
-                                    Dim kt As New JObject
-                                    Dim dI = 0
+                                    Dim lookupOptions As New JObject
+                                    Dim lookupIndex = 0
                                     If q.option IsNot Nothing Then
                                         If q.option.option IsNot Nothing Then
                                             ' These are keyed by position like the lookupDropdown
                                             ' options: "0", "1", and so on.
-                                            For Each kk In q.option.option
+                                            For Each lookupOption In q.option.option
 
                                                 Dim hideObj As New JObject
                                                 Dim lookupVal As New ControlsClass.ListOfLookupObj
-                                                lookupVal = kk
+                                                lookupVal = lookupOption
                                                 hideObj.Add(New JProperty("info1", lookupVal.info1))
                                                 hideObj.Add(New JProperty("info2", lookupVal.info2))
                                                 hideObj.Add(New JProperty("info3", lookupVal.info3))
-                                                kt.Add(New JProperty(dI.ToString, hideObj))
-                                                dI += 1
+                                                lookupOptions.Add(New JProperty(lookupIndex.ToString, hideObj))
+                                                lookupIndex += 1
                                             Next
                                         End If
-                                        child22.Add(New JProperty("option", kt))
+                                        columnJson.Add(New JProperty("option", lookupOptions))
                                     End If
 
                                 End If
                             Case "datetimecalc"
-                                child22.Add(New JProperty("child", optionEmpty))
-                                child22.Add(New JProperty("option", optionEmpty))
-                                child22.Add(New JProperty("sum", q.sum))
-                                child22.Add(New JProperty("ref", ColumnRef(srNo)))
-                                child22.Add(New JProperty("hasFormula", q.hasFormula))
-                                child22.Add(New JProperty("formula", q.formula))
-                                child22.Add(New JProperty("output", q.output))
-                                child22.Add(New JProperty("rounded", q.rounded))
-                                child22.Add(New JProperty("rule", q.rule))
+                                columnJson.Add(New JProperty("child", optionEmpty))
+                                columnJson.Add(New JProperty("option", optionEmpty))
+                                columnJson.Add(New JProperty("sum", q.sum))
+                                columnJson.Add(New JProperty("ref", ColumnRef(srNo)))
+                                columnJson.Add(New JProperty("hasFormula", q.hasFormula))
+                                columnJson.Add(New JProperty("formula", q.formula))
+                                columnJson.Add(New JProperty("output", q.output))
+                                columnJson.Add(New JProperty("rounded", q.rounded))
+                                columnJson.Add(New JProperty("rule", q.rule))
                             Case "subform"
                                 Dim option4 As New JObject
                                 ' On the main form, a column id mapped in gridSubformIDs takes its
@@ -516,70 +516,70 @@ Partial Public Class MainWindow
                                     If Globals.gridSubformIDs.ContainsKey(q.id) Then
                                         Dim FC As Integer = 0
                                         If Globals.gridSubformIDs.TryGetValue(q.id, FC) Then
-                                            child22.Add(New JProperty("default_value", FC))
+                                            columnJson.Add(New JProperty("default_value", FC))
                                             option4.Add(New JProperty("tab_id", FC))
                                         Else
-                                            child22.Add(New JProperty("default_value", Globals.SubFid))
+                                            columnJson.Add(New JProperty("default_value", Globals.SubFid))
                                             option4.Add(New JProperty("tab_id", Globals.SubFid))
                                         End If
                                     Else
-                                        child22.Add(New JProperty("default_value", Globals.SubFid))
+                                        columnJson.Add(New JProperty("default_value", Globals.SubFid))
                                         option4.Add(New JProperty("tab_id", Globals.SubFid))
                                     End If
                                 Else
-                                    child22.Add(New JProperty("default_value", Globals.SubFid))
+                                    columnJson.Add(New JProperty("default_value", Globals.SubFid))
                                     option4.Add(New JProperty("tab_id", Globals.SubFid))
                                 End If
-                                child22.Add(New JProperty("option", option4))
+                                columnJson.Add(New JProperty("option", option4))
                             ' Observer columns carry only observableGridRow, with no ref, child or
                             ' option.
                             Case "observer"
-                                child22.Add(New JProperty("observableGridRow", q.observableGridRow))
+                                columnJson.Add(New JProperty("observableGridRow", q.observableGridRow))
                         End Select
-                        children.Add(child22)
+                        children.Add(columnJson)
                         srNo += 1
                     Next
-                    s1.Add(New JProperty("grid_columns", children))
-                    option1 = s1
+                    optionJson.Add(New JProperty("grid_columns", children))
+                    option1 = optionJson
                     control.Add(New JProperty("option", option1))
                 ElseIf item.type = "calculator" Then
-                    Dim s1 As New JObject
-                    Dim kl As New ControlsClass.Calc
-                    kl = item.option
-                    s1.Add(New JProperty("label1", kl.label1))
-                    s1.Add(New JProperty("label2", kl.label2))
-                    s1.Add(New JProperty("result_label", kl.result_label))
-                    s1.Add(New JProperty("operation", kl.operation))
+                    Dim optionJson As New JObject
+                    Dim itemOptions As New ControlsClass.Calc
+                    itemOptions = item.option
+                    optionJson.Add(New JProperty("label1", itemOptions.label1))
+                    optionJson.Add(New JProperty("label2", itemOptions.label2))
+                    optionJson.Add(New JProperty("result_label", itemOptions.result_label))
+                    optionJson.Add(New JProperty("operation", itemOptions.operation))
                     ' The rows are copied into listOfRules, which is created afresh for each
                     ' control.
-                    For Each noti In kl.rows
+                    For Each noti In itemOptions.rows
                         listOfRules.Add(noti)
                     Next
-                    s1.Add(New JProperty("rows", listOfRules))
-                    control.Add(New JProperty("option", s1))
+                    optionJson.Add(New JProperty("rows", listOfRules))
+                    control.Add(New JProperty("option", optionJson))
 
                 ElseIf item.type = "displaytext" Then
-                    Dim kl As ControlsClass.optionList
-                    kl = item.option
-                    Dim s1 As New JObject
+                    Dim itemOptions As ControlsClass.optionList
+                    itemOptions = item.option
+                    Dim optionJson As New JObject
                     ' accept is written as a string, not a boolean.
-                    s1.Add(New JProperty("accept", kl.accept.ToString))
-                    option1 = s1
+                    optionJson.Add(New JProperty("accept", itemOptions.accept.ToString))
+                    option1 = optionJson
                     control.Add(New JProperty("option", option1))
                 ElseIf item.type = "currency" Then
-                    Dim kl As ControlsClass.optionList
-                    kl = item.option
-                    Dim s1 As New JObject
-                    s1.Add(New JProperty("currency", kl.currency.ToString))
-                    s1.Add(New JProperty("changeCurr", kl.changeCurr))
-                    option1 = s1
+                    Dim itemOptions As ControlsClass.optionList
+                    itemOptions = item.option
+                    Dim optionJson As New JObject
+                    optionJson.Add(New JProperty("currency", itemOptions.currency.ToString))
+                    optionJson.Add(New JProperty("changeCurr", itemOptions.changeCurr))
+                    option1 = optionJson
                     control.Add(New JProperty("option", option1))
                 ElseIf item.type = "subform" Or item.type = "clonableSubform" Then
-                    Dim kl As New ControlsClass.optionList
-                    kl = item.option
-                    Dim s1 As New JObject
-                    s1.Add(New JProperty("tab_id", kl.tab_id))
-                    control.Add(New JProperty("option", s1))
+                    Dim itemOptions As New ControlsClass.optionList
+                    itemOptions = item.option
+                    Dim optionJson As New JObject
+                    optionJson.Add(New JProperty("tab_id", itemOptions.tab_id))
+                    control.Add(New JProperty("option", optionJson))
                 ElseIf item.type = "observer" Then
                     ' An observer control with an option writes observableGridRow instead of an
                     ' option key. With no option it gets option null and no observableGridRow.
@@ -606,39 +606,39 @@ Partial Public Class MainWindow
 
 
         Next
-        Dim ControlBuilder2 As New JObject
-        Dim ControlBuilder3 As New JObject
-        ControlBuilder2.Add(New JProperty("form_id", _formDetails.form_id.ToString))
-        ControlBuilder2.Add(New JProperty("form_parent_id", _formDetails.form_parent_id.ToString))
-        ControlBuilder2.Add(New JProperty("label", _formDetails.label))
-        ControlBuilder2.Add(New JProperty("type", "form"))
+        Dim formJson As New JObject
+        Dim emptyFormFields As New JObject
+        formJson.Add(New JProperty("form_id", _formDetails.form_id.ToString))
+        formJson.Add(New JProperty("form_parent_id", _formDetails.form_parent_id.ToString))
+        formJson.Add(New JProperty("label", _formDetails.label))
+        formJson.Add(New JProperty("type", "form"))
         If _tag IsNot Nothing Then
-            ControlBuilder2.Add(New JProperty("tag", _tag))
+            formJson.Add(New JProperty("tag", _tag))
         End If
 
         If Me.FormProperties.FormCycler Then
-            ControlBuilder2.Add(New JProperty("cycle", Me.FormProperties.FormCycler))
+            formJson.Add(New JProperty("cycle", Me.FormProperties.FormCycler))
         End If
         If Me.FormProperties.LockScrolling Then
-            ControlBuilder2.Add(New JProperty("lockScrolling", Me.FormProperties.LockScrolling))
+            formJson.Add(New JProperty("lockScrolling", Me.FormProperties.LockScrolling))
         End If
         If Me.FormProperties.SubmissionLock Then
-            ControlBuilder2.Add(New JProperty("submissionLock", Me.FormProperties.SubmissionLock))
+            formJson.Add(New JProperty("submissionLock", Me.FormProperties.SubmissionLock))
         End If
         If ControlBuilder IsNot Nothing Then
-            ControlBuilder2.Add(New JProperty("form_fields", ControlBuilder))
+            formJson.Add(New JProperty("form_fields", ControlBuilder))
 
         Else
-            ControlBuilder2.Add(New JProperty("form_fields", ControlBuilder3))
+            formJson.Add(New JProperty("form_fields", emptyFormFields))
 
         End If
         ' languages is added only when set, and it comes after form_fields.
         If _languageJson IsNot Nothing Then
-            ControlBuilder2.Add("languages", _languageJson)
+            formJson.Add("languages", _languageJson)
         End If
         ' Conditional logic works on the serialized text. The whole form is therefore serialized
         ' first and replaced by result.Json on success.
-        Dim json = JsonConvert.SerializeObject(ControlBuilder2)
+        Dim json = JsonConvert.SerializeObject(formJson)
 
         Dim result As New ReturnConditionalResult
         Try

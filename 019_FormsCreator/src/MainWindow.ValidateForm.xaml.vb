@@ -196,8 +196,8 @@ Partial Public Class MainWindow
                 Next
                 If props.DefaultCombo.SelectedItem IsNot Nothing Then c.default_value = CStr(props.DefaultCombo.SelectedItem)
             Case "currency"
-                Dim kl As New ControlsClass.optionList With {.currency = getCurrency(Setting(Function() CInt(props.CurrencyCombo.SelectedIndex), 0)), .changeCurr = Setting(Function() props.UserCurrSelectCheckBox.IsChecked = True, False)}
-                c.option = kl
+                Dim itemOptions As New ControlsClass.optionList With {.currency = getCurrency(Setting(Function() CInt(props.CurrencyCombo.SelectedIndex), 0)), .changeCurr = Setting(Function() props.UserCurrSelectCheckBox.IsChecked = True, False)}
+                c.option = itemOptions
                 c.rule = Setting(Function() CInt(props.DecimalNumericUpDown.Value), 0)
                 c.hasDefault = Setting(Function() props.IncludeDefault.IsChecked = True, False)
                 If c.hasDefault Then c.default_value = Setting(Function() CStr(props.DefaultTextBox.Value), Nothing)
