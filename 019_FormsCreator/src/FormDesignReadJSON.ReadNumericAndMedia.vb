@@ -161,10 +161,10 @@ Partial Public Class FormDesignReadJSON
         DispTextCtrl.MyProperties.DefaultTextBox.Text = itm.Value("default_value")
         For Each option1 As Newtonsoft.Json.Linq.JProperty In itm.Value("option")
             If (option1.Name = "accept") Then
-                Dim ss As String = option1.Value.ToString
+                Dim acceptValue As String = option1.Value.ToString
                 ' The comparison is case-sensitive. A JSON boolean true prints as "True" and
                 ' matches, but the string "true" does not, so it unchecks the box.
-                If (ss = "True") Then
+                If (acceptValue = "True") Then
                     DispTextCtrl.MyProperties.AcceptCheckBox.IsChecked = True
                 Else
                     DispTextCtrl.MyProperties.AcceptCheckBox.IsChecked = False

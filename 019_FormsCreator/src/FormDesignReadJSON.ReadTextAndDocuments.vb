@@ -21,55 +21,55 @@ Partial Public Class FormDesignReadJSON
 		' The flag is raised only while the constructor runs and is lowered straight after, so
 		' controls built anywhere else see it as False.
 		Globals.isStandardSelectDropdown = True
-		Dim controlSe = New StandardSelectionBoxControl(controlStackPanel)
-		controlSe.ForLanguages = forLanguages
+		Dim newControl = New StandardSelectionBoxControl(controlStackPanel)
+		newControl.ForLanguages = forLanguages
 		Globals.isStandardSelectDropdown = False
 
-		SetUserPermissions(controlSe.MyProperties.UserGroups, itm)
-		controlSe.Label.Text = itm.Value("label")
+		SetUserPermissions(newControl.MyProperties.UserGroups, itm)
+		newControl.Label.Text = itm.Value("label")
 		If (isForTemplateImport) Then
-			controlSe.ElementId = GetNewID(controlStackPanel)
+			newControl.ElementId = GetNewID(controlStackPanel)
 		Else
-			controlSe.ElementId = itm.Name
+			newControl.ElementId = itm.Name
 		End If
 
 		' ToString on a missing key throws, so every stored field must carry "required" and
 		' "security".
-		controlSe.MyProperties.RequiredCheckBox.IsChecked = GetRequiredValue(itm.First("required").ToString())
-		controlSe.MyProperties.SecurityCheckBox.IsChecked = GetSecurityValue(itm.First("security").ToString())
+		newControl.MyProperties.RequiredCheckBox.IsChecked = GetRequiredValue(itm.First("required").ToString())
+		newControl.MyProperties.SecurityCheckBox.IsChecked = GetSecurityValue(itm.First("security").ToString())
 		If itm.First("bulkCopy") IsNot Nothing Then
-			controlSe.MyProperties.BulkCopyCheckBox.IsChecked = itm.First("bulkCopy")
+			newControl.MyProperties.BulkCopyCheckBox.IsChecked = itm.First("bulkCopy")
 		End If
 
 		' With no "Conditional" key, conditional hide defaults to on. An explicit
 		' "ConditionalHide" below runs after this and wins.
 		If itm.First("Conditional") Is Nothing Then
-			controlSe.MyProperties.ChkConditionalHide.IsChecked = True
+			newControl.MyProperties.ChkConditionalHide.IsChecked = True
 		End If
 
 		If itm.First("ConditionalHide") IsNot Nothing Then
-			controlSe.MyProperties.ChkConditionalHide.IsChecked = itm.First("ConditionalHide")
+			newControl.MyProperties.ChkConditionalHide.IsChecked = itm.First("ConditionalHide")
 		End If
 
 		If itm.First("defaultVisibility") IsNot Nothing Then
-			controlSe.MyProperties.ShowByDefaultCheckBox.IsChecked = GetHideControlValue(itm.First("defaultVisibility").ToString())
+			newControl.MyProperties.ShowByDefaultCheckBox.IsChecked = GetHideControlValue(itm.First("defaultVisibility").ToString())
 		End If
 		If itm.First("DefaultHide") IsNot Nothing Then
-			controlSe.MyProperties.HideCheckBox.IsChecked = CBool(itm.First("DefaultHide").ToString())
+			newControl.MyProperties.HideCheckBox.IsChecked = CBool(itm.First("DefaultHide").ToString())
 		End If
 		' Only the presence of the key is checked; "includeIfHidden": false still ticks the box.
-		controlSe.MyProperties.IncludeIfNotVisible.IsChecked = (Not itm.First("includeIfHidden") Is Nothing)
+		newControl.MyProperties.IncludeIfNotVisible.IsChecked = (Not itm.First("includeIfHidden") Is Nothing)
 		If Not itm.First("tooltip") Is Nothing Then
-			controlSe.MyProperties.MyTooltip.ToolTipCheckBox.IsChecked = True
-			controlSe.MyProperties.MyTooltip.txtTooltip.Text = itm.First("tooltip").ToString()
+			newControl.MyProperties.MyTooltip.ToolTipCheckBox.IsChecked = True
+			newControl.MyProperties.MyTooltip.txtTooltip.Text = itm.First("tooltip").ToString()
 		End If
 
 		If Not (itm.Value("rule") Is Nothing) Then
-			controlSe.MyProperties.LengthNumericUpDown.Value = itm.Value("rule")
+			newControl.MyProperties.LengthNumericUpDown.Value = itm.Value("rule")
 			' The length option is ticked only for a positive rule, so a stored rule of 0 leaves
 			' it off.
-			If (controlSe.MyProperties.LengthNumericUpDown.Value > 0) Then
-				controlSe.MyProperties.LengthOption.IsChecked = True
+			If (newControl.MyProperties.LengthNumericUpDown.Value > 0) Then
+				newControl.MyProperties.LengthOption.IsChecked = True
 			End If
 		End If
 
@@ -80,14 +80,14 @@ Partial Public Class FormDesignReadJSON
 			If (CStr(element.Property("type").Value) = "select") Then
 				' Raising the row count must add a row to RowsStackPanel, because Children(idx) is
 				' cast on the next line. Without that new row the index is out of range.
-				controlSe.MyProperties.RowsNumericUpDown.Value += 1
-				CType(controlSe.MyProperties.RowsStackPanel.Children(idx), SingleSelectionItem).SelectionTextBox.Text = element.Property("label").Value
+				newControl.MyProperties.RowsNumericUpDown.Value += 1
+				CType(newControl.MyProperties.RowsStackPanel.Children(idx), SingleSelectionItem).SelectionTextBox.Text = element.Property("label").Value
 				' The default is matched by label text. For children "A", "B" and a default of
 				' "B", SelectedIndex becomes 1. If two labels match, the later one wins. An empty
 				' default selects nothing.
 				If (Not itm.Value("default_value") Is Nothing) AndAlso (Not String.IsNullOrEmpty(itm.Value("default_value").ToString())) AndAlso
 						itm.Value("default_value").ToString() = element.Property("label").Value Then
-					controlSe.MyProperties.DefaultCombo.SelectedIndex = idx
+					newControl.MyProperties.DefaultCombo.SelectedIndex = idx
 				End If
 				idx = idx + 1
 			End If
@@ -95,256 +95,256 @@ Partial Public Class FormDesignReadJSON
 		' Turning off hit testing on the properties panel blocks mouse edits while still showing
 		' the loaded values.
 		If (isEditingDisabled) Then
-			controlSe.MyProperties.IsHitTestVisible = False
+			newControl.MyProperties.IsHitTestVisible = False
 		End If
 		' The item is added only after it is fully set up, so the list never holds a half-filled
 		' control.
-		controlStackPanel.Items.Add(New Telerik.Windows.Controls.RadListBoxItem() With {.Content = controlSe})
+		controlStackPanel.Items.Add(New Telerik.Windows.Controls.RadListBoxItem() With {.Content = newControl})
 	End Sub
 	''' <summary>
 	''' Builds a document control. "option" must be an object holding "id", "name" and
 	''' "description", or the reads below throw.
 	''' </summary>
 	Private Sub readDocument(ByVal itm As JProperty, ByRef controlStackPanel As Telerik.Windows.Controls.RadListBox, ByVal forLanguages As Boolean, isEditingDisabled As Boolean)
-		Dim controlSe = New DocumentItem(controlStackPanel)
-		controlSe.ForLanguages = forLanguages
+		Dim newControl = New DocumentItem(controlStackPanel)
+		newControl.ForLanguages = forLanguages
 
-		SetUserPermissions(controlSe.MyProperties.UserGroups, itm)
-		controlSe.Label.Text = itm.Value("label")
+		SetUserPermissions(newControl.MyProperties.UserGroups, itm)
+		newControl.Label.Text = itm.Value("label")
 		If (isForTemplateImport) Then
-			controlSe.ElementId = GetNewID(controlStackPanel)
+			newControl.ElementId = GetNewID(controlStackPanel)
 		Else
-			controlSe.ElementId = itm.Name
+			newControl.ElementId = itm.Name
 		End If
 
-		controlSe.MyProperties.RequiredCheckBox.IsChecked = GetRequiredValue(itm.First("required").ToString())
-		controlSe.MyProperties.SecurityCheckBox.IsChecked = GetSecurityValue(itm.First("security").ToString())
+		newControl.MyProperties.RequiredCheckBox.IsChecked = GetRequiredValue(itm.First("required").ToString())
+		newControl.MyProperties.SecurityCheckBox.IsChecked = GetSecurityValue(itm.First("security").ToString())
 
 		If itm.First("DefaultHide") IsNot Nothing Then
-			controlSe.MyProperties.HideCheckBox.IsChecked = CBool(itm.First("DefaultHide").ToString())
+			newControl.MyProperties.HideCheckBox.IsChecked = CBool(itm.First("DefaultHide").ToString())
 		End If
 		If Not itm.First("tooltip") Is Nothing Then
-			controlSe.MyProperties.MyTooltip.ToolTipCheckBox.IsChecked = True
-			controlSe.MyProperties.MyTooltip.txtTooltip.Text = itm.First("tooltip").ToString()
+			newControl.MyProperties.MyTooltip.ToolTipCheckBox.IsChecked = True
+			newControl.MyProperties.MyTooltip.txtTooltip.Text = itm.First("tooltip").ToString()
 		End If
 		Dim option1 = CType(itm.First("option"), JObject)
 		' The id is read as text and converted, so "42" and 42 both give 42. Text that is not a
 		' number throws.
-		controlSe.MyProperties.DocumentId = CInt(option1("id").ToString())
-		controlSe.MyProperties.DocumentName = option1("name").ToString()
-		controlSe.DocumentName = option1("name").ToString()
-		controlSe.MyProperties.DocumentNameBlock.Text = controlSe.DocumentName
-		controlSe.MyProperties.DefaultTextBox.Text = option1("description").ToString()
+		newControl.MyProperties.DocumentId = CInt(option1("id").ToString())
+		newControl.MyProperties.DocumentName = option1("name").ToString()
+		newControl.DocumentName = option1("name").ToString()
+		newControl.MyProperties.DocumentNameBlock.Text = newControl.DocumentName
+		newControl.MyProperties.DefaultTextBox.Text = option1("description").ToString()
 
 		If (isEditingDisabled) Then
-			controlSe.MyProperties.IsHitTestVisible = False
+			newControl.MyProperties.IsHitTestVisible = False
 		End If
-		controlStackPanel.Items.Add(New Telerik.Windows.Controls.RadListBoxItem() With {.Content = controlSe})
+		controlStackPanel.Items.Add(New Telerik.Windows.Controls.RadListBoxItem() With {.Content = newControl})
 	End Sub
 	Private Sub readDocumentUpload(ByVal itm As JProperty, ByRef controlStackPanel As Telerik.Windows.Controls.RadListBox, ByVal forLanguages As Boolean, isEditingDisabled As Boolean)
-		Dim controlSe = New DocumentUpload(controlStackPanel)
-		controlSe.ForLanguages = forLanguages
+		Dim newControl = New DocumentUpload(controlStackPanel)
+		newControl.ForLanguages = forLanguages
 
-		SetUserPermissions(controlSe.MyProperties.UserGroups, itm)
-		controlSe.Label.Text = itm.Value("label")
+		SetUserPermissions(newControl.MyProperties.UserGroups, itm)
+		newControl.Label.Text = itm.Value("label")
 		If (isForTemplateImport) Then
-			controlSe.ElementId = GetNewID(controlStackPanel)
+			newControl.ElementId = GetNewID(controlStackPanel)
 		Else
-			controlSe.ElementId = itm.Name
+			newControl.ElementId = itm.Name
 		End If
 
-		controlSe.MyProperties.RequiredCheckBox.IsChecked = GetRequiredValue(itm.First("required").ToString())
-		controlSe.MyProperties.SecurityCheckBox.IsChecked = GetSecurityValue(itm.First("security").ToString())
+		newControl.MyProperties.RequiredCheckBox.IsChecked = GetRequiredValue(itm.First("required").ToString())
+		newControl.MyProperties.SecurityCheckBox.IsChecked = GetSecurityValue(itm.First("security").ToString())
 		If itm.First("bulkCopy") IsNot Nothing Then
-			controlSe.MyProperties.BulkCopyCheckBox.IsChecked = itm.First("bulkCopy")
+			newControl.MyProperties.BulkCopyCheckBox.IsChecked = itm.First("bulkCopy")
 		End If
 		If itm.First("defaultVisibility") IsNot Nothing Then
-			controlSe.MyProperties.ShowByDefaultCheckBox.IsChecked = GetHideControlValue(itm.First("defaultVisibility").ToString())
+			newControl.MyProperties.ShowByDefaultCheckBox.IsChecked = GetHideControlValue(itm.First("defaultVisibility").ToString())
 		End If
 		If itm.First("DefaultHide") IsNot Nothing Then
-			controlSe.MyProperties.HideCheckBox.IsChecked = CBool(itm.First("DefaultHide").ToString())
+			newControl.MyProperties.HideCheckBox.IsChecked = CBool(itm.First("DefaultHide").ToString())
 		End If
 		If Not itm.First("tooltip") Is Nothing Then
-			controlSe.MyProperties.MyTooltip.ToolTipCheckBox.IsChecked = True
-			controlSe.MyProperties.MyTooltip.txtTooltip.Text = itm.First("tooltip").ToString()
+			newControl.MyProperties.MyTooltip.ToolTipCheckBox.IsChecked = True
+			newControl.MyProperties.MyTooltip.txtTooltip.Text = itm.First("tooltip").ToString()
 		End If
 
 		' A missing "default_value" leaves the text box holding Nothing.
-		controlSe.MyProperties.DefaultTextBox.Text = itm.Value("default_value")
+		newControl.MyProperties.DefaultTextBox.Text = itm.Value("default_value")
 		If (isEditingDisabled) Then
-			controlSe.MyProperties.IsHitTestVisible = False
+			newControl.MyProperties.IsHitTestVisible = False
 		End If
-		controlStackPanel.Items.Add(New Telerik.Windows.Controls.RadListBoxItem() With {.Content = controlSe})
+		controlStackPanel.Items.Add(New Telerik.Windows.Controls.RadListBoxItem() With {.Content = newControl})
 	End Sub
 	Private Sub readAddress(ByVal itm As JProperty, ByRef controlStackPanel As Telerik.Windows.Controls.RadListBox, ByVal forLanguages As Boolean, isEditingDisabled As Boolean)
-		Dim controlSe = New AddressControl(controlStackPanel)
-		controlSe.ForLanguages = forLanguages
+		Dim newControl = New AddressControl(controlStackPanel)
+		newControl.ForLanguages = forLanguages
 
-		SetUserPermissions(controlSe.MyProperties.UserGroups, itm)
-		controlSe.Label.Text = itm.Value("label")
+		SetUserPermissions(newControl.MyProperties.UserGroups, itm)
+		newControl.Label.Text = itm.Value("label")
 		If (isForTemplateImport) Then
-			controlSe.ElementId = GetNewID(controlStackPanel)
+			newControl.ElementId = GetNewID(controlStackPanel)
 		Else
-			controlSe.ElementId = itm.Name
+			newControl.ElementId = itm.Name
 		End If
 
-		controlSe.MyProperties.RequiredCheckBox.IsChecked = GetRequiredValue(itm.First("required").ToString())
-		controlSe.MyProperties.SecurityCheckBox.IsChecked = GetSecurityValue(itm.First("security").ToString())
+		newControl.MyProperties.RequiredCheckBox.IsChecked = GetRequiredValue(itm.First("required").ToString())
+		newControl.MyProperties.SecurityCheckBox.IsChecked = GetSecurityValue(itm.First("security").ToString())
 		If itm.First("bulkCopy") IsNot Nothing Then
-			controlSe.MyProperties.BulkCopyCheckBox.IsChecked = itm.First("bulkCopy")
+			newControl.MyProperties.BulkCopyCheckBox.IsChecked = itm.First("bulkCopy")
 		End If
 		If itm.First("defaultVisibility") IsNot Nothing Then
-			controlSe.MyProperties.ShowByDefaultCheckBox.IsChecked = GetHideControlValue(itm.First("defaultVisibility").ToString())
+			newControl.MyProperties.ShowByDefaultCheckBox.IsChecked = GetHideControlValue(itm.First("defaultVisibility").ToString())
 		End If
 		If itm.First("DefaultHide") IsNot Nothing Then
-			controlSe.MyProperties.HideCheckBox.IsChecked = CBool(itm.First("DefaultHide").ToString())
+			newControl.MyProperties.HideCheckBox.IsChecked = CBool(itm.First("DefaultHide").ToString())
 		End If
-		controlSe.MyProperties.IncludeIfNotVisible.IsChecked = (Not itm.First("includeIfHidden") Is Nothing)
+		newControl.MyProperties.IncludeIfNotVisible.IsChecked = (Not itm.First("includeIfHidden") Is Nothing)
 		If Not itm.First("tooltip") Is Nothing Then
-			controlSe.MyProperties.MyTooltip.ToolTipCheckBox.IsChecked = True
-			controlSe.MyProperties.MyTooltip.txtTooltip.Text = itm.First("tooltip").ToString()
+			newControl.MyProperties.MyTooltip.ToolTipCheckBox.IsChecked = True
+			newControl.MyProperties.MyTooltip.txtTooltip.Text = itm.First("tooltip").ToString()
 		End If
 
-		controlSe.MyProperties.DefaultTextBox.Text = itm.Value("default_value")
+		newControl.MyProperties.DefaultTextBox.Text = itm.Value("default_value")
 		If (isEditingDisabled) Then
-			controlSe.MyProperties.IsHitTestVisible = False
+			newControl.MyProperties.IsHitTestVisible = False
 		End If
-		controlStackPanel.Items.Add(New Telerik.Windows.Controls.RadListBoxItem() With {.Content = controlSe})
+		controlStackPanel.Items.Add(New Telerik.Windows.Controls.RadListBoxItem() With {.Content = newControl})
 	End Sub
 	Private Sub readTextArea(ByVal itm As JProperty, ByRef controlStackPanel As Telerik.Windows.Controls.RadListBox, ByVal forLanguages As Boolean, isEditingDisabled As Boolean)
-		Dim controlSe = New TextAreaControl(controlStackPanel)
-		controlSe.ForLanguages = forLanguages
+		Dim newControl = New TextAreaControl(controlStackPanel)
+		newControl.ForLanguages = forLanguages
 
-		SetUserPermissions(controlSe.MyProperties.UserGroups, itm)
-		controlSe.Label.Text = itm.Value("label")
+		SetUserPermissions(newControl.MyProperties.UserGroups, itm)
+		newControl.Label.Text = itm.Value("label")
 		If (isForTemplateImport) Then
-			controlSe.ElementId = GetNewID(controlStackPanel)
+			newControl.ElementId = GetNewID(controlStackPanel)
 		Else
-			controlSe.ElementId = itm.Name
+			newControl.ElementId = itm.Name
 		End If
 
-		controlSe.MyProperties.RequiredCheckBox.IsChecked = GetRequiredValue(itm.First("required").ToString())
-		controlSe.MyProperties.SecurityCheckBox.IsChecked = GetSecurityValue(itm.First("security").ToString())
+		newControl.MyProperties.RequiredCheckBox.IsChecked = GetRequiredValue(itm.First("required").ToString())
+		newControl.MyProperties.SecurityCheckBox.IsChecked = GetSecurityValue(itm.First("security").ToString())
 		If itm.First("bulkCopy") IsNot Nothing Then
-			controlSe.MyProperties.BulkCopyCheckBox.IsChecked = itm.First("bulkCopy")
+			newControl.MyProperties.BulkCopyCheckBox.IsChecked = itm.First("bulkCopy")
 		End If
 		If itm.First("defaultVisibility") IsNot Nothing Then
-			controlSe.MyProperties.ShowByDefaultCheckBox.IsChecked = GetHideControlValue(itm.First("defaultVisibility").ToString())
+			newControl.MyProperties.ShowByDefaultCheckBox.IsChecked = GetHideControlValue(itm.First("defaultVisibility").ToString())
 		End If
 		If itm.First("DefaultHide") IsNot Nothing Then
-			controlSe.MyProperties.HideCheckBox.IsChecked = CBool(itm.First("DefaultHide").ToString())
+			newControl.MyProperties.HideCheckBox.IsChecked = CBool(itm.First("DefaultHide").ToString())
 		End If
 		' Presence of the key alone turns this on; its value is never read.
 		If itm.First("clearAfterSubmission") IsNot Nothing Then
-			controlSe.MyProperties.ChkEmptyAfterHistoryGrab.IsChecked = True
+			newControl.MyProperties.ChkEmptyAfterHistoryGrab.IsChecked = True
 		End If
-		controlSe.MyProperties.IncludeIfNotVisible.IsChecked = (Not itm.First("includeIfHidden") Is Nothing)
+		newControl.MyProperties.IncludeIfNotVisible.IsChecked = (Not itm.First("includeIfHidden") Is Nothing)
 		If Not itm.First("tooltip") Is Nothing Then
-			controlSe.MyProperties.MyTooltip.ToolTipCheckBox.IsChecked = True
-			controlSe.MyProperties.MyTooltip.txtTooltip.Text = itm.First("tooltip").ToString()
+			newControl.MyProperties.MyTooltip.ToolTipCheckBox.IsChecked = True
+			newControl.MyProperties.MyTooltip.txtTooltip.Text = itm.First("tooltip").ToString()
 		End If
 
-		controlSe.MyProperties.DefaultTextBox.Text = itm.Value("default_value")
+		newControl.MyProperties.DefaultTextBox.Text = itm.Value("default_value")
 		If itm.First("isReadOnly") IsNot Nothing Then
-			controlSe.MyProperties.IsReadOnlyCheckBox.IsChecked = itm.First("isReadOnly")
+			newControl.MyProperties.IsReadOnlyCheckBox.IsChecked = itm.First("isReadOnly")
 		End If
 		If (isEditingDisabled) Then
-			controlSe.MyProperties.IsHitTestVisible = False
+			newControl.MyProperties.IsHitTestVisible = False
 		End If
-		controlStackPanel.Items.Add(New Telerik.Windows.Controls.RadListBoxItem() With {.Content = controlSe})
+		controlStackPanel.Items.Add(New Telerik.Windows.Controls.RadListBoxItem() With {.Content = newControl})
 	End Sub
 	''' <summary>
 	''' Builds a text-input control, the one with the most options: GPS, barcode, user ID, metadata,
 	''' and input validation.
 	''' </summary>
 	Private Sub readInput(ByVal itm As JProperty, ByRef controlStackPanel As Telerik.Windows.Controls.RadListBox, ByVal forLanguages As Boolean, isEditingDisabled As Boolean)
-		Dim controlSe = New TextBoxControl(controlStackPanel)
-		controlSe.ForLanguages = forLanguages
+		Dim newControl = New TextBoxControl(controlStackPanel)
+		newControl.ForLanguages = forLanguages
 
-		SetUserPermissions(controlSe.MyProperties.UserGroups, itm)
+		SetUserPermissions(newControl.MyProperties.UserGroups, itm)
 		If (isEditingDisabled) Then
-			controlSe.MyProperties.IsHitTestVisible = False
+			newControl.MyProperties.IsHitTestVisible = False
 		End If
 
-		controlSe.Label.Text = itm.Value("label")
+		newControl.Label.Text = itm.Value("label")
 		If (isForTemplateImport) Then
-			controlSe.ElementId = GetNewID(controlStackPanel)
+			newControl.ElementId = GetNewID(controlStackPanel)
 		Else
-			controlSe.ElementId = itm.Name
+			newControl.ElementId = itm.Name
 		End If
 
-		controlSe.MyProperties.RequiredCheckBox.IsChecked = GetRequiredValue(itm.First("required").ToString())
-		controlSe.MyProperties.SecurityCheckBox.IsChecked = GetSecurityValue(itm.First("security").ToString())
+		newControl.MyProperties.RequiredCheckBox.IsChecked = GetRequiredValue(itm.First("required").ToString())
+		newControl.MyProperties.SecurityCheckBox.IsChecked = GetSecurityValue(itm.First("security").ToString())
 		If itm.First("bulkCopy") IsNot Nothing Then
-			controlSe.MyProperties.BulkCopyCheckBox.IsChecked = itm.First("bulkCopy")
+			newControl.MyProperties.BulkCopyCheckBox.IsChecked = itm.First("bulkCopy")
 		End If
 		If itm.First("defaultVisibility") IsNot Nothing Then
-			controlSe.MyProperties.ShowByDefaultCheckBox.IsChecked = GetHideControlValue(itm.First("defaultVisibility").ToString())
+			newControl.MyProperties.ShowByDefaultCheckBox.IsChecked = GetHideControlValue(itm.First("defaultVisibility").ToString())
 		End If
 		If itm.First("DefaultHide") IsNot Nothing Then
-			controlSe.MyProperties.HideCheckBox.IsChecked = CBool(itm.First("DefaultHide").ToString())
+			newControl.MyProperties.HideCheckBox.IsChecked = CBool(itm.First("DefaultHide").ToString())
 		End If
 		If itm.First("UserID") IsNot Nothing Then
-			controlSe.MyProperties.UserIdCheckBox.IsChecked = CBool(itm.First("UserID").ToString())
+			newControl.MyProperties.UserIdCheckBox.IsChecked = CBool(itm.First("UserID").ToString())
 		End If
 		If itm.First("ShowFilledFormID") IsNot Nothing Then
-			controlSe.MyProperties.FilledFormIDCheckBox.IsChecked = CBool(itm.First("ShowFilledFormID").ToString())
+			newControl.MyProperties.FilledFormIDCheckBox.IsChecked = CBool(itm.First("ShowFilledFormID").ToString())
 		End If
 		If itm.First("ShowGps") IsNot Nothing Then
-			controlSe.MyProperties.ChkGps.IsChecked = itm.First("ShowGps")
+			newControl.MyProperties.ChkGps.IsChecked = itm.First("ShowGps")
 		End If
 		If itm.First("clearAfterSubmission") IsNot Nothing Then
-			controlSe.MyProperties.ChkEmptyAfterHistoryGrab.IsChecked = True
+			newControl.MyProperties.ChkEmptyAfterHistoryGrab.IsChecked = True
 		End If
-		controlSe.MyProperties.IncludeIfNotVisible.IsChecked = (Not itm.First("includeIfHidden") Is Nothing)
-		controlSe.MyProperties.ChkBarcode.IsChecked = (Not itm.First("isBarcode") Is Nothing)
+		newControl.MyProperties.IncludeIfNotVisible.IsChecked = (Not itm.First("includeIfHidden") Is Nothing)
+		newControl.MyProperties.ChkBarcode.IsChecked = (Not itm.First("isBarcode") Is Nothing)
 		If Not itm.First("tooltip") Is Nothing Then
-			controlSe.MyProperties.MyTooltip.ToolTipCheckBox.IsChecked = True
-			controlSe.MyProperties.MyTooltip.txtTooltip.Text = itm.First("tooltip").ToString()
+			newControl.MyProperties.MyTooltip.ToolTipCheckBox.IsChecked = True
+			newControl.MyProperties.MyTooltip.txtTooltip.Text = itm.First("tooltip").ToString()
 		End If
 		If itm.First("MetaDataItem") IsNot Nothing Then
 			' The key may be present with a JSON null, which leaves the metadata box unticked. A
 			' non-scalar value fails the DirectCast.
 			If DirectCast(itm.Value("MetaDataItem"), JValue).Value IsNot Nothing Then
-				controlSe.MyProperties.MetaDataCheckBox.IsChecked = True
-				controlSe.MyProperties.MetaDataText.Text = itm.First("MetaDataItem")
+				newControl.MyProperties.MetaDataCheckBox.IsChecked = True
+				newControl.MyProperties.MetaDataText.Text = itm.First("MetaDataItem")
 			End If
 		End If
 		If itm.First("MetaDataBackItem") IsNot Nothing Then
 			If DirectCast(itm.Value("MetaDataBackItem"), JValue).Value IsNot Nothing Then
-				controlSe.MyProperties.MetaDataBackCheckBox.IsChecked = True
-				controlSe.MyProperties.MetaDataBackText.Text = itm.First("MetaDataBackItem")
+				newControl.MyProperties.MetaDataBackCheckBox.IsChecked = True
+				newControl.MyProperties.MetaDataBackText.Text = itm.First("MetaDataBackItem")
 			End If
 		End If
 		If itm.First("Conditional") Is Nothing Then
-			controlSe.MyProperties.ChkConditionalHide.IsChecked = True
+			newControl.MyProperties.ChkConditionalHide.IsChecked = True
 		End If
 		If itm.First("ConditionalHide") IsNot Nothing Then
-			controlSe.MyProperties.ChkConditionalHide.IsChecked = itm.First("ConditionalHide")
+			newControl.MyProperties.ChkConditionalHide.IsChecked = itm.First("ConditionalHide")
 		End If
 
-		controlSe.MyProperties.DefaultTextBox.Text = itm.Value("default_value")
+		newControl.MyProperties.DefaultTextBox.Text = itm.Value("default_value")
 		If Not (itm.Value("rule") Is Nothing) Then
-			controlSe.MyProperties.LengthNumericUpDown.Value = itm.Value("rule")
+			newControl.MyProperties.LengthNumericUpDown.Value = itm.Value("rule")
 		End If
 
 		' This runs even when no "rule" was stored, so it tests whatever starting value the
 		' control had.
-		If (controlSe.MyProperties.LengthNumericUpDown.Value > 0) Then
-			controlSe.MyProperties.LengthOption.IsChecked = True
+		If (newControl.MyProperties.LengthNumericUpDown.Value > 0) Then
+			newControl.MyProperties.LengthOption.IsChecked = True
 		End If
 
 		' Any failure while restoring validation is swallowed. For example, a missing
 		' "inputValidationType" leaves the combo box with no selection and the load carries on.
 		Try
 			If Not itm.First("inputValidation") Is Nothing Then
-				controlSe.MyProperties.IncludeInputValidation.IsChecked = itm.First("inputValidation")
-				If controlSe.MyProperties.IncludeInputValidation.IsChecked Then
-					For Each i As System.Windows.Controls.ComboBoxItem In controlSe.MyProperties.InputValidationComboBox.Items
+				newControl.MyProperties.IncludeInputValidation.IsChecked = itm.First("inputValidation")
+				If newControl.MyProperties.IncludeInputValidation.IsChecked Then
+					For Each i As System.Windows.Controls.ComboBoxItem In newControl.MyProperties.InputValidationComboBox.Items
 						' Items are matched on their Tag string, and the loop does not stop at the
 						' first hit, so the last matching item is selected.
 						If i.Tag.Equals(itm.First("inputValidationType").ToString()) Then
-							controlSe.MyProperties.InputValidationComboBox.SelectedItem = i
+							newControl.MyProperties.InputValidationComboBox.SelectedItem = i
 						End If
 					Next
 				End If
@@ -354,13 +354,13 @@ Partial Public Class FormDesignReadJSON
 		End Try
 
 		If itm.First("isReadOnly") IsNot Nothing Then
-			controlSe.MyProperties.IsReadOnlyCheckBox.IsChecked = itm.First("isReadOnly")
+			newControl.MyProperties.IsReadOnlyCheckBox.IsChecked = itm.First("isReadOnly")
 		End If
-		SetUserPermissions(controlSe.MyProperties.UserGroups, itm)
-		controlStackPanel.Items.Add(New Telerik.Windows.Controls.RadListBoxItem() With {.Content = controlSe})
+		SetUserPermissions(newControl.MyProperties.UserGroups, itm)
+		controlStackPanel.Items.Add(New Telerik.Windows.Controls.RadListBoxItem() With {.Content = newControl})
 		' Set after the item is in the list; "databaseSummary" may be absent, which leaves
 		' Nothing.
-		controlSe.MyProperties.TextOutputTextBox.Text = itm.Value("databaseSummary")
+		newControl.MyProperties.TextOutputTextBox.Text = itm.Value("databaseSummary")
 	End Sub
 
 End Class
