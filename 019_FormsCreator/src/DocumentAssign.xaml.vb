@@ -211,16 +211,16 @@ Public Class DocumentAssign
                             header_vals.Add(value("title"))
                         Next
                     Else
-                        For Each v2 As JToken In model_prop.First
+                        For Each gridColumn As JToken In model_prop.First
                             ' Spaces become underscores. The result is a dictionary key, so two
                             ' columns whose titles match after replacement make Add throw
                             ' ArgumentException.
-                            Dim v3 As String = v2("title").ToString.Replace(" ", "_")
-                            bodies_vals.Add(v3, v2("type"))
+                            Dim columnTitle As String = gridColumn("title").ToString.Replace(" ", "_")
+                            bodies_vals.Add(columnTitle, gridColumn("type"))
 
                             Dim head_text As New Paragraph
-                            Dim rtfTables002Text01 As New Span(v3)
-                            head_text.Children.Add(rtfTables002Text01)
+                            Dim columnTitleSpan As New Span(columnTitle)
+                            head_text.Children.Add(columnTitleSpan)
                             Dim col_header As New TableCell
                             col_header.Children.Add(head_text)
                             headerRow.Children.Add(col_header)
@@ -237,19 +237,19 @@ Public Class DocumentAssign
 
                     '6. Create a paragraph and add some text...
                     '   (and add any other font/paragraph settings).
-                    Dim RichTextBox_1TablesTableRow002TableCell001Paragraph001 As New Paragraph()
-                    Dim RichTextBox_1TablesTableRow002TableCell001Text01 As New Span(header_vals.Item(i))
+                    Dim rowTitleParagraph As New Paragraph()
+                    Dim rowTitleSpan As New Span(header_vals.Item(i))
                     '7. Add the paragraph to your cell and subsequently add 
                     '   whatever else you want to the cell.
-                    RichTextBox_1TablesTableRow002TableCell001Paragraph001.Children.Add(RichTextBox_1TablesTableRow002TableCell001Text01)
+                    rowTitleParagraph.Children.Add(rowTitleSpan)
 
-                    Dim RichTextBox_1TablesTableRow002TableCell001 As New TableCell()
-                    RichTextBox_1TablesTableRow002TableCell001.Children.Add(RichTextBox_1TablesTableRow002TableCell001Paragraph001)
+                    Dim rowTitleCell As New TableCell()
+                    rowTitleCell.Children.Add(rowTitleParagraph)
 
-                    newRow.Children.Add(RichTextBox_1TablesTableRow002TableCell001)
+                    newRow.Children.Add(rowTitleCell)
 
                     For k = 0 To bodies_vals.Count - 1
-                        Dim RichTextBox_1TablesTableRow002TableCell002 As New Paragraph()
+                        Dim cellParagraph As New Paragraph()
                         ' The placeholder is MyTag up to its first ")", minus the first two
                         ' characters, wrapped with 1-based row and column. For example,
                         ' "[(grid1)]" becomes "grid1", and row 2, column 3 gives "[(grid1)(2,3)]".
@@ -262,23 +262,23 @@ Public Class DocumentAssign
                         ' header cells added in the same order above.
                         Select Case bodies_vals.Values.ElementAtOrDefault(k)
                             Case "input", "date", "time", "numeric", "currency", "selectGroup", "lookup", "datetimecalc"
-                                Dim RichTextBox_1TablesTableRow002TableCell001_Text As New Span(replceStr)
-                                RichTextBox_1TablesTableRow002TableCell002.Children.Add(RichTextBox_1TablesTableRow002TableCell001_Text)
+                                Dim placeholderSpan As New Span(replceStr)
+                                cellParagraph.Children.Add(placeholderSpan)
                             Case "image", "docusign"
                                 Dim imageInline As New ImageInline(New Uri(Windows.Forms.Application.StartupPath & "/" & "Images/Blank.png")) With {
                                     .Tag = replceStr
                                 }
                                 imageInline.Width = 250
 
-                                RichTextBox_1TablesTableRow002TableCell002.Inlines.Add(imageInline)
+                                cellParagraph.Inlines.Add(imageInline)
                             ' Other types leave an empty paragraph, so every row still has one
                             ' cell per column.
                             Case Else
                         End Select
 
-                        Dim RichTextBox_1TablesTableRow002TableCell002_Cell As New TableCell()
-                        RichTextBox_1TablesTableRow002TableCell002_Cell.Children.Add(RichTextBox_1TablesTableRow002TableCell002)
-                        newRow.Children.Add(RichTextBox_1TablesTableRow002TableCell002_Cell)
+                        Dim gridCell As New TableCell()
+                        gridCell.Children.Add(cellParagraph)
+                        newRow.Children.Add(gridCell)
                     Next
 
                     newTable.Children.Add(newRow)
