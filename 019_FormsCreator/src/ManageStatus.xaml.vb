@@ -191,23 +191,23 @@ Partial Public Class ManageStatus
             ' ID and FormId pair already present and does not add a second copy.
             StatusControls.Add(newStatusItem)
 
-            For Each nod In RadTreeView.Items
-                Dim t As RadTreeViewItem = nod
-                Dim t2 As StatusControl = t.Tag
-                If t2.ID = control.ID And t2.FormId = control.FormId Then
-                    t.CheckState = Automation.ToggleState.On
+            For Each node In RadTreeView.Items
+                Dim treeItem As RadTreeViewItem = node
+                Dim itemControl As StatusControl = treeItem.Tag
+                If itemControl.ID = control.ID And itemControl.FormId = control.FormId Then
+                    treeItem.CheckState = Automation.ToggleState.On
                     Exit For
                 End If
 
                 ' A field from another form can only be a subform field, so only then are the
                 ' children of this top-level item searched. Matching there is on MyTag, which
                 ' contains the full ItemId.
-                If t2.FormId <> control.FormId Then
-                    For Each nod2 In t.Items
-                        Dim t3 As RadTreeViewItem = nod2
-                        Dim t4 As StatusControl = t3.Tag
-                        If t4.MyTag.Contains(setItem.Value("ID").ToString) Then
-                            t3.CheckState = Automation.ToggleState.On
+                If itemControl.FormId <> control.FormId Then
+                    For Each childNode In treeItem.Items
+                        Dim childTreeItem As RadTreeViewItem = childNode
+                        Dim childControl As StatusControl = childTreeItem.Tag
+                        If childControl.MyTag.Contains(setItem.Value("ID").ToString) Then
+                            childTreeItem.CheckState = Automation.ToggleState.On
                             Exit For
                         End If
                     Next
@@ -313,9 +313,9 @@ Partial Public Class ManageStatus
 
                 Dim subFormId As Integer = 0
                 For Each option2 In item.Value("option")
-                    Dim Item3 As JProperty = option2
-                    If Item3.Name = "tab_id" Then
-                        Dim propertyValue As String = Item3.Value.ToString
+                    Dim optionProperty As JProperty = option2
+                    If optionProperty.Name = "tab_id" Then
+                        Dim propertyValue As String = optionProperty.Value.ToString
                         ' Val gives 0 when tab_id is not numeric, and subFormId stays 0 when the
                         ' option has no tab_id.
                         subFormId = Val(propertyValue)
