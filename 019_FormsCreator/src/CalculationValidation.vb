@@ -11,12 +11,12 @@ Public Class CalculationValidation
         ' Each "_" is removed together with the one character after it, e.g. "A_1+B" becomes
         ' "A+B". A piece of length 0 or 1 after a "_" adds nothing.
         If equation.Contains("_") Then
-            Dim slitst As List(Of String) = equation.Split("_").ToList
-            equation = slitst.First
+            Dim splitParts As List(Of String) = equation.Split("_").ToList
+            equation = splitParts.First
 
-            slitst.Remove(slitst.First)
+            splitParts.Remove(splitParts.First)
 
-            For Each s As String In slitst
+            For Each s As String In splitParts
                 If s.Length > 1 Then
                     equation = equation & s.Substring(1, s.Length - 1)
                 End If
@@ -303,10 +303,10 @@ Public Class CalculationValidation
 
             Try
 
-                Dim vc As New StringToFormula
+                Dim formula As New StringToFormula
                 ' On success the evaluated result is added to Errors while IsValid stays True, so
                 ' Errors also carries the test value.
-                re.Errors.Add(vc.Eval(equation).ToString)
+                re.Errors.Add(formula.Eval(equation).ToString)
 
             Catch ex As Exception
                 re.Errors.Add("Calculation Error")

@@ -100,9 +100,9 @@ Public Class DepartmentAssigning
 
         ' Assigned IDs with no matching tree item are skipped.
         For Each itm In _assignedDepartments.FormsReturn.DepartmentId
-            Dim itmX As RadTreeViewItem = FindDepartmentInTree(itm, DepartmentTreeView)
-            If itmX IsNot Nothing Then
-                itmX.IsChecked = True
+            Dim departmentItem As RadTreeViewItem = FindDepartmentInTree(itm, DepartmentTreeView)
+            If departmentItem IsNot Nothing Then
+                departmentItem.IsChecked = True
             End If
         Next
         DepartmentTreeView.ExpandAll()
@@ -120,9 +120,9 @@ Public Class DepartmentAssigning
                 End If
             End If
             If item.Items.Count > 0 Then
-                Dim itmH As RadTreeViewItem = FindDepartmentInTree(departmentId, item)
-                If itmH IsNot Nothing Then
-                    Return itmH
+                Dim foundItem As RadTreeViewItem = FindDepartmentInTree(departmentId, item)
+                If foundItem IsNot Nothing Then
+                    Return foundItem
                 End If
             End If
         Next
@@ -138,9 +138,9 @@ Public Class DepartmentAssigning
                     Return item
                 Else
                     If item.Items.Count > 0 Then
-                        Dim itmH As RadTreeViewItem = FindTreeItem(parentId, item)
-                        If itmH IsNot Nothing Then
-                            Return itmH
+                        Dim foundItem As RadTreeViewItem = FindTreeItem(parentId, item)
+                        If foundItem IsNot Nothing Then
+                            Return foundItem
                         End If
                     End If
                 End If

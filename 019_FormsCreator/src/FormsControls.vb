@@ -1263,12 +1263,12 @@ Public Class FormsControls
                 ElseIf (TypeOf myControl.content Is ConfigrableGridControl) Then
                     ' A grid contributes one entry per column and row, not one entry for the whole
                     ' field.
-                    Dim test As ConfigurableGridProperties = CType(myControl.Content, ConfigrableGridControl).MyProperties
+                    Dim gridProperties As ConfigurableGridProperties = CType(myControl.Content, ConfigrableGridControl).MyProperties
                     Dim index2 As Integer = 0
                     ' Every child of ColumnsStackPanel must be a ConfigGridSimple, and every child
                     ' of RowsStackPanel a TextBox. Any other child makes the For Each cast throw,
                     ' and the selection handler discards the exception.
-                    For Each child As ConfigGridSimple In test.ColumnsStackPanel.Children
+                    For Each child As ConfigGridSimple In gridProperties.ColumnsStackPanel.Children
                         Select Case child.MyOwnType
                             ' This chain takes only numeric, currency and date-time-calc columns.
                             ' The second grid branch takes the remaining columns except photo and
@@ -1281,7 +1281,7 @@ Public Class FormsControls
                                     'sets index2 to the index of the child in ColumnsStackPanel
                                     Dim mySummaryItem As New SummaryItem
                                     mySummaryItem.MyType = SummaryItem.Type.ConfigGridTotal
-                                    mySummaryItem.Label = test.MyLabel           'sets label to the summary header
+                                    mySummaryItem.Label = gridProperties.MyLabel           'sets label to the summary header
                                     mySummaryItem.Index = CType(myControl.Content, ConfigrableGridControl).ElementId - 1
                                     mySummaryItem.SubIndex = index2
                                     mySummaryItem.SubLabel = child.MyLabel       'sets label to summed heading
@@ -1291,10 +1291,10 @@ Public Class FormsControls
                                 Dim index3 As Integer = 1
                                 ' CellRow is one-based and follows the order of RowsStackPanel.
                                 ' With two rows, the cells carry CellRow 1 and 2.
-                                For Each rowTextBox As TextBox In test.RowsStackPanel.Children
+                                For Each rowTextBox As TextBox In gridProperties.RowsStackPanel.Children
                                     Dim mySummaryItem As New SummaryItem
                                     mySummaryItem.MyType = SummaryItem.Type.ConfigGridCell
-                                    mySummaryItem.Label = test.MyLabel           'sets label to the summary header
+                                    mySummaryItem.Label = gridProperties.MyLabel           'sets label to the summary header
                                     mySummaryItem.Index = CType(myControl.Content, ConfigrableGridControl).ElementId - 1
                                     mySummaryItem.SubIndex = index2
                                     mySummaryItem.SubLabel = child.MyLabel       'sets label to summed heading
@@ -1396,9 +1396,9 @@ Public Class FormsControls
                 ElseIf (TypeOf myControl.content Is ConfigrableGridControl) Then
                     ' Reached only for grids. The chain above has already added their numeric,
                     ' currency and date-time-calc columns.
-                    Dim test As ConfigurableGridProperties = CType(myControl.Content, ConfigrableGridControl).MyProperties
+                    Dim gridProperties As ConfigurableGridProperties = CType(myControl.Content, ConfigrableGridControl).MyProperties
                     Dim index2 As Integer = 0
-                    For Each child As ConfigGridSimple In test.ColumnsStackPanel.Children
+                    For Each child As ConfigGridSimple In gridProperties.ColumnsStackPanel.Children
                         Select Case child.MyOwnType
                             ' These column types are skipped here. The first three were handled in
                             ' the first chain, and photo and signature columns are never offered.
@@ -1409,7 +1409,7 @@ Public Class FormsControls
                                     'sets index2 to the index of the child in ColumnsStackPanel
                                     Dim mySummaryItem As New SummaryItem
                                     mySummaryItem.MyType = SummaryItem.Type.ConfigGridTotal
-                                    mySummaryItem.Label = test.MyLabel           'sets label to the summary header
+                                    mySummaryItem.Label = gridProperties.MyLabel           'sets label to the summary header
                                     mySummaryItem.Index = CType(myControl.Content, ConfigrableGridControl).ElementId - 1
                                     mySummaryItem.SubIndex = index2
                                     mySummaryItem.SubLabel = child.MyLabel       'sets label to summed heading
@@ -1417,10 +1417,10 @@ Public Class FormsControls
                                 End If
                                 'sets index2 to the index of the child in ColumnsStackPanel
                                 Dim index3 As Integer = 1
-                                For Each rowTextBox As TextBox In test.RowsStackPanel.Children
+                                For Each rowTextBox As TextBox In gridProperties.RowsStackPanel.Children
                                     Dim mySummaryItem As New SummaryItem
                                     mySummaryItem.MyType = SummaryItem.Type.ConfigGridCell
-                                    mySummaryItem.Label = test.MyLabel           'sets label to the summary header
+                                    mySummaryItem.Label = gridProperties.MyLabel           'sets label to the summary header
                                     mySummaryItem.Index = CType(myControl.Content, ConfigrableGridControl).ElementId - 1
                                     mySummaryItem.SubIndex = index2
                                     mySummaryItem.SubLabel = child.MyLabel       'sets label to summed heading
@@ -1481,9 +1481,9 @@ Public Class FormsControls
                     mySummaryItem.Index = CType(myControl.Content, SummaryNumber).ElementId - 1
                     currSummaryProperties.MySummaryItems.Add(mySummaryItem)
                 ElseIf (TypeOf myControl.content Is ConfigrableGridControl) Then
-                    Dim test As ConfigurableGridProperties = CType(myControl.Content, ConfigrableGridControl).MyProperties
+                    Dim gridProperties As ConfigurableGridProperties = CType(myControl.Content, ConfigrableGridControl).MyProperties
                     Dim index2 As Integer = 0
-                    For Each child As ConfigGridSimple In test.ColumnsStackPanel.Children
+                    For Each child As ConfigGridSimple In gridProperties.ColumnsStackPanel.Children
                         Select Case child.MyOwnType
                             Case ConfigGridSimple.MyType.Numeric, ConfigGridSimple.MyType.Currency, ConfigGridSimple.MyType.DateTimeCalc
                                 If (child.IsSummedCheckBox.IsChecked) Then
@@ -1491,7 +1491,7 @@ Public Class FormsControls
                                     'sets index2 to the index of the child in ColumnsStackPanel
                                     Dim mySummaryItem As New SummaryItem
                                     mySummaryItem.MyType = SummaryItem.Type.ConfigGridTotal
-                                    mySummaryItem.Label = test.MyLabel           'sets label to the summary header
+                                    mySummaryItem.Label = gridProperties.MyLabel           'sets label to the summary header
                                     mySummaryItem.Index = CType(myControl.Content, ConfigrableGridControl).ElementId - 1
                                     mySummaryItem.SubIndex = index2
                                     mySummaryItem.SubLabel = child.MyLabel       'sets label to summed heading
@@ -1499,10 +1499,10 @@ Public Class FormsControls
                                 End If
                                 'summing each element's corresponding rows
                                 Dim index3 As Integer = 1
-                                For Each rowTextBox As TextBox In test.RowsStackPanel.Children
+                                For Each rowTextBox As TextBox In gridProperties.RowsStackPanel.Children
                                     Dim mySummaryItem As New SummaryItem
                                     mySummaryItem.MyType = SummaryItem.Type.ConfigGridCell
-                                    mySummaryItem.Label = test.MyLabel           'sets label to the summary header
+                                    mySummaryItem.Label = gridProperties.MyLabel           'sets label to the summary header
                                     mySummaryItem.Index = CType(myControl.Content, ConfigrableGridControl).ElementId - 1
                                     mySummaryItem.SubIndex = index2
                                     mySummaryItem.SubLabel = child.MyLabel       'sets label to summed heading
@@ -1632,9 +1632,9 @@ Public Class FormsControls
                         mySummaryItem.Index = CType(myControl.Content, SelectionBoxControl).ElementId - 1
                         currSummaryProperties.MySummaryItems.Add(mySummaryItem)
                     ElseIf (TypeOf myControl.content Is ConfigrableGridControl) Then
-                        Dim test As ConfigurableGridProperties = CType(myControl.Content, ConfigrableGridControl).MyProperties
+                        Dim gridProperties As ConfigurableGridProperties = CType(myControl.Content, ConfigrableGridControl).MyProperties
                         Dim index2 As Integer = 0
-                        For Each child As ConfigGridSimple In test.ColumnsStackPanel.Children
+                        For Each child As ConfigGridSimple In gridProperties.ColumnsStackPanel.Children
                             Select Case child.MyOwnType
                                 Case ConfigGridSimple.MyType.Numeric, ConfigGridSimple.MyType.Currency, ConfigGridSimple.MyType.Photo, ConfigGridSimple.MyType.Sign, ConfigGridSimple.MyType.DateTimeCalc
                                 Case Else
@@ -1643,7 +1643,7 @@ Public Class FormsControls
                                         'sets index2 to the index of the child in ColumnsStackPanel
                                         Dim mySummaryItem As New SummaryItem
                                         mySummaryItem.MyType = SummaryItem.Type.ConfigGridTotal
-                                        mySummaryItem.Label = test.MyLabel           'sets label to the summary header
+                                        mySummaryItem.Label = gridProperties.MyLabel           'sets label to the summary header
                                         mySummaryItem.Index = CType(myControl.Content, ConfigrableGridControl).ElementId - 1
                                         mySummaryItem.SubIndex = index2
                                         mySummaryItem.SubLabel = child.MyLabel       'sets label to summed heading
@@ -1651,10 +1651,10 @@ Public Class FormsControls
                                     End If
                                     'sets index2 to the index of the child in ColumnsStackPanel
                                     Dim index3 As Integer = 1
-                                    For Each rowTextBox As TextBox In test.RowsStackPanel.Children
+                                    For Each rowTextBox As TextBox In gridProperties.RowsStackPanel.Children
                                         Dim mySummaryItem As New SummaryItem
                                         mySummaryItem.MyType = SummaryItem.Type.ConfigGridCell
-                                        mySummaryItem.Label = test.MyLabel           'sets label to the summary header
+                                        mySummaryItem.Label = gridProperties.MyLabel           'sets label to the summary header
                                         mySummaryItem.Index = CType(myControl.Content, ConfigrableGridControl).ElementId - 1
                                         mySummaryItem.SubIndex = index2
                                         mySummaryItem.SubLabel = child.MyLabel       'sets label to summed heading

@@ -25,43 +25,43 @@ Public Class LanguageClass
         Get
             Dim langstrings As New JObject
             For Each langset In LanguageSettings
-                Dim langlang As New JObject
+                Dim langJson As New JObject
                 ' A setting with no Text adds nothing at all, not even its type or tooltip, so its
                 ' Id is missing from the result.
                 If Not String.IsNullOrEmpty(langset.Text) Then
-                    langlang.Add(New JProperty("type", langset.MyType))
-                    langlang.Add(New JProperty("label", langset.Text))
+                    langJson.Add(New JProperty("type", langset.MyType))
+                    langJson.Add(New JProperty("label", langset.Text))
                     ' The tooltip key is left out, rather than sent empty, when there is no
                     ' tooltip.
                     If Not String.IsNullOrEmpty(langset.Tooltip) Then
-                        langlang.Add(New JProperty("tooltip", langset.Tooltip))
+                        langJson.Add(New JProperty("tooltip", langset.Tooltip))
                     End If
                     ' A type not matched below gets only type, label and optional tooltip.
                     If Not String.IsNullOrEmpty(langset.MyType) Then
                         Select Case langset.MyType
                             Case "input", "textarea", "addres", "password", "displaytext"
-                                langlang.Add(New JProperty("default_value", langset.Description))
+                                langJson.Add(New JProperty("default_value", langset.Description))
                             Case "calculator"
                                 Dim calcols As New JObject
                                 calcols.Add(New JProperty("label1", langset.Label1))
                                 calcols.Add(New JProperty("label2", langset.Label2))
                                 calcols.Add(New JProperty("result_label", langset.ResultLabel))
                                 calcols.Add(New JProperty("rows", langset.Rows.ToList))
-                                langlang.Add(New JProperty("option", calcols))
+                                langJson.Add(New JProperty("option", calcols))
                             Case "document"
                                 Dim docjson As New JObject
                                 docjson.Add(New JProperty("description", langset.Description))
-                                langlang.Add(New JProperty("option", docjson))
+                                langJson.Add(New JProperty("option", docjson))
                             Case "selectGroup", "radioGroup", "multiSelectGroup"
-                                Dim chilks As New JArray
+                                Dim childArray As New JArray
                                 For Each res In langset.Rows
                                     Dim resjsono As New JObject
                                     resjsono.Add(New JProperty("label", res))
-                                    chilks.Add(resjsono)
+                                    childArray.Add(resjsono)
                                 Next
-                                langlang.Add(New JProperty("child", chilks))
+                                langJson.Add(New JProperty("child", childArray))
                             Case "summarytext"
-                                langlang.Add(New JProperty("summary", langset.Output))
+                                langJson.Add(New JProperty("summary", langset.Output))
                             Case "lookupDropdown"
                                 Dim lookoptions As New JObject
                                 Dim lookchilds As New JArray
@@ -80,8 +80,8 @@ Public Class LanguageClass
                                     lookchilds.Add(jsonclcld)
                                     ci = ci + 1
                                 Next
-                                langlang.Add("child", lookchilds)
-                                langlang.Add(New JProperty("option", lookoptions))
+                                langJson.Add("child", lookchilds)
+                                langJson.Add(New JProperty("option", lookoptions))
                             Case "configurableGrid", "verticalGrid"
                                 Dim tabopts As New JObject
                                 Dim gridrows As New JArray
@@ -133,13 +133,13 @@ Public Class LanguageClass
                                     gridcolumns.Add(jsnclmns)
                                 Next
                                 tabopts.Add(New JProperty("grid_columns", gridcolumns))
-                                langlang.Add(New JProperty("option", tabopts))
+                                langJson.Add(New JProperty("option", tabopts))
 
                         End Select
                     End If
                     ' The key is the Id as text. Newtonsoft's JObject.Add throws when a key
                     ' already exists, so two settings with the same Id stop the whole output.
-                    langstrings.Add(langset.Id.ToString, langlang)
+                    langstrings.Add(langset.Id.ToString, langJson)
                 End If
             Next
             Return langstrings

@@ -515,17 +515,17 @@ Partial Public Class Main
                     addNewForm.UserID = Globals.UserId
                     addNewForm.FormName = addNewForm.FormName & "-copy"
                     addNewForm.Security = FormsCreatorServiceConnector.Globals.SecurityData
-                    Dim doUAT As Boolean = True
+                    Dim isStandardCopy As Boolean = True
                     ' Only the user name "uat-admin", compared in lower case, is offered the
-                    ' tracker copy. Answering Yes sets doUAT to False, which selects
+                    ' tracker copy. Answering Yes sets isStandardCopy to False, which selects
                     ' SaveAsFunctionForTrackerAsync. Every other user always goes through
                     ' SaveAsFunctionAsync.
                     If Globals.UserCredentials.AccessDetails.UserName.ToLower.Equals("uat-admin") Then
                         If MessageBox.Show("Do you want to copy this over to tracker UAT?", "Copy to Tracker?", MessageBoxButton.YesNo, MessageBoxImage.Question) = MessageBoxResult.Yes Then
-                            doUAT = False
+                            isStandardCopy = False
                         End If
                     End If
-                    If doUAT Then
+                    If isStandardCopy Then
                         newFormsService.SaveAsFunctionAsync(CType(formsList.MainTreeView.SelectedItem.tag, FormStructureClass), Globals.CompanyId)
                     Else
                         newFormsService.SaveAsFunctionForTrackerAsync(CType(formsList.MainTreeView.SelectedItem.tag, FormStructureClass), Globals.CompanyId)

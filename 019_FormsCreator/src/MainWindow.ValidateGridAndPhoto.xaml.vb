@@ -162,9 +162,9 @@ Partial Public Class MainWindow
                     tempColumn.name = Column.ColumnNameTextBox.Text
                     tempColumn.title = Column.ColumnNameTextBox.Text
                     tempColumn.option = Nothing
-                    Dim oo = New ControlsClass.OptionGrid
-                    oo.currency = getCurrency(Column.CurrencyComboBox.SelectedIndex)
-                    tempColumn.option = oo
+                    Dim currencyOption = New ControlsClass.OptionGrid
+                    currencyOption.currency = getCurrency(Column.CurrencyComboBox.SelectedIndex)
+                    tempColumn.option = currencyOption
                     tempColumn.type = "currency"
                     tempColumn.required = Column.RequiredCheckBox.IsChecked
                     tempColumn.child = Nothing
@@ -360,17 +360,17 @@ Partial Public Class MainWindow
             End If
         Next
         'Column names can't duplicate!#1099
-        Dim templist2 = New List(Of String)
+        Dim columnNamesSeen = New List(Of String)
         ' Duplicate column names are checked only after every column is built, using the exact,
         ' untrimmed, case-sensitive name.
         For Each _Column In options.grid_Columns
-            If templist2.Contains(_Column.name) Then
+            If columnNamesSeen.Contains(_Column.name) Then
                 ToastMessage.ShowErrorToast("Error", "Please note that the column name '" + _Column.name + "' occurs more than once in the definition of '" + TempControlClass.label + "'")
                 ControlStackPanel.SelectedItem = items
                 IsLabelChanged = False
                 Return Nothing
             Else
-                templist2.Add(_Column.name)
+                columnNamesSeen.Add(_Column.name)
             End If
         Next
         ' The options and user permissions are attached only after every check has passed.

@@ -50,9 +50,9 @@ Public Class SQLTableAssigning
             ' On failure the tree is never built and the dialog stays empty.
             BusyIndicator.IsBusy = False
             If e.Error Is Nothing AndAlso e.Result IsNot Nothing Then
-                Dim TheBack As ObservableCollection(Of Errors) = e.Result.Errors
+                Dim returnedErrors As ObservableCollection(Of Errors) = e.Result.Errors
                 ' Each error text is followed by CRLF, so errors "A" and "B" give "A\r\nB\r\n".
-                Dim errorMessageDisplay As String = TheBack.Aggregate("", Function(current, term) current + term.ErrorText + Chr(13) + Chr(10))
+                Dim errorMessageDisplay As String = returnedErrors.Aggregate("", Function(current, term) current + term.ErrorText + Chr(13) + Chr(10))
                 MessageBox.Show("There was a problem retrieving the form details" + Chr(13) + Chr(10) + errorMessageDisplay, "User Manager", MessageBoxButton.OK)
             Else
                 MessageBox.Show("The service is unavailable at this time, please try again shortly", "User Manager", MessageBoxButton.OK)

@@ -234,9 +234,9 @@ Partial Public Class UserAssigning
                 End If
             Else
                 If item.Items.Count > 0 Then
-                    Dim test = FindUserInTree(formId, item)
-                    If Not test Is Nothing Then
-                        Return test
+                    Dim foundItem = FindUserInTree(formId, item)
+                    If Not foundItem Is Nothing Then
+                        Return foundItem
                     End If
                 End If
             End If
@@ -255,9 +255,9 @@ Partial Public Class UserAssigning
                     Return item
                 End If
                 If item.Items.Count > 0 Then
-                    Dim test = FindTreeItem(parentId, item)
-                    If Not test Is Nothing Then
-                        Return test
+                    Dim foundItem = FindTreeItem(parentId, item)
+                    If Not foundItem Is Nothing Then
+                        Return foundItem
                     End If
                 End If
             End If
