@@ -190,10 +190,10 @@ Public Class DocumentAssign
             ' title. Each row title then gets its own row: the title cell, then one cell per
             ' column.
             Case ItemTag.Type.ConfigurableGrid
-                '1. Create a new table.
+                ' Create a new table.
                 Dim newTable As New Table()
                 newTable.Tag = string_value
-                '2. Create a new table cell and wrap it in a row.
+                ' Create a new table cell and wrap it in a row.
                 Dim headerRow As New TableRow()
                 Dim headerCell As New TableCell()
                 headerRow.Children.Add(headerCell)
@@ -232,15 +232,15 @@ Public Class DocumentAssign
 
                 For i = 0 To header_vals.Count - 1
 
-                    '3. Create a row for the given data item.
+                    ' Create a row for the given data item.
                     Dim newRow As New TableRow()
 
-                    '6. Create a paragraph and add some text...
-                    '   (and add any other font/paragraph settings).
+                    ' Create a paragraph and add some text...
+                    ' (and add any other font/paragraph settings).
                     Dim rowTitleParagraph As New Paragraph()
                     Dim rowTitleSpan As New Span(header_vals.Item(i))
-                    '7. Add the paragraph to your cell and subsequently add 
-                    '   whatever else you want to the cell.
+                    ' Add the paragraph to your cell and subsequently add 
+                    ' whatever else you want to the cell.
                     rowTitleParagraph.Children.Add(rowTitleSpan)
 
                     Dim rowTitleCell As New TableCell()
@@ -319,10 +319,10 @@ Public Class DocumentAssign
                     End If
 
                 Next
-                '1. Create a new table.
+                ' Create a new table.
                 Dim newTable As New Table()
                 newTable.Tag = string_value
-                '2. Create a new table cell and wrap it in a row.
+                ' Create a new table cell and wrap it in a row.
                 Dim mainTitle As New TableRow()
                 Dim mainTitleCell As New TableCell()
                 Dim mainTitleCell_pharagraph As New Paragraph()

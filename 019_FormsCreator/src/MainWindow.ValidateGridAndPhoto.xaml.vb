@@ -359,7 +359,7 @@ Partial Public Class MainWindow
 
             End If
         Next
-        'Column names can't duplicate!#1099
+        'Column names can't duplicate!
         Dim columnNamesSeen = New List(Of String)
         ' Duplicate column names are checked only after every column is built, using the exact,
         ' untrimmed, case-sensitive name.
