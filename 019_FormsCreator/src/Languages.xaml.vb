@@ -950,7 +950,7 @@ Public Class Languages
                 .MyTooltip.txtTooltip.Text = itm.First("tooltip").ToString
             End If
 
-            Dim NewProp As New JObject
+            Dim NewProp As JObject
             NewProp = itm.First("option")
             Dim calculations As New FormsControls
             .FirstTermTextBox.Text = NewProp.Property("label1")

@@ -180,7 +180,7 @@ Partial Public Class MainWindow
             Dim option1 As New JObject
             Dim option2 As New JArray
             Dim option3 As New JArray
-            Dim optionEmpty As New JObject
+            Dim optionEmpty As JObject
             ' Every property built from optionEmpty serializes as JSON null, not as an empty
             ' object.
             optionEmpty = Nothing
@@ -300,7 +300,7 @@ Partial Public Class MainWindow
             ' control with no option, gets option null.
             If item.option IsNot Nothing Then
                 If item.type = "grid" Then
-                    Dim itemOptions As New ControlsClass.optionList
+                    Dim itemOptions As ControlsClass.optionList
                     itemOptions = item.option
                     Dim optionJson As New JObject
                     For Each itm In itemOptions.grid_Rows
@@ -332,17 +332,14 @@ Partial Public Class MainWindow
                     ' Options are written as an object keyed by position rather than as an array,
                     ' so three options give keys "0", "1" and "2".
                     Dim index = 0
-                    Dim itemOptions As New ControlsClass.OptionForLookupDDL
+                    Dim itemOptions As ControlsClass.OptionForLookupDDL
                     itemOptions = item.option
-                    Dim optionJson As New JObject
                     Dim lookupOptions As New JObject
                     For Each lookupOption In itemOptions.option
                         Dim hideObj As New JObject
-                        Dim lookupVal As New ControlsClass.ListOfLookupObj
-                        lookupVal = lookupOption
-                        hideObj.Add(New JProperty("info1", lookupVal.info1))
-                        hideObj.Add(New JProperty("info2", lookupVal.info2))
-                        hideObj.Add(New JProperty("info3", lookupVal.info3))
+                        hideObj.Add(New JProperty("info1", lookupOption.info1))
+                        hideObj.Add(New JProperty("info2", lookupOption.info2))
+                        hideObj.Add(New JProperty("info3", lookupOption.info3))
                         lookupOptions.Add(New JProperty(index.ToString, hideObj))
                         index += 1
                     Next
@@ -443,9 +440,7 @@ Partial Public Class MainWindow
                                 ' null option.
                                 If q.option IsNot Nothing Then
                                     Dim currChild As New JObject
-                                    Dim op As New ControlsClass.OptionGrid
-                                    op = q.option
-                                    currChild.Add(New JProperty("currency", op.currency))
+                                    currChild.Add(New JProperty("currency", q.option.currency))
                                     columnJson.Add(New JProperty("child", optionEmpty))
                                     columnJson.Add(New JProperty("option", currChild))
                                 Else
@@ -483,11 +478,9 @@ Partial Public Class MainWindow
                                             For Each lookupOption In q.option.option
 
                                                 Dim hideObj As New JObject
-                                                Dim lookupVal As New ControlsClass.ListOfLookupObj
-                                                lookupVal = lookupOption
-                                                hideObj.Add(New JProperty("info1", lookupVal.info1))
-                                                hideObj.Add(New JProperty("info2", lookupVal.info2))
-                                                hideObj.Add(New JProperty("info3", lookupVal.info3))
+                                                hideObj.Add(New JProperty("info1", lookupOption.info1))
+                                                hideObj.Add(New JProperty("info2", lookupOption.info2))
+                                                hideObj.Add(New JProperty("info3", lookupOption.info3))
                                                 lookupOptions.Add(New JProperty(lookupIndex.ToString, hideObj))
                                                 lookupIndex += 1
                                             Next
@@ -544,7 +537,7 @@ Partial Public Class MainWindow
                     control.Add(New JProperty("option", option1))
                 ElseIf item.type = "calculator" Then
                     Dim optionJson As New JObject
-                    Dim itemOptions As New ControlsClass.Calc
+                    Dim itemOptions As ControlsClass.Calc
                     itemOptions = item.option
                     optionJson.Add(New JProperty("label1", itemOptions.label1))
                     optionJson.Add(New JProperty("label2", itemOptions.label2))
@@ -575,7 +568,7 @@ Partial Public Class MainWindow
                     option1 = optionJson
                     control.Add(New JProperty("option", option1))
                 ElseIf item.type = "subform" Or item.type = "clonableSubform" Then
-                    Dim itemOptions As New ControlsClass.optionList
+                    Dim itemOptions As ControlsClass.optionList
                     itemOptions = item.option
                     Dim optionJson As New JObject
                     optionJson.Add(New JProperty("tab_id", itemOptions.tab_id))

@@ -186,9 +186,7 @@ Partial Public Class OnlineForms
                 userNode.DefaultImageSrc = New Uri("/Formation;component/Images/singleUserIcon.png", UriKind.Relative)
                 userNode.Cursor = Cursors.Hand
 
-                Dim tempNode As RadTreeViewItem = userNode
-
-                UserTreeView.Items.Add(tempNode)
+                UserTreeView.Items.Add(userNode)
 
             Else
                 For Each userDepartment As UserDepartmentResult In user.Departments
@@ -200,11 +198,10 @@ Partial Public Class OnlineForms
                     userNode.DefaultImageSrc = New Uri("/Formation;component/Images/singleUserIcon.png", UriKind.Relative)
                     userNode.Cursor = Cursors.Hand
 
-                    Dim tempNode As RadTreeViewItem = userNode
                     Dim parentNode As RadTreeViewItem = FindTreeItem(userDepartment.DepartmentID, UserTreeView)
                     ' A user whose department is not in the tree is left out.
                     If parentNode IsNot Nothing Then
-                        parentNode.Items.Add(tempNode)
+                        parentNode.Items.Add(userNode)
                     End If
                 Next
             End If
@@ -250,18 +247,16 @@ Partial Public Class OnlineForms
         parentNode.Cursor = Cursors.Hand
         parentNode.IsDropAllowed = True
 
-        Dim tempNode As RadTreeViewItem = parentNode
-
         Dim childGroups As List(Of CompanyDepartmentResult) = (From b In _departments Where b.DepartParentID.Equals(group.DepartmentID)).ToList()
 
         If childGroups.Count > 0 Then
             For Each childGroup As CompanyDepartmentResult In childGroups
-                tempNode.Items.Add(AddItemCheckForChildren(childGroup))
+                parentNode.Items.Add(AddItemCheckForChildren(childGroup))
             Next
         End If
 
 
-        Return tempNode
+        Return parentNode
     End Function
 
     Private Sub SaveButton_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles SaveButton.MouseLeftButtonUp

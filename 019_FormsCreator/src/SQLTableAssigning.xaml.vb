@@ -115,17 +115,15 @@ Public Class SQLTableAssigning
                     If assignedGroups.Count = 0 Then
                         'Add as normal checkbox with no grouping
                         Dim Item As New RadTreeViewItem With {.Tag = aForm.Forms, .Header = aForm.Forms.FormName, .DefaultImageSrc = New Uri("/Formation;component/Images/Creator/EditForm.png", UriKind.Relative), .Cursor = Cursors.Hand, .AllowDrop = False}
-                        Dim im As RadTreeViewItem = Item
-                        FormsTreeView.Items.Add(im)
+                        FormsTreeView.Items.Add(Item)
                     Else
                         ' A form linked to several groups gets a separate item under each group.
                         ' Links to a group not in the tree are dropped.
                         For Each groupLink As AssignFormGroupsResult In assignedGroups
                             Dim Item As New RadTreeViewItem With {.Tag = aForm.Forms, .Header = aForm.Forms.FormName, .DefaultImageSrc = New Uri("/Formation;component/Images/Creator/EditForm.png", UriKind.Relative), .Cursor = Cursors.Hand, .AllowDrop = False}
-                            Dim im As RadTreeViewItem = Item
                             Dim parentItem As RadTreeViewItem = FindTreeItemForms(groupLink.FromGrpId, FormsTreeView)
                             If parentItem IsNot Nothing Then
-                                parentItem.Items.Add(im)
+                                parentItem.Items.Add(Item)
                             End If
                         Next
                     End If
