@@ -22,13 +22,13 @@ Public Class HistoryProperties
         End Set
     End Property
 
-    Private _mySummaryItems1 As New ObservableCollection(Of SummaryItem)
+    Private _mySummaryItems As New ObservableCollection(Of SummaryItem)
     Public Property MySummaryItems() As ObservableCollection(Of SummaryItem)
         Get
-            Return _mySummaryItems1
+            Return _mySummaryItems
         End Get
         Set(value As ObservableCollection(Of SummaryItem))
-            _mySummaryItems1 = value
+            _mySummaryItems = value
             RaisePropertyChanged("MySummaryItems")
         End Set
     End Property
