@@ -112,7 +112,7 @@ Public Class EditPreLoadedImageProperties
         Dim bt = ms.ToArray
         ' The data is always PNG because of the encoder above, whatever format the image first
         ' had.
-        Dim MyNewsocialMediaDetail = New MediaDetails() With {
+        Dim newMediaDetail = New MediaDetails() With {
                 .Active = True,
                 .CompanyID = Globals.CompanyId,
                 .Data = bt,
@@ -125,7 +125,7 @@ Public Class EditPreLoadedImageProperties
                                     }
         ' Cleared in Uploaded whether the call succeeds or fails.
         BusyIndicator.IsBusy = True
-        newFormsManagerService.UpLoadMediaAsync(MyNewsocialMediaDetail)
+        newFormsManagerService.UpLoadMediaAsync(newMediaDetail)
     End Sub
     Private Sub Uploaded(ByVal sender As Object, ByVal e As UpLoadMediaCompletedEventArgs) Handles newFormsManagerService.UpLoadMediaCompleted
         BusyIndicator.IsBusy = False
@@ -160,7 +160,7 @@ Public Class EditPreLoadedImageProperties
     ''' The download is keyed only on MyImageId.
     ''' </summary>
     Private Sub BtnDownload_MouseLeftButtonUp(sender As Object, e As MouseButtonEventArgs) Handles BtnDownload.MouseLeftButtonUp
-        Dim MyNewsocialMediaDetail = New MediaDetails() With {
+        Dim newMediaDetail = New MediaDetails() With {
             .LocationID = MyImageId,
             .MediaType = MediaTypeMedia.PreloadImage,
             .SecurityDetails = FormsManagerServiceConnector.Globals.SecurityData,
@@ -168,7 +168,7 @@ Public Class EditPreLoadedImageProperties
             .CompanyID = Globals.CompanyId
             }
         BusyIndicator.IsBusy = True
-        newFormsManagerService.DownloadMediaAsync(MyNewsocialMediaDetail)
+        newFormsManagerService.DownloadMediaAsync(newMediaDetail)
     End Sub
     Private Sub GotMedia(ByVal sender As Object, ByVal e As DownloadMediaCompletedEventArgs) Handles newFormsManagerService.DownloadMediaCompleted
         BusyIndicator.IsBusy = False

@@ -104,9 +104,9 @@ Public Class LanguageClass
                                     If col.Selections.Count > 0 Then
                                         Dim subchilds As New JArray
                                         For Each [sub] In col.Selections
-                                            Dim jclsdb2 As New JObject
-                                            jclsdb2.Add(New JProperty("label", [sub]))
-                                            subchilds.Add(jclsdb2)
+                                            Dim subJson As New JObject
+                                            subJson.Add(New JProperty("label", [sub]))
+                                            subchilds.Add(subJson)
                                         Next
                                         jsnclmns.Add(New JProperty("child", subchilds))
                                     End If

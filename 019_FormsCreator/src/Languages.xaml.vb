@@ -1069,9 +1069,9 @@ Public Class Languages
             For Each prp As JProperty In itm.Value("option")
                 If prp.Name = "currency" Then
                     Dim readData As String = prp.Value.ToString
-                    Dim CUS As New FormsControls
+                    Dim formControlsObj As New FormsControls
                     ' An empty currency keeps the combo's current selection.
-                    If Not String.IsNullOrEmpty(readData) Then .CurrencyCombo.SelectedIndex = CUS.SetCurrency(readData)
+                    If Not String.IsNullOrEmpty(readData) Then .CurrencyCombo.SelectedIndex = formControlsObj.SetCurrency(readData)
                 End If
             Next
 
@@ -1300,8 +1300,8 @@ Public Class Languages
 
                                     If Not itmX.Property("rule") Is Nothing Then item.DecimalNumericUpDown.Value = itmX.Property("rule").Value
 
-                                    Dim CUS As New FormsControls
-                                    item.CurrencyComboBox.SelectedIndex = CUS.SetCurrency(readData)
+                                    Dim formControlsObj As New FormsControls
+                                    item.CurrencyComboBox.SelectedIndex = formControlsObj.SetCurrency(readData)
                                     Try
                                         item.IsSummedCheckBox.IsChecked = itmX.Property("sum").Value
                                         item.HasFormulaCheckBox.IsChecked = itmX.Property("hasFormula").Value

@@ -336,11 +336,11 @@ Partial Public Class MainWindow
                     itemOptions = item.option
                     Dim lookupOptions As New JObject
                     For Each lookupOption In itemOptions.option
-                        Dim hideObj As New JObject
-                        hideObj.Add(New JProperty("info1", lookupOption.info1))
-                        hideObj.Add(New JProperty("info2", lookupOption.info2))
-                        hideObj.Add(New JProperty("info3", lookupOption.info3))
-                        lookupOptions.Add(New JProperty(index.ToString, hideObj))
+                        Dim lookupInfo As New JObject
+                        lookupInfo.Add(New JProperty("info1", lookupOption.info1))
+                        lookupInfo.Add(New JProperty("info2", lookupOption.info2))
+                        lookupInfo.Add(New JProperty("info3", lookupOption.info3))
+                        lookupOptions.Add(New JProperty(index.ToString, lookupInfo))
                         index += 1
                     Next
                     control.Add(New JProperty("option", lookupOptions))
@@ -477,11 +477,11 @@ Partial Public Class MainWindow
                                             ' options: "0", "1", and so on.
                                             For Each lookupOption In q.option.option
 
-                                                Dim hideObj As New JObject
-                                                hideObj.Add(New JProperty("info1", lookupOption.info1))
-                                                hideObj.Add(New JProperty("info2", lookupOption.info2))
-                                                hideObj.Add(New JProperty("info3", lookupOption.info3))
-                                                lookupOptions.Add(New JProperty(lookupIndex.ToString, hideObj))
+                                                Dim lookupInfo As New JObject
+                                                lookupInfo.Add(New JProperty("info1", lookupOption.info1))
+                                                lookupInfo.Add(New JProperty("info2", lookupOption.info2))
+                                                lookupInfo.Add(New JProperty("info3", lookupOption.info3))
+                                                lookupOptions.Add(New JProperty(lookupIndex.ToString, lookupInfo))
                                                 lookupIndex += 1
                                             Next
                                         End If
@@ -545,8 +545,8 @@ Partial Public Class MainWindow
                     optionJson.Add(New JProperty("operation", itemOptions.operation))
                     ' The rows are copied into listOfRules, which is created afresh for each
                     ' control.
-                    For Each noti In itemOptions.rows
-                        listOfRules.Add(noti)
+                    For Each calcRow In itemOptions.rows
+                        listOfRules.Add(calcRow)
                     Next
                     optionJson.Add(New JProperty("rows", listOfRules))
                     control.Add(New JProperty("option", optionJson))
