@@ -54,7 +54,7 @@ Public Class ConfigrableGridControl
     Private Sub removeLabel_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles RemoveMe.MouseLeftButtonUp
         ' The list holds this control's parent container rather than the control, so the parent is
         ' what gets removed.
-        _sp.Items.Remove(DirectCast(Parent, Object))
+        _sp.Items.Remove(Parent)
         MyProperties.Visibility = Windows.Visibility.Hidden
     End Sub
     Private Sub SubFormControl_MouseEnter(sender As Object, e As Input.MouseEventArgs) Handles Me.MouseEnter

@@ -35,7 +35,7 @@ Public Class CurrencyFieldControl
     Private Sub removeLabel_MouseDown(sender As Object, e As MouseButtonEventArgs) Handles RemoveMe.MouseLeftButtonUp
         ' The list holds the parent container; the properties panel is only hidden, not
         ' removed.
-        _sp.Items.Remove(DirectCast(Parent, Object))
+        _sp.Items.Remove(Parent)
         MyProperties.Visibility = Windows.Visibility.Hidden
     End Sub
     Private Sub SubFormControl_MouseEnter(sender As Object, e As Input.MouseEventArgs) Handles Me.MouseEnter
