@@ -69,10 +69,10 @@ Partial Public Class Main
         Globals.CompanyCredentials.CompanySecurity = CompanyManagementServiceConnector.Globals.SecurityData
 
         ' Only active statuses for this company are requested.
-        Dim filledFormIssue As New FilledFormStatus With {.CompanyID = Globals.CompanyId, .Active = True, .SecurityDetails = FormsManagerServiceConnector.Globals.SecurityData}
+        Dim statusRequest As New FilledFormStatus With {.CompanyID = Globals.CompanyId, .Active = True, .SecurityDetails = FormsManagerServiceConnector.Globals.SecurityData}
         ' Statuses arrive asynchronously. Until GetFormStatusList runs, Globals.FormStatuses holds
         ' whatever it held before.
-        _formsManagerService.FilledFormStatusSelectAsync(filledFormIssue)
+        _formsManagerService.FilledFormStatusSelectAsync(statusRequest)
         ' The first crumb holds the AllForms view in its Tag. Refresh and GetDrafts relabel it,
         ' and PassthroughRemoveBreadCrumb can return to it.
         Globals.AddBreadCrumb("All Forms", allF, BreadCrumbStackPanel, True)
