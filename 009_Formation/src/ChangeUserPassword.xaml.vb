@@ -77,9 +77,11 @@ Public Class ChangeUserPassword
             Else
                 UserCredentials.AccessDetails.Password = PasswordGeneration.Encrypt.Encryption(PasswordBoxNew.Password)
                 UserCredentials.Method = MethodTypeProcedure.ChangeUserPasswordByAdmin
-                CompanyCredentials.CompanySecurity.Password = PasswordGeneration.Encrypt.Encryption(PasswordBoxNew.Password)
-                ' UserID points at the target user only for this request. MainUserID keeps the
-                ' previous ID so the completion handler can put it back.
+                ' The company security carries the signed-in user's own password, so it changes
+                ' only when the chosen user is the signed-in one.
+                If _userId = UserCredentials.UserID Then CompanyCredentials.CompanySecurity.Password = PasswordGeneration.Encrypt.Encryption(PasswordBoxNew.Password)
+                ' UserID and the access password point at the target user only for this request.
+                ' MainUserID keeps the previous ID so the completion handler can put it back.
                 MainUserID = UserCredentials.UserID
                 UserCredentials.UserID = _userId
 
@@ -151,14 +153,18 @@ Optional numSpecial As Integer = 1) As PasswordRulesResult
         ' Only a non-null, successful result closes the dialog. Otherwise it stays open with no
         ' message.
         If e.Error Is Nothing AndAlso Not e.Cancelled AndAlso e.Result IsNot Nothing AndAlso e.Result.Success Then
-            UserCredentials.UserSecurity.ParentPassword = PasswordGeneration.Encrypt.Encryption(PasswordBoxNew.Password)
+            ' ParentPassword is the signed-in user's own password; another user's new one must not
+            ' replace it.
+            If _userId = MainUserID Then UserCredentials.UserSecurity.ParentPassword = PasswordGeneration.Encrypt.Encryption(PasswordBoxNew.Password)
             System.Windows.Forms.MessageBox.Show("Password has been successfully changed.", " Change Password for user", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
             Me.DialogResult = True
 
         End If
         Try
-            ' Restores the previous UserID whether or not the change succeeded.
+            ' Restores the previous UserID and the signed-in user's own access password whether or
+            ' not the change succeeded.
             UserCredentials.UserID = MainUserID
+            UserCredentials.AccessDetails.Password = UserCredentials.UserSecurity.ParentPassword
         Catch ex As Exception
 
         End Try
