@@ -858,7 +858,7 @@ Public Class OutputGeneration
 			' A check group stores a boolean, so the template needs radio buttons with content
 			' "Yes" and "No". Every button with the item's tag and matching content is checked.
 			Dim check As String = If(CType(item.Output, JProperty).Value.ToString = "True", "Yes", "No")
-			Dim rb As IEnumerable(Of RadioButton) = _radio.Where(Function(b) b.Tag.Equals(itm) And b.Content.Equals(check))
+			Dim rb As IEnumerable(Of RadioButton) = _radio.Where(Function(b) itm.Equals(b.Tag) And b.Content.Equals(check))
 			If rb IsNot Nothing Then
 				For Each rbb In rb
 					rbb.IsChecked = True
@@ -866,7 +866,7 @@ Public Class OutputGeneration
 			End If
 
 		Else
-			Dim rb As IEnumerable(Of RadioButton) = _radio.Where(Function(b) b.Tag.Equals(itm) And b.Content.Equals(CType(item.Output, JProperty).Value.ToString))
+			Dim rb As IEnumerable(Of RadioButton) = _radio.Where(Function(b) itm.Equals(b.Tag) And b.Content.Equals(CType(item.Output, JProperty).Value.ToString))
 			If rb IsNot Nothing Then
 				For Each rbb In rb
 					rbb.IsChecked = True
