@@ -78,6 +78,8 @@ Public Class OutputGeneration
 	End Function
 
 	Private Sub GetControls()
+		' A rescan builds fresh entries; images that an item already filled keep their Used flag.
+		Dim usedImages = _images.Where(Function(b) b.Used).Select(Function(b) b.Image).ToList()
 		_images.Clear()
 		_radio.Clear()
 
@@ -88,7 +90,7 @@ Public Class OutputGeneration
 				' throw on a null tag. Setting them to "" keeps those comparisons working.
 				in1.Image.Tag = ""
 			End If
-
+			in1.Used = usedImages.Contains(in1.Image)
 		Next
 	End Sub
 	Private Sub RunItems(items As List(Of ItemClass), prefix As String)
@@ -1103,9 +1105,8 @@ Public Class OutputGeneration
 									' Appended rows already hold their values, so their cells skip
 									' the placeholder replacement below.
 									LockRows.Add(row)
-									' Rescanning picks up images in the new row. Each rescan
-									' builds fresh DocImages entries, so every Used flag set
-									' before it is reset to False.
+									' Rescanning picks up images in the new row. The Used flags
+									' set before it are carried over to the fresh entries.
 									GetControls()
 									wasFound = True
 								End If
