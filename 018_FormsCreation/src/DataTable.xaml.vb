@@ -121,8 +121,10 @@ Public Class MetaDataTable
                         Dim selectedRowClass As RowClass = DataTableData.DataTableData.Where(Function(x) x.RowID = SelectedRowId).SingleOrDefault()
 
                         ' Restores the three-part value that the combo handlers cut back to two
-                        ' parts. For example, data set 3, table 12 and row 45 give "3:12:45".
-                        _myItem.Value = $"{CType(cboDataset.SelectedItem, DataSetDetailsClass).DataSetID}:{CType(cboDataTable.SelectedItem, DataTableDetailsClass).DataTableID}:{SelectedRowId}"
+                        ' parts, from the stored IDs, as the combos stay empty when the data set or
+                        ' table is no longer assigned. For example, data set 3, table 12 and row 45
+                        ' give "3:12:45".
+                        _myItem.Value = $"{value.Split(":"c)(0)}:{_dataTableId}:{SelectedRowId}"
                     End If
 
 
@@ -164,7 +166,8 @@ Public Class MetaDataTable
 
     Private Sub SearchButton_Click(sender As Object, e As RoutedEventArgs) Handles SearchButton.Click
         ' This uses the table ID read from the stored value at construction. Picking a different
-        ' table in cboDataTable does not change it.
+        ' table in cboDataTable does not change it. The new value takes the stored data set ID
+        ' too, as the combos stay empty when the data set or table is no longer assigned.
         Dim findObjectWindow = New DatabaseSearch(_dataTableId)
 
         If findObjectWindow.ShowDialog = True Then
@@ -183,7 +186,7 @@ Public Class MetaDataTable
                 DataTableData = findObjectWindow.currentDataTable
 
                 Dim selectedRowClass As RowClass = DataTableData.DataTableData.Where(Function(x) x.RowID = SelectedRowId).SingleOrDefault()
-                _myItem.Value = $"{CType(cboDataset.SelectedItem, DataSetDetailsClass).DataSetID}:{CType(cboDataTable.SelectedItem, DataTableDetailsClass).DataTableID}:{SelectedRowId}"
+                _myItem.Value = $"{_myItem.Value.Split(":"c)(0)}:{_dataTableId}:{SelectedRowId}"
             End If
         End If
     End Sub
