@@ -29,7 +29,8 @@ Partial Public Class FormClass
                         If referenceItem.ItemType = ItemClass.Type.Currency Then
                             Dim mymoney As String = CType(referenceItem.ItemOption, Currency).TxtContent.Value.Value
                             Dim possSumDifferentCulture As CurrencyListDetails = Nothing
-                            If CType(referenceItem.ItemOption, Currency).CultureSelection.SelectedItem IsNot Nothing Then
+                            ' Conversion needs both the summary's and the reference's currency.
+                            If possDifferent IsNot Nothing AndAlso CType(referenceItem.ItemOption, Currency).CultureSelection.SelectedItem IsNot Nothing Then
                                 possSumDifferentCulture = CType(CType(referenceItem.ItemOption, Currency).CultureSelection.SelectedItem, CurrencyListDetails)
 
                                 If ExistingCurrencyDetails IsNot Nothing Then
