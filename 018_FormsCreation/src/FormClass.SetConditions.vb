@@ -27,7 +27,8 @@ Partial Public Class FormClass
                     Dim referenceItem = Items.Where(Function(b) b.ID = MyReference.Id).SingleOrDefault
                     If referenceItem IsNot Nothing Then
                         If referenceItem.ItemType = ItemClass.Type.Currency Then
-                            Dim mymoney As String = CType(referenceItem.ItemOption, Currency).TxtContent.Value.Value
+                            ' An empty amount counts as zero, as in SetSummaryValue.
+                            Dim mymoney As String = CType(referenceItem.ItemOption, Currency).TxtContent.Value.GetValueOrDefault()
                             Dim possSumDifferentCulture As CurrencyListDetails = Nothing
                             ' Conversion needs both the summary's and the reference's currency.
                             If possDifferent IsNot Nothing AndAlso CType(referenceItem.ItemOption, Currency).CultureSelection.SelectedItem IsNot Nothing Then
