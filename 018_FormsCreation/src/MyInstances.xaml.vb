@@ -733,6 +733,7 @@ Public Class MyInstances
         instance.Instance.Status = CurrentInstance.InstanceDetails.Status
         instance.RaiseIt()
         instance.Instance.Notes = TxtNotes.Text
+        CurrentInstance.InstanceDetails.Notes = TxtNotes.Text
         formsManagerService.SaveAsync(CurrentInstance)
     End Sub
 
