@@ -396,8 +396,9 @@ Public Class MainView
 #Region "Sub-Forms"
     ''' <summary>
     ''' Embedded sub-form. Non-grid sub-forms lose their own buttons and border so they sit inside
-    ''' the parent. PDF, CSV, language and status controls are always hidden. formTreeView is the
-    ''' parent's list, and this form is appended to it.
+    ''' the parent. Save, PDF, CSV, language and status controls are always hidden: a sub-form has
+    ''' no instance of its own to save to. formTreeView is the parent's list, and this form is
+    ''' appended to it.
     ''' </summary>
     Public Sub New(formsReturn As FormsReturn, subFormId As Integer, position As Integer, formTreeView As List(Of FormClass), Optional isGridSubform As Boolean = False, Optional main As Main = Nothing, Optional filledFormJson As String = "")
         ' This call is required by the designer.
@@ -406,11 +407,11 @@ Public Class MainView
         _main = main
         If Not isGridSubform Then
             CancelUerButton.Visibility = Visibility.Collapsed
-            SaveUerButton.Visibility = Visibility.Collapsed
             DownloadAllImagesButton.Visibility = Visibility.Collapsed
             ToggleSubforms.Visibility = Visibility.Collapsed
             MyBorder.BorderThickness = New Thickness(0)
         End If
+        SaveUerButton.Visibility = Visibility.Collapsed
         CreatPdfButton.Visibility = Visibility.Collapsed
         CsvOutputButton.Visibility = Visibility.Collapsed
         ComboLanguages.Visibility = Visibility.Collapsed
