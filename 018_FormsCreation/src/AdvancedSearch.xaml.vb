@@ -445,7 +445,7 @@ ExitDoNext:
 
     Private Sub DoneNextPageSearch(ByVal sender As Object, ByVal e As FormsManagerServiceConnector.FormsManagerSvc.NextPageAdvancedSearchCompletedEventArgs) Handles newFormsManagerService.NextPageAdvancedSearchCompleted
         _main.BusyIndicator.IsBusy = False
-        If Not e.Result Is Nothing AndAlso e.Error Is Nothing Then
+        If e.Error Is Nothing AndAlso Not e.Result Is Nothing Then
             If e.Result.Success Then
                 If Not e.Result.ListInsDetailDataObject Is Nothing Then
                     Dim currentResultsControlOnDisplay As AdvancedSearchResultControl = CType(ccResControl.Content, AdvancedSearchResultControl)
@@ -456,14 +456,12 @@ ExitDoNext:
                         currentResultsControlOnDisplay.DisplayNextPageData(e.Result.ListInsDetailDataObject(0).JSonData, SelPageNumber, TabIdNumber)
                     End If
                 End If
-            End If
-        Else
-            If Not e.Error Is Nothing Then
-                ToastMessage.ShowErrorToast("Search", "Service unavailable at this time")
             Else
                 Dim errorMessage As String = e.Result.Errors.Aggregate("", Function(current, term) current & term.errorText & vbNewLine)
                 ToastMessage.ShowErrorToast("Search", errorMessage)
             End If
+        Else
+            ToastMessage.ShowErrorToast("Search", "Service unavailable at this time")
         End If
     End Sub
 
