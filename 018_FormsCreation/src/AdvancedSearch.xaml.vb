@@ -509,7 +509,7 @@ ExitDoNext:
         For Each row As SearchItemRow In seaItem.CriteriaStackPanel.Children
             ' DateRange rows are exempt from the item and operator check. Or evaluates both sides.
             If row.ItemsBox.SelectedItem Is Nothing Or row.OperatorBox.SelectedItem Is Nothing Then
-                If Not row.SelectedSearchProperty.Type = FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.Dates Then
+                If row.SelectedSearchProperty Is Nothing OrElse Not row.SelectedSearchProperty.Type = FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.Dates Then
                     Passed = False
                     Exit For
                 End If
