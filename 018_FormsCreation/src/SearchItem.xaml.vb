@@ -75,13 +75,13 @@ Public Class SearchItem
             _formInputs = New ObservableCollection(Of FormsManagerSvc.FormInputs)
             OpenFormSearches()
         Else
-            BusyIndicator.IsBusy = True
             FormsCombobox.ItemsSource = _forms
             FormsCombobox.DisplayMemberPath = "Forms.FormName"
             ' If the saved form is no longer in the list, no structure request is sent.
             Dim currentForm = _forms.Where(Function(x) x.Forms.FormID = selectedForm.Id).FirstOrDefault
 
             If currentForm IsNot Nothing Then
+                BusyIndicator.IsBusy = True
                 ' Selecting the saved form here sends no request because OpeningForm is already
                 ' True; the request is sent explicitly below.
                 FormsCombobox.SelectedIndex = _forms.IndexOf(currentForm)
