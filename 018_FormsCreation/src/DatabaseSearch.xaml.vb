@@ -94,7 +94,9 @@ Public Class DatabaseSearch
                         ' All criteria are joined with And, so a row must satisfy every one.
                         If Not firstCriteria Then rowFilter = rowFilter & " And "
                         firstCriteria = False
-                        rowFilter &= currentColumnheader.ColumnHeader
+                        ' The name is bracketed, with "\" and "]" escaped, so names with spaces or
+                        ' reserved words such as "Like" or "Not" still make a valid filter.
+                        rowFilter &= "[" & currentColumnheader.ColumnHeader.Replace("\", "\\").Replace("]", "\]") & "]"
 
                         ' OperatorBox index mapping: 0 equals, 1 not equals, 2 contains, 3 to 6
                         ' numeric comparisons. For text, single quotes are doubled, so O'Brien
