@@ -170,14 +170,15 @@ Public Class NewImageControl : Implements INotifyPropertyChanged
         Dim ImageEd As New NewImageEditor
         ImageEditorWin.Content = ImageEd
 
-        ' The shown image is re-encoded as PNG into a stream because RadBitmap is built from a
-        ' stream. If loading fails, the editor opens without the image.
+        ' The shown image is re-encoded as PNG into a stream, rewound to its start, because
+        ' RadBitmap is built from a stream. If loading fails, the editor opens without the image.
         Dim vImage As ImageSource = MyImage.Source
         If vImage IsNot Nothing Then
             Dim ms = New MemoryStream()
             Dim encoder = New PngBitmapEncoder()
             encoder.Frames.Add(BitmapFrame.Create(vImage))
             encoder.Save(ms)
+            ms.Position = 0
             Try
                 ImageEd.ImageEditorUi.Image = New RadBitmap(ms)
             Catch ex As Exception
@@ -409,6 +410,7 @@ Public Class NewImageControl : Implements INotifyPropertyChanged
             Dim encoder = New PngBitmapEncoder()
             encoder.Frames.Add(BitmapFrame.Create(vImage))
             encoder.Save(ms)
+            ms.Position = 0
             Try
                 ImageEd.ImageEditorUi.Image = New RadBitmap(ms)
             Catch ex As Exception
