@@ -61,8 +61,18 @@ Public Class EmailDesigns
         Dim emailSaving As New FormTemplateStatusSaving With {.CompanyId = Globals.CompanyId, .FormId = _mainfId, .UserId = Globals.UserId, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .TemplateStatusSaves = New ObservableCollection(Of FormTemplateStatusSaving.TemplateStatusSave)}
         Dim newForm As New FormStructureClass With {.Method = FormsCreatorServiceConnector.FormsCreatorSvc.FormMethodForm.FetchOutputDesigns, .ParentFormID = 0, .Security = FormsCreatorServiceConnector.Globals.SecurityData, .FormID = _mainfId, .Active = True, .CompanyID = Globals.CompanyId}
         Dim counter As Integer = 0
-        ' Synchronous call that waits for the service to reply before the loop runs.
-        Dim formOutputs = _newFormsService.FormsFunctions(newForm)
+        ' Synchronous call that waits for the service to reply before the loop runs. A failed
+        ' call, or a reply without a document for every line, is reported and saves no links.
+        Dim formOutputs As FormStructureReturnClass = Nothing
+        Try
+            formOutputs = _newFormsService.FormsFunctions(newForm)
+        Catch ex As Exception
+        End Try
+        If formOutputs Is Nothing OrElse Not formOutputs.Success OrElse formOutputs.Forms.Documents Is Nothing OrElse formOutputs.Forms.Documents.Count < LineStackPanel.Children.Count Then
+            _busy.IsBusy = False
+            MessageBox.Show("There was a problem saving the form email statuses", "Form Creator", MessageBoxButton.OK)
+            Exit Sub
+        End If
         ' Pairs the lines with the returned documents by position: the first line takes the first
         ' document's id, and so on. It relies on both lists having the same order and a document
         ' for every line.
