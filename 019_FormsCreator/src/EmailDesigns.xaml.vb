@@ -244,9 +244,9 @@ Public Class EmailDesigns
         ' screen.
         If _documentDesigns IsNot Nothing Then
             For Each design In _documentDesigns
-                ' Checks every design in the collection, including ones deleted with Active =
-                ' False. Only Nothing fails; an empty name passes.
-                If design.DocumentName Is Nothing Or design.DocumentOutput Is Nothing Then
+                ' Checks every design still active; ones deleted with Active = False need no
+                ' name or design. Only Nothing fails; an empty name passes.
+                If design.Active AndAlso (design.DocumentName Is Nothing Or design.DocumentOutput Is Nothing) Then
                     ToastMessage.ShowErrorToast("Email Design", "Please ensure you complete each template name and design before saving.")
                     Exit Sub
                 End If
