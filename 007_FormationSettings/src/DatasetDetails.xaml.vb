@@ -889,9 +889,11 @@ Public Class DatasetDetails
             Next
         End If
 
+        Dim skippedRows As Integer = 0
         For Each myRows As DataRow In RowDetails.Rows
             ' Any exception while building a row skips only that source row, and the loop moves on
-            ' to the next. For example, a DBNull Stro_Row_ID cannot be converted to String.
+            ' to the next; the skipped rows are reported after the loop. For example, a
+            ' Stro_Row_ID that is not a whole number cannot be converted to the Integer RowID.
             Try
                 Dim isExistingRow As Boolean = False
                 Dim currentRow As New RowClass
@@ -899,7 +901,7 @@ Public Class DatasetDetails
 
                 ' The column indexer returns Nothing for a missing column, and AndAlso stops Item
                 ' from being read in that case.
-                If RowDetails.Columns("Stro_Row_ID") IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(myRows.Item("Stro_Row_ID")) Then
+                If RowDetails.Columns("Stro_Row_ID") IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(myRows.Item("Stro_Row_ID").ToString) Then
                     currentRow.RowID = myRows.Item("Stro_Row_ID")
                     Dim existingRowData As RowClass = (From myList As RowClass In currentDataTable.DataTableData Where myList.RowID = currentRow.RowID).FirstOrDefault
                     If existingRowData IsNot Nothing Then
@@ -957,9 +959,10 @@ Public Class DatasetDetails
                 If Not isExistingRow Then currentDataTable.DataTableData.Add(currentRow)
 
             Catch ex As Exception
-
+                skippedRows += 1
             End Try
         Next
+        If skippedRows > 0 Then Themes.ToastMessage.ShowErrorToast("Error Importing Data", skippedRows & " row(s) could not be imported.")
         ' Clears the busy indicator even when some rows were skipped.
         myBusyIndicator.IsBusy = False
     End Sub
