@@ -327,6 +327,7 @@ Partial Public Class ConfigurableGrid
             Dim m_encoder As New PngBitmapEncoder
             m_encoder.Frames.Add(BitmapFrame.Create(CType(img.Source, System.Windows.Media.Imaging.BitmapSource)))
             m_encoder.Save(stream_)
+            stream_.Position = 0
             ' If RadBitmap cannot read the stream, the editor opens without the current picture.
             Try
                 imgEditor.ImageEditorUi.Image = New RadBitmap(stream_)

@@ -65,6 +65,7 @@ Public Class Docusign
             Dim encoder = New PngBitmapEncoder()
             encoder.Frames.Add(BitmapFrame.Create(ImgImage.Source))
             encoder.Save(stream)
+            stream.Position = 0
             newSignature.ImageEditorUi.Image = New RadBitmap(stream)
         Else
 
@@ -77,6 +78,7 @@ Public Class Docusign
             Dim encoder = New PngBitmapEncoder()
             encoder.Frames.Add(BitmapFrame.Create(ImgImage.Source))
             encoder.Save(stream)
+            stream.Position = 0
             newSignature.ImageEditorUi.Image = New RadBitmap(stream)
         End If
         ' Only a True dialog result writes a file; a cancel keeps the previous ImageUrl.

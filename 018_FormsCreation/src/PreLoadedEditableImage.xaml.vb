@@ -197,6 +197,7 @@ Public Class PreLoadedEditableImage
                 Dim encoder = New PngBitmapEncoder()
                 encoder.Frames.Add(BitmapFrame.Create(DirectCast(MyImage.Source, BitmapSource)))
                 encoder.Save(stream)
+                stream.Position = 0
                 myPage.ImageEditorUi.Image = New RadBitmap(stream)
 
             End If
