@@ -130,6 +130,8 @@ Public Class EmailTemplateStatusAssign
         'GetForms gets its result from here - is triggered from a forms status result 
         _main.BusyIndicator.IsBusy = False
         If e.Error Is Nothing AndAlso e.Result IsNot Nothing AndAlso e.Result.Success Then
+            _groups = e.Result.ComapnyFormGroups.ToList
+            _assignedGroups = e.Result.AssignGroups_Forms.ToList
             Dim companyForms As List(Of FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureReturnClass) = e.Result.CompanyForm.ToList
             For Each fStructure As FormsCreatorServiceConnector.FormsCreatorSvc.FormStructureReturnClass In companyForms
                 Dim nEntry As Boolean = True
