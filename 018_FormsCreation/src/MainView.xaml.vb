@@ -1219,7 +1219,9 @@ Public Class MainView
             If Not e.Result.Forms.Documents Is Nothing AndAlso e.Result.Forms.Documents.Count > 0 Then
                 Dim docWindow As New Window With {.Title = "Document Viewer", .WindowStartupLocation = WindowStartupLocation.CenterScreen, .WindowState = WindowState.Maximized}
 
-                Dim outputView As New Outputs(e.Result.Forms.Documents, FormDetails, CType(_myInstances.InstanceGridViews.SelectedItem, InstanceDetails), _myInstances.CurrentInstance)
+                ' The instance list's selection is this form's instance only when the view was
+                ' opened from that list; a view from advanced search has neither.
+                Dim outputView As New Outputs(e.Result.Forms.Documents, FormDetails, If(_advancedSearch Is Nothing, CType(_myInstances.InstanceGridViews.SelectedItem, InstanceDetails), Nothing), If(_advancedSearch Is Nothing, _myInstances.CurrentInstance, Nothing))
                 docWindow.Content = outputView
                 docWindow.ShowDialog()
             Else

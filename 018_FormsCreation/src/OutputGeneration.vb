@@ -324,6 +324,8 @@ Public Class OutputGeneration
 
 	Private Sub DrawHeaderData()
 		For q As Integer = 0 To 5
+			' With no instance metadata, [MetaObject] is left as it is, like the entries below.
+			If q = 0 AndAlso _formManagerClass Is Nothing Then Continue For
 			Dim search As String
 			Select Case q
 				Case 0
