@@ -1344,7 +1344,7 @@ Public Class OutputGeneration
 						' The template image size is reused only when the style list has more
 						' entries than this column's index and the stored width is positive.
 						' Otherwise the width is 250.
-						If cellProperties.Count - 1 > column AndAlso cellProperties(column).ImageWidth > 0 Then
+						If cellProperties.Count > column AndAlso cellProperties(column).ImageWidth > 0 Then
 							newImage.Width = cellProperties(column).ImageWidth
 							newImage.Height = cellProperties(column).ImageHeight
 						Else
@@ -1373,7 +1373,7 @@ Public Class OutputGeneration
 			If columnsInclude.Contains(j) Then
 				Dim colProps As ColumnProperties = Nothing
 
-				If cellProperties.Count > 0 Then colProps = cellProperties(j)
+				If cellProperties.Count > j Then colProps = cellProperties(j)
 				'Setup each cell title
 				Dim paragInp As New Paragraph()
 				' Each slot holds either text or an ImageInline built above, and only text gets
