@@ -733,14 +733,14 @@ Public Class OutputGeneration
 						Dim lastImage As Telerik.Windows.Documents.Model.ImageInline = img.Image
 						' The first entry fills every matching placeholder. Each further entry
 						' becomes a new image, sized like the first placeholder and inserted after
-						' the previous one in that placeholder's paragraph.
+						' the previous one in the current placeholder's paragraph.
 						If myAddtionalImages.Count > 0 Then
 							For i As Integer = 0 To myAddtionalImages.Count - 1
 								Dim newImage As New ImageInline
 								newImage.Width = currImages.First.Image.Width
 								newImage.Height = currImages.First.Image.Height
 								SetUri(CorrectSize(IO.File.ReadAllBytes(myAddtionalImages(i)), newImage), newImage)
-								DirectCast(currImages.First.Image.Parent, Paragraph).Inlines.AddAfter(lastImage, newImage)
+								DirectCast(img.Image.Parent, Paragraph).Inlines.AddAfter(lastImage, newImage)
 								lastImage = newImage
 							Next
 
