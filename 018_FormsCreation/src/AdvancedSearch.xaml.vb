@@ -547,7 +547,7 @@ ExitDoNext:
                             row.SelectedSearchProperty.UserID = CType(row.UsersCombobox.SelectedItem, SearchItemRow.User).UserID
                         End If
                     Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.FormSetID
-                        If String.IsNullOrEmpty(row.ResultNumericBox.Value) Then
+                        If row.ResultTextBox.Text = "" Then
                             ErrorMessage = "Text missing from one of the text fields."
                             Passed = False
                             Exit For
