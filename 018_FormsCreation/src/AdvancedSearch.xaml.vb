@@ -177,7 +177,7 @@ Public Class AdvancedSearch
                                 Else
                                     row.SelectedSearchProperty.UserID = CType(row.UsersCombobox.SelectedItem, SearchItemRow.User).UserID
                                 End If
-                            Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.FormSetID
+                            Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.FormSetID, FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.TemplateName
                                 row.SelectedSearchProperty.FormSetID = row.ResultTextBox.Text
                             Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.FilledFormID
                                 row.SelectedSearchProperty.FilledFormID = CInt(row.FilledFormIDBox.Value)
@@ -546,7 +546,7 @@ ExitDoNext:
                         Else
                             row.SelectedSearchProperty.UserID = CType(row.UsersCombobox.SelectedItem, SearchItemRow.User).UserID
                         End If
-                    Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.FormSetID
+                    Case FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.FormSetID, FormsManagerServiceConnector.FormsManagerSvc.FormProperties.PropertyType.TemplateName
                         If row.ResultTextBox.Text = "" Then
                             ErrorMessage = "Text missing from one of the text fields."
                             Passed = False
