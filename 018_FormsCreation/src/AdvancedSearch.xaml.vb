@@ -140,7 +140,7 @@ Public Class AdvancedSearch
                         If row.ItemsBox.SelectedItem Is Nothing Or row.OperatorBox.SelectedItem Is Nothing Then
                             AllChildrenHaveSearchItems = False
                             ' Skips the remaining rows of this item. The flag then stops the outer
-                            ' loop, so the file holds only the items completed before this one.
+                            ' loop, and no file is written.
                             GoTo ExitDoNext
                         End If
                     End If
@@ -206,9 +206,11 @@ ExitDoNext:
                 Exit For
             End If
         Next
+        If Not AllChildrenHaveSearchItems Then
+            ToastMessage.ShowErrorToast("Save Search Error:", "Complete every search row before saving the search.")
+            Exit Sub
+        End If
 
-        ' Json.NET writes an empty list as "[]", so the dialog still appears when no item was
-        ' complete.
         Dim json As String = Newtonsoft.Json.JsonConvert.SerializeObject(ListOfFormSearches)
         If Not String.IsNullOrEmpty(json) Then
             Dim myDialog As New SaveFileDialog() With {.FileName = ""}
