@@ -253,6 +253,15 @@ Public Class NewImageControl : Implements INotifyPropertyChanged
                     fname = path & CStr(vImage.OnlineId) & ".png"
                     If System.IO.File.Exists(fname) Then
                         vImage.ImageUrl = fname
+                        ' It gets its thumbnail as a downloaded one does in GotMedia, so the
+                        ' thumbnails stay in step with ImagesList.
+                        Try
+                            Dim thumbName As String = path & "Thumbnails\" & Guid.NewGuid().ToString + ".png"
+                            Dim Img As System.Drawing.Image = System.Drawing.Image.FromFile(fname)
+                            Img.GetThumbnailImage(40, CInt((40 * Img.Height) / Img.Width), Nothing, Nothing).Save(thumbName)
+                            ImageList.Add(New Image() With {.Source = New BitmapImage(New Uri(thumbName)), .Cursor = Cursors.Hand})
+                        Catch ex As Exception
+                        End Try
                         ' The cached copy is taken, and the method recurses straight to the next
                         ' entry without waiting for a service call.
                         _currentImage = vImage
