@@ -154,8 +154,8 @@ Partial Public Class FormClass
         For Each value In MyConditions
             ' Grid-row ids parse to fractional numbers, so the part before the dot is the
             ' owning grid's ItemId. For example, 12.3 splits into "12" and "3", giving parent
-            ' 12.
-            Dim arrNewKeyID = value.BaseControlId.ToString.Split("."c)
+            ' 12. The id is written with the invariant culture so the dot does not depend on it.
+            Dim arrNewKeyID = value.BaseControlId.ToString(Globalization.CultureInfo.InvariantCulture).Split("."c)
             If arrNewKeyID.Count > 1 Then
                 Dim possParent = Items.Where(Function(b) b.ID = Val(arrNewKeyID(0))).SingleOrDefault
                 If possParent IsNot Nothing Then
