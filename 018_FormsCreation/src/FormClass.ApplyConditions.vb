@@ -95,7 +95,7 @@ Partial Public Class FormClass
     End Sub
 
     Private Function FindGridRow(rowId As Double, tabIndex As Integer) As VerticalGridRow
-        Dim parentId = Convert.ToInt32(rowId.ToString.Split("."c)(0))
+        Dim parentId = Convert.ToInt32(rowId.ToString(Globalization.CultureInfo.InvariantCulture).Split("."c)(0))
         Dim grid = Items.Where(Function(i) i.ID = parentId AndAlso i.ItemType = ItemClass.Type.VerticalGrid).FirstOrDefault
         If grid Is Nothing Then Return Nothing
         Dim tabs = CType(grid.ItemOption, VerticalGrid).TabControl.Items

@@ -343,7 +343,7 @@ Partial Public Class FormClass
             End If
         Else
             'Governing control is a row of a vertical grid (parent id before the dot)
-            Dim parentControlId = Convert.ToInt32(condition.goveningControlId.ToString.Split("."c)(0))
+            Dim parentControlId = Convert.ToInt32(condition.goveningControlId.ToString(Globalization.CultureInfo.InvariantCulture).Split("."c)(0))
             Dim gridControl = (From i In Items Where i.ID = parentControlId).SingleOrDefault
 
             If gridControl IsNot Nothing Then
